@@ -1,0 +1,4 @@
+Partial Class CFDi_Principal
+    Inherits System.Windows.Forms.Form
+
+End Class
