@@ -33,9 +33,9 @@ Public Class CFDI_FTP
                 End If
             Else
                 If Not CheckBox5.Checked Then
-                    C_Principal.Timer3.Enabled = False
+                    CFDi_Principal.Timer3.Enabled = False
                 Else
-                    C_Principal.Timer3.Enabled = True
+                    CFDi_Principal.Timer3.Enabled = True
                 End If
             End If
 

@@ -138,12 +138,12 @@ Public Class CFDI_estacion
                 End If
             End If
             If empresa.tipo = "CFD_FAC" Or empresa.tipo = "CFD_REC" Then
-                C_Principal.FileSystemWatcher5.Path = ruta5
+                CFDi_Principal.FileSystemWatcher5.Path = ruta5
                 If licenciaActual.Modo <> "NORMAL" Then
-                    C_Principal.FileSystemWatcher1.Path = ruta1
-                    C_Principal.FileSystemWatcher2.Path = ruta2
-                    C_Principal.FileSystemWatcher3.Path = ruta3
-                    C_Principal.FileSystemWatcher4.Path = ruta4
+                    CFDi_Principal.FileSystemWatcher1.Path = ruta1
+                    CFDi_Principal.FileSystemWatcher2.Path = ruta2
+                    CFDi_Principal.FileSystemWatcher3.Path = ruta3
+                    CFDi_Principal.FileSystemWatcher4.Path = ruta4
                 End If
             End If
             ' Set only after every step succeeds, so an exception keeps the dialog open. Fields

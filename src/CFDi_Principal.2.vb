@@ -621,7 +621,7 @@ Partial Public Class CFDi_Principal
     End Sub
 
     Private Sub InformaciónToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        C_About.ShowDialog()
+        CFDi_About.ShowDialog()
     End Sub
 
     ''' <summary>

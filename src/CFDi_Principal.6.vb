@@ -80,8 +80,8 @@ Partial Public Class CFDi_Principal
 
                 'codigo de prueba del nuevo pasarela
                 'cancela eb el pasatela
-                Dim oCancelacion As cfdiOpenssl.cancelaCFDi
-                Dim oCancelacionM As cfdiOpenssl.cancelaCFDiReal
+                Dim oCancelacion As cancelaCFDi
+                Dim oCancelacionM As cancelaCFDiReal
 
                 'valida que tipo de servicio se va a usar
                 Dim errores As String

@@ -87,9 +87,9 @@ Partial Public Class C_Mantenimiento
         ' Timer3 on the main form follows the upload option right away, without waiting for a
         ' restart.
         If (CheckBox5.Checked = True) Then
-            C_Principal.Timer3.Enabled = True
+            CFDi_Principal.Timer3.Enabled = True
         Else
-            C_Principal.Timer3.Enabled = False
+            CFDi_Principal.Timer3.Enabled = False
         End If
 
         ' The branch office is stored by its number. objSucursal is then reloaded from the stored
@@ -111,11 +111,11 @@ Partial Public Class C_Mantenimiento
         ' Repointing the watchers lets the main form follow the new folders without a restart.
         ' FileSystemWatcher.Path throws for a folder that does not exist, and under Resume Next
         ' that watcher keeps its previous path.
-        C_Principal.FileSystemWatcher1.Path = ruta1
-        C_Principal.FileSystemWatcher2.Path = ruta2
-        C_Principal.FileSystemWatcher3.Path = ruta3
-        C_Principal.FileSystemWatcher4.Path = ruta4
-        C_Principal.FileSystemWatcher5.Path = ruta5
+        CFDi_Principal.FileSystemWatcher1.Path = ruta1
+        CFDi_Principal.FileSystemWatcher2.Path = ruta2
+        CFDi_Principal.FileSystemWatcher3.Path = ruta3
+        CFDi_Principal.FileSystemWatcher4.Path = ruta4
+        CFDi_Principal.FileSystemWatcher5.Path = ruta5
 
         Me.Cursor = Cursors.Default
 
@@ -215,7 +215,7 @@ Partial Public Class C_Mantenimiento
 
 
         ' The connection string comes from the company selected on the main form.
-        cad_conexion = matEmpresas(CInt(CType(C_Principal.ComboBox1.SelectedItem, ListItemData)))
+        cad_conexion = matEmpresas(CInt(CType(CFDi_Principal.ComboBox1.SelectedItem, ListItemData)))
 
         Label4.Text = GetDBDisplayText(cad_conexion)
 

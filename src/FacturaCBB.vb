@@ -612,10 +612,10 @@ L0:
         MsgBox("Proceso terminado: GENERACION DE CFD.", MsgBoxStyle.Information, nombrePrograma)
 
         ' The tip text is swapped only for this balloon and restored right after it is shown.
-        Dim strTemp As String = C_Principal.NotifyIcon1.BalloonTipText
-        C_Principal.NotifyIcon1.BalloonTipText = "CFD generado"
-        C_Principal.NotifyIcon1.ShowBalloonTip(2)
-        C_Principal.NotifyIcon1.BalloonTipText = strTemp
+        Dim strTemp As String = CFDi_Principal.NotifyIcon1.BalloonTipText
+        CFDi_Principal.NotifyIcon1.BalloonTipText = "CFD generado"
+        CFDi_Principal.NotifyIcon1.ShowBalloonTip(2)
+        CFDi_Principal.NotifyIcon1.BalloonTipText = strTemp
 
         ' Setting DialogResult closes the dialog opened by ShowDialog in nueva. Any early exit
         ' above leaves the dialog open.

@@ -1,8 +1,8 @@
 Imports System.Xml
 Imports System.IO
 Imports ThoughtWorks.QRCode.Codec
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography
 Imports System.IO.Compression
@@ -41,9 +41,9 @@ Public Class Generador
     'Funcion para agregar Elementos en toda las facturas 
     Public Sub encabezado(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
 
-        Dim imagen As com.lowagie.text.Image
+        Dim imagen As iTextSharp.text.Image
         Try
-            imagen = com.lowagie.text.Image.getInstance(General.empresa.Sucursal.salida_PDF & "logocfd.png")
+            imagen = iTextSharp.text.Image.getInstance(General.empresa.Sucursal.salida_PDF & "logocfd.png")
 
             'Configuramos la posición dentro de la ventana
             imagen.setAbsolutePosition(17.0F, 681.0F)
@@ -92,10 +92,10 @@ Public Class Generador
         cb.endText()
 
         Dim columna As ColumnText = New ColumnText(cb)
-        Dim ft_boldfont_8 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_boldfont, 8, com.lowagie.text.Font.NORMAL)
-        Dim ft_normalfont_7 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 7, com.lowagie.text.Font.NORMAL)
-        Dim ft_boldfont_6 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_boldfont, 6, com.lowagie.text.Font.NORMAL)
-        Dim ft_normalfont_6 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 6, com.lowagie.text.Font.NORMAL)
+        Dim ft_boldfont_8 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_boldfont, 8, iTextSharp.text.Font.NORMAL)
+        Dim ft_normalfont_7 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 7, iTextSharp.text.Font.NORMAL)
+        Dim ft_boldfont_6 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_boldfont, 6, iTextSharp.text.Font.NORMAL)
+        Dim ft_normalfont_6 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 6, iTextSharp.text.Font.NORMAL)
 
         columna.setSimpleColumn(400, 705, 580, 743, 10.5F, Element.ALIGN_CENTER)
         strLinea = "No. CERTIFICADO: " & registro.Item("noCertificado").ToString & vbLf
@@ -178,9 +178,9 @@ Public Class Generador
     'Funcion para las facturas terminadas
     Public Sub terminacion(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
 
-        Dim imagen As com.lowagie.text.Image
+        Dim imagen As iTextSharp.text.Image
         Try
-            imagen = com.lowagie.text.Image.getInstance(General.empresa.Sucursal.salida_PDF & "rfc.png")
+            imagen = iTextSharp.text.Image.getInstance(General.empresa.Sucursal.salida_PDF & "rfc.png")
 
             'Configuramos la posición dentro de la ventana
             imagen.setAbsolutePosition(24.0F, 33.5F)
@@ -247,10 +247,10 @@ Public Class Generador
         cb.endText()
 
         Dim columna As ColumnText = New ColumnText(cb)
-        Dim ft_boldfont_6 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_boldfont, 6, com.lowagie.text.Font.NORMAL)
-        Dim ft_normalfont_6 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 6, com.lowagie.text.Font.NORMAL)
-        Dim ft_normalfont_4 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 4, com.lowagie.text.Font.NORMAL)
-        Dim ft_boldfont_7 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_boldfont, 7, com.lowagie.text.Font.NORMAL)
+        Dim ft_boldfont_6 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_boldfont, 6, iTextSharp.text.Font.NORMAL)
+        Dim ft_normalfont_6 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 6, iTextSharp.text.Font.NORMAL)
+        Dim ft_normalfont_4 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 4, iTextSharp.text.Font.NORMAL)
+        Dim ft_boldfont_7 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_boldfont, 7, iTextSharp.text.Font.NORMAL)
 
         columna.setSimpleColumn(427, 62, 461, 103, 10.5F, Element.ALIGN_LEFT)
         strLinea = "NOMBRE: " & vbLf
@@ -373,8 +373,8 @@ Public Class Generador
 
         Dim columna As ColumnText = New ColumnText(cb)
 
-        Dim ft_boldfont_6 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_boldfont, 6, com.lowagie.text.Font.NORMAL)
-        Dim ft_normalfont_4 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 4, com.lowagie.text.Font.NORMAL)
+        Dim ft_boldfont_6 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_boldfont, 6, iTextSharp.text.Font.NORMAL)
+        Dim ft_normalfont_4 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 4, iTextSharp.text.Font.NORMAL)
 
         ' The text is measured with the same width, 4-point font and 5-point leading that
         ' terminacion uses, so the heights match what is drawn there. go(True) only simulates; the
@@ -459,7 +459,7 @@ Public Class Generador
 
 
 
-                Dim ft_normalfont_8 As com.lowagie.text.Font = New com.lowagie.text.Font(bf_normalfont, 8, com.lowagie.text.Font.NORMAL)
+                Dim ft_normalfont_8 As iTextSharp.text.Font = New iTextSharp.text.Font(bf_normalfont, 8, iTextSharp.text.Font.NORMAL)
                 Dim columna As ColumnText = New ColumnText(cb)
                 Dim line_y As Single = 580
 

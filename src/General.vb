@@ -596,7 +596,7 @@ L0:
 
 		CFDi_Principal.NotifyIcon1.Visible = False
 
-		C_Principal.NotifyIcon1.Visible = False
+		CFDi_Principal.NotifyIcon1.Visible = False
 		ipcfdDB.Close()
 		ipcfdWEB.Close()
 

@@ -1,6 +1,6 @@
 Imports System.Security.Cryptography
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 
 Partial Module OP_CFD

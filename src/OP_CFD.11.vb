@@ -1,5 +1,5 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.IO
 Partial Module OP_CFD
 

@@ -2,8 +2,8 @@ Imports MySql.Data.MySqlClient
 Imports MySql.Data
 Imports System.IO
 Imports System.Windows.Forms
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFD
 
@@ -36,7 +36,7 @@ Partial Module OP_CFD
             ' if an error comes before it is read.
             serie = ""
 
-            Dim oDoc As New com.lowagie.text.Document(com.lowagie.text.PageSize.LETTER)
+            Dim oDoc As New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
             Try
                 ' The file name is the uppercased RFC and folio, with the serie between them when
                 ' present; for example serie A and folio 15 give RFC_A_15.pdf.
@@ -45,8 +45,8 @@ Partial Module OP_CFD
                 Else
                     nomarch = drArchivos.Item("E_rfc").ToString.ToUpper & "_" & drArchivos.Item("serie").ToString & "_" & drArchivos.Item("folio").ToString
                 End If
-                Dim oWriter As com.lowagie.text.pdf.PdfWriter = com.lowagie.text.pdf.PdfWriter.getInstance(oDoc, New FileStream(General.empresa.Sucursal.salida_PDF & nomarch & ".pdf", FileMode.Create))
-                Dim cb As com.lowagie.text.pdf.PdfContentByte
+                Dim oWriter As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.getInstance(oDoc, New FileStream(General.empresa.Sucursal.salida_PDF & nomarch & ".pdf", FileMode.Create))
+                Dim cb As iTextSharp.text.pdf.PdfContentByte
                 cb = oWriter.directContent
                 oDoc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drArchivos("serie").ToString
@@ -64,11 +64,11 @@ Partial Module OP_CFD
                 dtConceptos = General.crearTablaDatos(SQLtext)
 
                 Dim balloonBF As BaseFont
-                Dim faceCurp As com.lowagie.text.Font
-                Dim ct As com.lowagie.text.pdf.ColumnText
+                Dim faceCurp As iTextSharp.text.Font
+                Dim ct As iTextSharp.text.pdf.ColumnText
                 balloonBF = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
-                faceCurp = New com.lowagie.text.Font(balloonBF, 7, 0)
-                ct = New com.lowagie.text.pdf.ColumnText(cb)
+                faceCurp = New iTextSharp.text.Font(balloonBF, 7, 0)
+                ct = New iTextSharp.text.pdf.ColumnText(cb)
 
                 Dim resCon As String
                 Dim resInfComp As String
@@ -108,7 +108,7 @@ Partial Module OP_CFD
                         resCon &= vbLf & "Número: " & drInfComp.Item("numero").ToString & ", Fecha: " & Format(CDate(drInfComp.Item("fecha").ToString), "dd-MMMM-yyyy") & ", Aduana: " & drInfComp.Item("aduana").ToString & "."
                     Next
 
-                    ct.addText(New com.lowagie.text.Phrase(0, resCon, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resCon, faceCurp))
                     ' go(True) only simulates the layout, so nothing is drawn yet; its end Y tells
                     ' whether the description fits above the box bottom at 31 before any column of
                     ' this row is printed.
@@ -130,7 +130,7 @@ Partial Module OP_CFD
                     Else
                         resInfComp = ""
                     End If
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
 
                     ct.setSimpleColumn(26 + col1x + 1, 10, 26 + col1x + col2x - 1, linea, 9.5, Element.ALIGN_LEFT)
@@ -139,14 +139,14 @@ Partial Module OP_CFD
                     Else
                         resInfComp = ""
                     End If
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
 
                     ct.setSimpleColumn(26 + col1x + col2x + 1, 10, 26 + col1x + col2x + col3x - 1, linea, 9.5, Element.ALIGN_CENTER)
 
                     ' Quantities show with no decimals, so 1,234.6 is printed as 1,235.
                     resInfComp = Format(CDec(drConceptos("cantidad").ToString), "#,##0")
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
 
                     ' Unidad medida
@@ -156,7 +156,7 @@ Partial Module OP_CFD
                     Else
                         resInfComp = ""
                     End If
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
                     ' Valor unitario
                     If drArchivos.Item("addcurrency").ToString.ToUpper = "USD" Then
@@ -167,7 +167,7 @@ Partial Module OP_CFD
 
                     resInfComp = Format(CDec(drConceptos("valorUnitario").ToString), "#,##0.0000")
 
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
 
                     ' Importe
@@ -178,7 +178,7 @@ Partial Module OP_CFD
                     End If
                     resInfComp = Format(CDec(drConceptos("importe").ToString), "#,##0.00")
 
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
 
                     '--INFORMACION COMPLEMENTARIA
@@ -191,7 +191,7 @@ Partial Module OP_CFD
                         resInfComp &= vbLf & "Número: " & drInfComp.Item("numero").ToString & ", Fecha: " & Format(CDate(drInfComp.Item("fecha").ToString), "dd-MMMM-yyyy") & ", Aduana: " & drInfComp.Item("aduana").ToString & "."
                     Next
 
-                    ct.addText(New com.lowagie.text.Phrase(0, resInfComp, faceCurp))
+                    ct.addText(New iTextSharp.text.Phrase(0, resInfComp, faceCurp))
                     ct.go()
                     ' The next row starts 2 points below the description, since only that column
                     ' is taken as able to wrap; other columns that wrap would overlap the next

@@ -1,5 +1,5 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFD
 
@@ -31,9 +31,9 @@ Partial Module OP_CFD
         Dim texto As String
 
         ' Imágen (logotipo)
-        Dim img As com.lowagie.text.Image
+        Dim img As iTextSharp.text.Image
         Try
-            img = com.lowagie.text.Image.getInstance(General.logoEmpresa)
+            img = iTextSharp.text.Image.getInstance(General.logoEmpresa)
             img.setAbsolutePosition(28, 681)
             img.scaleAbsolute(141.73, 99.211)
             doc_var.add(img)

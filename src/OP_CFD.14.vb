@@ -1,7 +1,7 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
-Imports com.lowagie.text.html
-Imports com.lowagie.text.xml
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
+Imports iTextSharp.text.html
+Imports iTextSharp.text.xml
 
 
 Partial Module OP_CFD
@@ -11,11 +11,11 @@ Partial Module OP_CFD
     ''' Draws the totals, promissory note, seal and chain. co_y, sd_y and maxy must already hold the
     ''' values from calculamaxy_brinetro, and col1x to col9x the column widths.
     ''' </summary>
-    Public Sub terminacion_brinetro(ByRef doc_var As Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow)
+    Public Sub terminacion_brinetro(ByRef doc_var As Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
 
         Try
-            Dim img As com.lowagie.text.Image
-            img = com.lowagie.text.Image.getInstance(logoExtra)
+            Dim img As iTextSharp.text.Image
+            img = iTextSharp.text.Image.getInstance(logoExtra)
             img.setAbsolutePosition(26, 33.5)
             img.scaleAbsolute(129.35, 71.86)
             doc_var.add(img)
@@ -173,7 +173,7 @@ Partial Module OP_CFD
     ''' <summary>
     ''' Each rectangle starts at llx, so its right edge draws one column divider.
     ''' </summary>
-    Public Sub cuadro_brinetro(ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
+    Public Sub cuadro_brinetro(ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
 
         Dim alto_final As Single = 22.5 'suma de altos...
 
@@ -240,7 +240,7 @@ Partial Module OP_CFD
     End Sub
 
 
-    Public Sub pie_pagina_brinetro(ByRef doc_var As Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
+    Public Sub pie_pagina_brinetro(ByRef doc_var As Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
 
         cb.beginText()
 
@@ -268,7 +268,7 @@ Partial Module OP_CFD
     ''' here. Nothing is drawn: every go(True) only simulates, so a block's height is 500 minus the
     ''' line where its text ends.
     ''' </summary>
-    Public Sub calculamaxy_brinetro(ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow)
+    Public Sub calculamaxy_brinetro(ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
 
         Dim bf As BaseFont = BaseFont.createFont("Helvetica-Bold", BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim helv As BaseFont = BaseFont.createFont("Helvetica", BaseFont.CP1252, BaseFont.NOT_EMBEDDED)

@@ -6,8 +6,8 @@ Imports System.Security.Cryptography
 Imports Microsoft.Office.Interop
 Imports MySql.Data.MySqlClient
 Imports System.Data.OleDb
-Imports com.lowagie.text.pdf
-Imports com.lowagie.text
+Imports iTextSharp.text.pdf
+Imports iTextSharp.text
 Imports System.Xml.XPath
 Imports System.Xml.Schema
 Imports System.Web
@@ -27,7 +27,6 @@ Module OP_CFD
     Private partidas As Single
     Public archivo_pdf As String
 
-    Private maxy, col1x, col2x, col3x, col4x, col5x As Single
     'Creamos el documento de PDF.
     Sub Genera_PDF_bal(ByVal par_Id As Long, ByRef serie As String)
         Dim nom_arch_pdf As String = ""

@@ -3,7 +3,7 @@ Partial Module OP_CFD
     ''' <summary>
     ''' Armado del encabezado
     ''' </summary>
-    Public Sub encabezado_bal(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As System.Data.DataRow)
+    Public Sub encabezado_bal(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As System.Data.DataRow)
         Dim ancho1 As Decimal = 64
         Dim ancho2 As Decimal = 87
         Dim ancho3 As Decimal = 64
@@ -12,14 +12,14 @@ Partial Module OP_CFD
         Dim ancho6 As Decimal = 91
         Dim ancho7 As Decimal = 91
 
-        Dim bf_helvetica_Bold As com.lowagie.text.pdf.BaseFont
-        Dim bf_helvetica As com.lowagie.text.pdf.BaseFont
-        Dim bf_helveticaBI As com.lowagie.text.pdf.BaseFont
+        Dim bf_helvetica_Bold As iTextSharp.text.pdf.BaseFont
+        Dim bf_helvetica As iTextSharp.text.pdf.BaseFont
+        Dim bf_helveticaBI As iTextSharp.text.pdf.BaseFont
 
         Dim nota_2 As String
         Dim nota_3 As String
 
-        Dim ct As com.lowagie.text.pdf.ColumnText
+        Dim ct As iTextSharp.text.pdf.ColumnText
 
         Dim ajusPagina As Integer = 50
 
@@ -27,7 +27,7 @@ Partial Module OP_CFD
         ' keeps its earlier value.
         Try
             'Logo----------------------------------
-            Dim logo As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(General.logoEmpresa)
+            Dim logo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(General.logoEmpresa)
             logo.setAbsolutePosition(27, 692)
             logo.scaleAbsolute(368.82, 92)
             doc_var.add(logo)
@@ -110,9 +110,9 @@ Partial Module OP_CFD
         cb.beginText()
 
         ' Cp1252 covers the accented letters used in the labels, such as Ó and Ñ.
-        bf_helvetica_Bold = com.lowagie.text.pdf.BaseFont.createFont(com.lowagie.text.pdf.BaseFont.HELVETICA_BOLD, "Cp1252", False)
-        bf_helvetica = com.lowagie.text.pdf.BaseFont.createFont(com.lowagie.text.pdf.BaseFont.HELVETICA, "Cp1252", False)
-        bf_helveticaBI = com.lowagie.text.pdf.BaseFont.createFont(com.lowagie.text.pdf.BaseFont.HELVETICA_BOLDOBLIQUE, "Cp1252", False)
+        bf_helvetica_Bold = iTextSharp.text.pdf.BaseFont.createFont(iTextSharp.text.pdf.BaseFont.HELVETICA_BOLD, "Cp1252", False)
+        bf_helvetica = iTextSharp.text.pdf.BaseFont.createFont(iTextSharp.text.pdf.BaseFont.HELVETICA, "Cp1252", False)
+        bf_helveticaBI = iTextSharp.text.pdf.BaseFont.createFont(iTextSharp.text.pdf.BaseFont.HELVETICA_BOLDOBLIQUE, "Cp1252", False)
 
         'tipo de factura
         cb.setFontAndSize(bf_helvetica_Bold, 7)
@@ -183,21 +183,21 @@ Partial Module OP_CFD
         cb.endText()
 
         'nota
-        ct = New com.lowagie.text.pdf.ColumnText(cb)
-        Dim fuente_8B As New com.lowagie.text.Font(bf_helvetica_Bold, 8, com.lowagie.text.Font.NORMAL)
-        Dim fuente_7 As New com.lowagie.text.Font(bf_helvetica, 7, com.lowagie.text.Font.NORMAL)
-        Dim fuente_6B As New com.lowagie.text.Font(bf_helvetica_Bold, 6, com.lowagie.text.Font.NORMAL)
-        Dim fuente_6 As New com.lowagie.text.Font(bf_helvetica, 6, com.lowagie.text.Font.NORMAL)
-        Dim fuente_11BI As New com.lowagie.text.Font(bf_helvetica_Bold, 11, com.lowagie.text.Font.ITALIC)
-        Dim fuente_10BI As New com.lowagie.text.Font(bf_helvetica_Bold, 10, com.lowagie.text.Font.ITALIC)
-        Dim fuente_10B As New com.lowagie.text.Font(bf_helvetica_Bold, 10, com.lowagie.text.Font.NORMAL)
-        Dim fuente_12BI As New com.lowagie.text.Font(bf_helvetica_Bold, 12, com.lowagie.text.Font.ITALIC)
-        Dim fuente_9 As New com.lowagie.text.Font(bf_helvetica, 9, com.lowagie.text.Font.NORMAL)
-        Dim fuente_9B As New com.lowagie.text.Font(bf_helvetica_Bold, 9, com.lowagie.text.Font.ITALIC)
-        Dim fuente_8 As New com.lowagie.text.Font(bf_helvetica, 8, com.lowagie.text.Font.NORMAL)
-        Dim fuente_6N As New com.lowagie.text.Font(bf_helvetica, 6, com.lowagie.text.Font.NORMAL)
+        ct = New iTextSharp.text.pdf.ColumnText(cb)
+        Dim fuente_8B As New iTextSharp.text.Font(bf_helvetica_Bold, 8, iTextSharp.text.Font.NORMAL)
+        Dim fuente_7 As New iTextSharp.text.Font(bf_helvetica, 7, iTextSharp.text.Font.NORMAL)
+        Dim fuente_6B As New iTextSharp.text.Font(bf_helvetica_Bold, 6, iTextSharp.text.Font.NORMAL)
+        Dim fuente_6 As New iTextSharp.text.Font(bf_helvetica, 6, iTextSharp.text.Font.NORMAL)
+        Dim fuente_11BI As New iTextSharp.text.Font(bf_helvetica_Bold, 11, iTextSharp.text.Font.ITALIC)
+        Dim fuente_10BI As New iTextSharp.text.Font(bf_helvetica_Bold, 10, iTextSharp.text.Font.ITALIC)
+        Dim fuente_10B As New iTextSharp.text.Font(bf_helvetica_Bold, 10, iTextSharp.text.Font.NORMAL)
+        Dim fuente_12BI As New iTextSharp.text.Font(bf_helvetica_Bold, 12, iTextSharp.text.Font.ITALIC)
+        Dim fuente_9 As New iTextSharp.text.Font(bf_helvetica, 9, iTextSharp.text.Font.NORMAL)
+        Dim fuente_9B As New iTextSharp.text.Font(bf_helvetica_Bold, 9, iTextSharp.text.Font.ITALIC)
+        Dim fuente_8 As New iTextSharp.text.Font(bf_helvetica, 8, iTextSharp.text.Font.NORMAL)
+        Dim fuente_6N As New iTextSharp.text.Font(bf_helvetica, 6, iTextSharp.text.Font.NORMAL)
 
-        ct.setSimpleColumn(26, 500, 103, 735, 7, com.lowagie.text.Element.ALIGN_CENTER)
+        ct.setSimpleColumn(26, 500, 103, 735, 7, iTextSharp.text.Element.ALIGN_CENTER)
         nota_2 = ""
 
         ' For any other RFC nota_2 stays empty and the column draws nothing.
@@ -208,44 +208,44 @@ Partial Module OP_CFD
                 nota_2 = vbLf & vbLf & "www.marca-socio.example" & vbLf & "www.empresa-dos.example"
         End Select
 
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_6N))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_6N))
 
         ct.go()
 
         'Domicilio fiscal
-        ct.setSimpleColumn(113, 500, 395, 730, 10, com.lowagie.text.Element.ALIGN_CENTER)
+        ct.setSimpleColumn(113, 500, 395, 730, 10, iTextSharp.text.Element.ALIGN_CENTER)
         ' CInt throws if the exterior number is empty or not numeric, such as "12-A". The whole
         ' header then fails after the boxes are drawn.
         nota_2 = registro.Item("E_UF_calle").ToString & " " & CInt((registro.Item("E_UF_noExterior").ToString)).ToString & ", " & registro.Item("E_UF_colonia").ToString & vbLf & registro.Item("E_UF_municipio").ToString & ", " & registro.Item("E_UF_estado").ToString & ". C.P. " & registro.Item("E_UF_codigoPostal").ToString & "."
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_8B))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_8B))
         ct.go()
 
-        ct.setSimpleColumn(400, 690, 580, 737.6, 8, com.lowagie.text.Element.ALIGN_CENTER)
+        ct.setSimpleColumn(400, 690, 580, 737.6, 8, iTextSharp.text.Element.ALIGN_CENTER)
         nota_2 = "No. CERTIFICADO: " & registro.Item("noCertificado").ToString & vbLf
         nota_2 += "No. APROBACIÓN: " & registro.Item("noAprobacion").ToString & "  AÑO: " & registro.Item("anoAprobacion").ToString & vbLf & vbLf
 
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_7))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_7))
         ct.go()
 
         ' The four leading line feeds push this line below the certificate lines that share the
         ' same area.
-        ct.setSimpleColumn(100, 690, 580, 737.6, 8, com.lowagie.text.Element.ALIGN_RIGHT)
+        ct.setSimpleColumn(100, 690, 580, 737.6, 8, iTextSharp.text.Element.ALIGN_RIGHT)
         nota_2 = vbLf & vbLf & vbLf
         nota_2 += vbLf & "Lugar de expedición: " & registro.Item("E_UF_municipio").ToString & ", " & registro.Item("E_UF_estado").ToString & "."
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_7))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_7))
         ct.go()
 
         '-----------------------------------------------------------------
         cb.setRGBColorFill(83, 44, 69)
-        ct.setSimpleColumn(113, 500, 395, 708, 10.5, com.lowagie.text.Element.ALIGN_CENTER)
+        ct.setSimpleColumn(113, 500, 395, 708, 10.5, iTextSharp.text.Element.ALIGN_CENTER)
         nota_2 = "R.F.C.: " & General.dbRFC & vbLf
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_8B))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_8B))
         ct.go()
         cb.resetRGBColorFill()
 
         ' The bottom 567.8 matches the enlarged customer box, so the address cannot run into the
         ' item area.
-        ct.setSimpleColumn(36, 617.8 - ajusPagina, 570, 643, 11, com.lowagie.text.Element.ALIGN_LEFT)
+        ct.setSimpleColumn(36, 617.8 - ajusPagina, 570, 643, 11, iTextSharp.text.Element.ALIGN_LEFT)
         nota_2 = "R.F.C.: " & registro.Item("R_rfc").ToString.ToUpper & vbLf
         nota_2 += General.GetSubStr(registro.Item("R_nombre").ToString.ToUpper, ":", 1) & vbLf
         ' The part of R_nombre after ":" gets its own line only when it is not empty.
@@ -259,7 +259,7 @@ Partial Module OP_CFD
         nota_2 += Trim(registro.Item("R_DM_calle").ToString & vbLf)
         nota_2 += registro.Item("R_DM_colonia").ToString & vbLf
         nota_2 += Trim(registro.Item("R_DM_codigoPostal").ToString & ". " & registro.Item("R_DM_municipio").ToString & ", " & registro.Item("R_DM_pais").ToString) & "." & vbLf
-        ct.addText(New com.lowagie.text.Phrase(0, nota_2, fuente_9))
+        ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_9))
         ct.go()
 
         '- NOTAS ---------------------------
@@ -267,10 +267,10 @@ Partial Module OP_CFD
             cb.resetRGBColorFill()
             ' Text starts just under the "INSTRUCCIONES ADICIONALES" title and may run down to y
             ' 10.
-            ct.setSimpleColumn(36, 10, 576, empiezaPartidas - 16, 9, com.lowagie.text.Element.ALIGN_LEFT)
-            If IsDBNull(registro.Item("addComDocCl")) = False Then ct.addText(New com.lowagie.text.Phrase(0, registro.Item("addComDocCl").ToString & vbLf, fuente_8))
-            If IsDBNull(registro.Item("addComDocZv")) = False Then ct.addText(New com.lowagie.text.Phrase(0, registro.Item("addComDocZv").ToString & vbLf, fuente_8))
-            If IsDBNull(registro.Item("addComDocUp")) = False Then ct.addText(New com.lowagie.text.Phrase(0, registro.Item("addComDocUp").ToString & vbLf, fuente_8))
+            ct.setSimpleColumn(36, 10, 576, empiezaPartidas - 16, 9, iTextSharp.text.Element.ALIGN_LEFT)
+            If IsDBNull(registro.Item("addComDocCl")) = False Then ct.addText(New iTextSharp.text.Phrase(0, registro.Item("addComDocCl").ToString & vbLf, fuente_8))
+            If IsDBNull(registro.Item("addComDocZv")) = False Then ct.addText(New iTextSharp.text.Phrase(0, registro.Item("addComDocZv").ToString & vbLf, fuente_8))
+            If IsDBNull(registro.Item("addComDocUp")) = False Then ct.addText(New iTextSharp.text.Phrase(0, registro.Item("addComDocUp").ToString & vbLf, fuente_8))
             ct.go()
             ' 18.5 is the 12.5 title bar, the 4-point gap and the 2 points added to the notes box.
             ' With Xnotas = 40: 568 - 18.5 - 40 = 509.5, which CInt rounds to an even 510.

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Drawing.Imaging
 Imports ThoughtWorks.QRCode.Codec
 
@@ -11,7 +11,7 @@ Partial Module OP_CFD
 
     Public Sub terminacion_bal(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Try
-            Dim logo2 As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(logoExtra)
+            Dim logo2 As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(logoExtra)
             logo2.setAbsolutePosition(26, 33.5)
             logo2.scaleAbsolute(129.35, 71.86)
             doc_var.add(logo2)

@@ -1,8 +1,8 @@
 Imports MySql.Data.MySqlClient
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports JaldaRel.factory.modelo
 Imports System.Web.Services.Protocols
 
@@ -26,10 +26,10 @@ Partial Module OP_CFD
 
         ' Agregamos la imagen de logotipo del emisor
         '**************************************************************
-        Dim logotipo As com.lowagie.text.Image
+        Dim logotipo As iTextSharp.text.Image
 
         Try
-            logotipo = com.lowagie.text.Image.GetInstance(logoEmpresa)
+            logotipo = iTextSharp.text.Image.GetInstance(logoEmpresa)
             logotipo.SetAbsolutePosition(27, 692)
             logotipo.ScaleAbsolute(368.82, 92)
             doc_var.Add(logotipo)
@@ -383,10 +383,10 @@ Partial Module OP_CFD
 
         ' Agregamos la imagen extra a la terminación
         '**************************************************************
-        Dim milogo As com.lowagie.text.Image
+        Dim milogo As iTextSharp.text.Image
         Try
             ' If the image fails, the footer stops here, so totals, chain and seal are not drawn.
-            milogo = com.lowagie.text.Image.GetInstance(logoExtra)
+            milogo = iTextSharp.text.Image.GetInstance(logoExtra)
             milogo.SetAbsolutePosition(26, 33.5)
             milogo.ScaleAbsolute(129.35, 71.86)
             doc_var.Add(milogo)

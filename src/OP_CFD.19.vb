@@ -10,8 +10,8 @@ Imports System.Windows.Forms
 Imports System.Math
 Imports MySql.Data.MySqlClient
 Imports System.Text.StringBuilder
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFD
     '#####################################################################################
@@ -101,8 +101,8 @@ Partial Module OP_CFD
         Dim bf_fb As BaseFont
         Dim bf_f As BaseFont
         Dim ct As ColumnText
-        Dim Fuente8fbi, Fuente5f As com.lowagie.text.Font
-        Dim FContinua As com.lowagie.text.Font
+        Dim Fuente8fbi, Fuente5f As iTextSharp.text.Font
+        Dim FContinua As iTextSharp.text.Font
 
 
         Dim renglon As String
@@ -111,9 +111,9 @@ Partial Module OP_CFD
         bf_fb = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         bf_f = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         ct = New ColumnText(cb)
-        Fuente8fbi = New com.lowagie.text.Font(bf_fb, 6, com.lowagie.text.Font.NORMAL)
-        Fuente5f = New com.lowagie.text.Font(bf_f, 5, com.lowagie.text.Font.NORMAL)
-        FContinua = New com.lowagie.text.Font(bf_f, 8, com.lowagie.text.Font.NORMAL)
+        Fuente8fbi = New iTextSharp.text.Font(bf_fb, 6, iTextSharp.text.Font.NORMAL)
+        Fuente5f = New iTextSharp.text.Font(bf_f, 5, iTextSharp.text.Font.NORMAL)
+        FContinua = New iTextSharp.text.Font(bf_f, 8, iTextSharp.text.Font.NORMAL)
 
         ' The consignee block counts as present when any one of the four fields is not null.
         If IsDBNull(registro("addConsig1")) And IsDBNull(registro("addConsig2")) And _
@@ -251,12 +251,12 @@ Partial Module OP_CFD
 
                 Dim bf_f As BaseFont
                 Dim descripcion_producto As String
-                Dim Fuente8f As com.lowagie.text.Font
+                Dim Fuente8f As iTextSharp.text.Font
                 Dim ct As ColumnText
                 Dim y_linea As Single = 580
 
                 bf_f = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
-                Fuente8f = New com.lowagie.text.Font(bf_f, 8, com.lowagie.text.Font.NORMAL)
+                Fuente8f = New iTextSharp.text.Font(bf_f, 8, iTextSharp.text.Font.NORMAL)
 
                 ct = New ColumnText(cb)
 
@@ -399,13 +399,13 @@ Partial Module OP_CFD
         Dim bf_f As BaseFont
         Dim ct As ColumnText
         Dim renglon As String
-        Dim Fuente8fb, Fuente7f, Fuente6fb, Fuente6f As com.lowagie.text.Font
+        Dim Fuente8fb, Fuente7f, Fuente6fb, Fuente6f As iTextSharp.text.Font
         Try
-            Dim imagen_A_generar As com.lowagie.text.Image
+            Dim imagen_A_generar As iTextSharp.text.Image
 
             ' Aqui empieza todo el comportamiento del logo que va arriba del todo a la izquierda.
             ' Se produce el texto y se dibuja sobre el PdfContentByte, cb
-            imagen_A_generar = com.lowagie.text.Image.getInstance(logoEmpresa)
+            imagen_A_generar = iTextSharp.text.Image.getInstance(logoEmpresa)
             imagen_A_generar.setAbsolutePosition(17, 681)
             imagen_A_generar.scaleAbsolute(141.73, 99.211)
             doc_var.add(imagen_A_generar)
@@ -463,11 +463,11 @@ Partial Module OP_CFD
         cb.endText()
 
         ct = New ColumnText(cb)
-        Fuente8fb = New com.lowagie.text.Font(bf_fb, 8, com.lowagie.text.Font.NORMAL)
-        Fuente7f = New com.lowagie.text.Font(bf_f, 7, com.lowagie.text.Font.NORMAL)
+        Fuente8fb = New iTextSharp.text.Font(bf_fb, 8, iTextSharp.text.Font.NORMAL)
+        Fuente7f = New iTextSharp.text.Font(bf_f, 7, iTextSharp.text.Font.NORMAL)
 
-        Fuente6fb = New com.lowagie.text.Font(bf_fb, 6, com.lowagie.text.Font.NORMAL)
-        Fuente6f = New com.lowagie.text.Font(bf_f, 6, com.lowagie.text.Font.NORMAL)
+        Fuente6fb = New iTextSharp.text.Font(bf_fb, 6, iTextSharp.text.Font.NORMAL)
+        Fuente6f = New iTextSharp.text.Font(bf_f, 6, iTextSharp.text.Font.NORMAL)
 
         ct.setSimpleColumn(400, 705, 580, 743, 10.5, Element.ALIGN_CENTER)
         renglon = "No. CERTIFICADO: " & registro("noCertificado").ToString & Chr(10)

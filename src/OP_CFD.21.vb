@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Partial Module OP_CFD
 
     Public Sub terminacion_mary(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)

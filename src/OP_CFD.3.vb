@@ -5,8 +5,8 @@ Partial Module OP_CFD
                                  ByVal campo As String, ByVal valor As String, _
                                  ByVal opcional As Boolean, _
                                  ByVal tipo As Integer, _
-                                 ByVal min As Integer, _
-                                 ByVal max As Integer) As String
+                                 Optional ByVal min As Integer = 0, _
+                                 Optional ByVal max As Integer = 0) As String
 
         Dim sql As String = ""
         cadenaError = ""

@@ -1,6 +1,6 @@
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFD
 
@@ -188,7 +188,7 @@ Partial Module OP_CFD
         registro = Nothing
     End Sub
 
-    Public Sub encabezado_base(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow)
+    Public Sub encabezado_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
         Try
             ' A missing logo ends the sub before the series, folio and customer are drawn. Because
             ' this runs once per page, the message appears once for each page.
@@ -302,7 +302,7 @@ Partial Module OP_CFD
         ct.Go()
     End Sub
 
-    Public Sub terminacion_base(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow)
+    Public Sub terminacion_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
         Try
             ' A missing image ends the sub before the totals, amount in words, seal and original
             ' string are drawn.
@@ -413,7 +413,7 @@ Partial Module OP_CFD
         ct.Go()
     End Sub
 
-    Public Sub cuadro_base(ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
+    Public Sub cuadro_base(ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
         Dim ind As Single = 22.5
         cb.SetLineWidth(1)
         cb.Rectangle(llx, lly, rux - llx, ruy - lly)
@@ -426,7 +426,7 @@ Partial Module OP_CFD
         cb.Rectangle(llx, ruy - ind, rux - llx, ind)
         cb.ClosePathStroke()
         cb.BeginText()
-        Dim f_language As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont(com.lowagie.text.pdf.BaseFont.HELVETICA_BOLD, com.lowagie.text.pdf.BaseFont.CP1252, com.lowagie.text.pdf.BaseFont.NOT_EMBEDDED)
+        Dim f_language As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont(iTextSharp.text.pdf.BaseFont.HELVETICA_BOLD, iTextSharp.text.pdf.BaseFont.CP1252, iTextSharp.text.pdf.BaseFont.NOT_EMBEDDED)
         cb.SetFontAndSize(f_language, 8)
         ' The baseline is centred in the 22.5-point band for text about 9 points high. With ruy
         ' 610 it is (22.5 - 9) / 2 + 587.5 = 594.25.
@@ -439,7 +439,7 @@ Partial Module OP_CFD
         cb.ClosePathStroke()
     End Sub
 
-    Public Sub pie_pagina_base(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As com.lowagie.text.pdf.PdfWriter)
+    Public Sub pie_pagina_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As iTextSharp.text.pdf.PdfWriter)
         cb.BeginText()
         Dim BaseNegrita As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim BaseNormal As BaseFont = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)

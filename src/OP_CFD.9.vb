@@ -1,6 +1,6 @@
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFD
 

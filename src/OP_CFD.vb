@@ -1,14 +1,14 @@
 Imports System.Net.Mail
 Imports MySql.Data.MySqlClient
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Drawing.Printing
 Imports System.Data.Odbc
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography
 Imports System.Web
 Partial Module OP_CFD
-    Public xmldoc As New Xml.XmlDocument
+    Public xmldoc As New System.Xml.XmlDocument
     ''' <summary>
     ''' The bound is the top index, so this holds 101 entries (0 to 100).
     ''' </summary>

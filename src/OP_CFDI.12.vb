@@ -1,7 +1,7 @@
 Imports MySql.Data.MySqlClient
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 
 Partial Module OP_CFDI

@@ -8,9 +8,9 @@ Imports Microsoft.Web.Services2.Security.Tokens
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 
-Imports com.lowagie.text
-Imports com.lowagie.text.html
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.html
+Imports iTextSharp.text.pdf
 
 Imports mx.gob.sat.SAT.www_sat_gob_mx.sitio_internet.cfd
 

@@ -4,8 +4,8 @@ Imports Microsoft.Office.Interop
 Imports System.Security.Cryptography
 Imports MySql.Data.MySqlClient
 Imports System.Security.Cryptography.X509Certificates
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports ThoughtWorks.QRCode.Codec
 Imports System.Web
 Partial Module OP_CFDI
@@ -66,7 +66,7 @@ Partial Module OP_CFDI
                 MsgBox(QRcodigo.cadError, MsgBoxStyle.Exclamation, nombrePrograma)
             End If
             Try
-                impagen = com.lowagie.text.Image.getInstance(QRcodigo.QR_imagen)
+                impagen = iTextSharp.text.Image.getInstance(QRcodigo.QR_imagen)
                 ' The image sits at x 443 and is 85 points square. That height is the 85 that
                 ' every box and text position below adds to Tpiedepagina.
                 impagen.setAbsolutePosition(443, Tpiedepagina)

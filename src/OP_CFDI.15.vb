@@ -3,8 +3,8 @@ Option Explicit On
 
 Imports VB = Microsoft.VisualBasic
 Imports System.Windows.Forms
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.IO
 Imports System.Security.Cryptography
 Imports System.Text

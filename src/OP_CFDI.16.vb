@@ -1,8 +1,8 @@
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Windows.Forms
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Drawing.Color
 Imports iTextSharp.text.xml
 Imports System
@@ -16,7 +16,7 @@ Imports ThoughtWorks.QRCode
 
 Partial Module OP_CFDI
 
-    Public Sub encabezado_base_CFD(ByRef doc_var As com.lowagie.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal calcula As Boolean)
+    Public Sub encabezado_base_CFD(ByRef doc_var As iTextSharp.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal calcula As Boolean)
         Dim tamcol_cant As Decimal = 67
         Dim tamcol_clave As Decimal = 67
         Dim tamcol_umedida As Decimal = 67
@@ -27,22 +27,22 @@ Partial Module OP_CFDI
         ' 44 = 148.
         Dim tamcol_descripcion As Decimal = 554 - tamcol_cant - tamcol_clave - tamcol_umedida - tamcol_pre_unit - tamcol_importe - tamcol_descuento
 
-        Dim negrita_derecha As com.lowagie.text.pdf.BaseFont
-        Dim negrita_derecha_cursiva As com.lowagie.text.pdf.BaseFont
-        Dim segoe As com.lowagie.text.pdf.BaseFont
-        Dim fuente8Negrita_Izq As com.lowagie.text.Font
+        Dim negrita_derecha As iTextSharp.text.pdf.BaseFont
+        Dim negrita_derecha_cursiva As iTextSharp.text.pdf.BaseFont
+        Dim segoe As iTextSharp.text.pdf.BaseFont
+        Dim fuente8Negrita_Izq As iTextSharp.text.Font
         Dim fuente7 As Font
         Dim fuente65 As Font
-        Dim fuente6Normal_Negrita_Izq As com.lowagie.text.Font
-        Dim fuente6Normal_izq As com.lowagie.text.Font
+        Dim fuente6Normal_Negrita_Izq As iTextSharp.text.Font
+        Dim fuente6Normal_izq As iTextSharp.text.Font
         Dim fuente13Normal_Cen As Font
         Dim fuente12Normal_Cen As Font
-        Dim fuente9 As com.lowagie.text.Font
+        Dim fuente9 As iTextSharp.text.Font
         Dim fuente10Normal_izq As Font
         Dim fuente10Normal_Izq_Italica As Font
         Dim fuente_emisor As Font
         Dim fuente15 As Font
-        Dim ct As com.lowagie.text.pdf.ColumnText
+        Dim ct As iTextSharp.text.pdf.ColumnText
 
         Dim tamy_inicial As Single
         Dim salta As Boolean = False

@@ -1,5 +1,5 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Imports System.Security.Cryptography
 Imports ThoughtWorks.QRCode.Codec
@@ -51,7 +51,7 @@ Partial Module OP_CFDI
             img_publicidad.scaleAbsolute(129.35, 71.86)
             doc_var.add(img_publicidad)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.pdf_inferiorizq, MsgBoxStyle.Exclamation, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
             ' A missing image stops the routine here, so boxes, totals, seals and payment text are
             ' not drawn on this page.
             Exit Sub
@@ -65,7 +65,7 @@ Partial Module OP_CFDI
             img_publicidad.scaleAbsolute(157, 85)
             doc_var.add(img_publicidad)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.pdf_inferiorder, MsgBoxStyle.Exclamation, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
             Exit Sub
         End Try
 

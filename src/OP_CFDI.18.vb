@@ -1,8 +1,8 @@
 Imports System.Data
 Imports MySql.Data.MySqlClient
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography
 

@@ -1,8 +1,8 @@
 Imports System.Xml.Serialization
 Imports System.Data.SqlClient
 Imports System.Net.Mail
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFDI
 

@@ -15,27 +15,27 @@ Partial Module OP_CFDI
     ''' Draws the closing block of a quotation: totals, piece count, branch text, currency and
     ''' amount in words, placed from Tterminacion and Tpiedepagina.
     ''' </summary>
-    Public Sub terminacion_base_CFD_cotiza(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean)
+    Public Sub terminacion_base_CFD_cotiza(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean)
 
-        Dim negrita As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-Bold", com.lowagie.text.pdf.BaseFont.CP1252, False)
-        Dim normal As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica", com.lowagie.text.pdf.BaseFont.CP1252, False)
-        Dim bol_ob As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", com.lowagie.text.pdf.BaseFont.CP1252, False)
-        Dim neg_roto As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-Oblique", com.lowagie.text.pdf.BaseFont.CP1252, False)
+        Dim negrita As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-Bold", iTextSharp.text.pdf.BaseFont.CP1252, False)
+        Dim normal As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica", iTextSharp.text.pdf.BaseFont.CP1252, False)
+        Dim bol_ob As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", iTextSharp.text.pdf.BaseFont.CP1252, False)
+        Dim neg_roto As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-Oblique", iTextSharp.text.pdf.BaseFont.CP1252, False)
 
-        Dim t05 As New com.lowagie.text.Font(normal, 5, com.lowagie.text.Font.NORMAL)
-        Dim t08n As New com.lowagie.text.Font(negrita, 8, com.lowagie.text.Font.NORMAL)
-        Dim t07n As New com.lowagie.text.Font(normal, 7, com.lowagie.text.Font.NORMAL)
-        Dim t06n As New com.lowagie.text.Font(negrita, 6, com.lowagie.text.Font.NORMAL)
-        Dim t06 As New com.lowagie.text.Font(normal, 6, com.lowagie.text.Font.NORMAL)
-        Dim t11b As New com.lowagie.text.Font(negrita, 11, com.lowagie.text.Font.ITALIC)
-        Dim t10b As New com.lowagie.text.Font(negrita, 10, com.lowagie.text.Font.ITALIC)
-        Dim t10n As New com.lowagie.text.Font(negrita, 10, com.lowagie.text.Font.NORMAL)
-        Dim t12b As New com.lowagie.text.Font(negrita, 12, com.lowagie.text.Font.ITALIC)
+        Dim t05 As New iTextSharp.text.Font(normal, 5, iTextSharp.text.Font.NORMAL)
+        Dim t08n As New iTextSharp.text.Font(negrita, 8, iTextSharp.text.Font.NORMAL)
+        Dim t07n As New iTextSharp.text.Font(normal, 7, iTextSharp.text.Font.NORMAL)
+        Dim t06n As New iTextSharp.text.Font(negrita, 6, iTextSharp.text.Font.NORMAL)
+        Dim t06 As New iTextSharp.text.Font(normal, 6, iTextSharp.text.Font.NORMAL)
+        Dim t11b As New iTextSharp.text.Font(negrita, 11, iTextSharp.text.Font.ITALIC)
+        Dim t10b As New iTextSharp.text.Font(negrita, 10, iTextSharp.text.Font.ITALIC)
+        Dim t10n As New iTextSharp.text.Font(negrita, 10, iTextSharp.text.Font.NORMAL)
+        Dim t12b As New iTextSharp.text.Font(negrita, 12, iTextSharp.text.Font.ITALIC)
 
-        Dim t09n As New com.lowagie.text.Font(normal, 9, com.lowagie.text.Font.NORMAL)
-        Dim t09b As New com.lowagie.text.Font(negrita, 9, com.lowagie.text.Font.ITALIC)
-        Dim t08 As New com.lowagie.text.Font(normal, 8, com.lowagie.text.Font.NORMAL)
-        Dim t08b As New com.lowagie.text.Font(normal, 8, com.lowagie.text.Font.ITALIC)
+        Dim t09n As New iTextSharp.text.Font(normal, 9, iTextSharp.text.Font.NORMAL)
+        Dim t09b As New iTextSharp.text.Font(negrita, 9, iTextSharp.text.Font.ITALIC)
+        Dim t08 As New iTextSharp.text.Font(normal, 8, iTextSharp.text.Font.NORMAL)
+        Dim t08b As New iTextSharp.text.Font(normal, 8, iTextSharp.text.Font.ITALIC)
 
         ' In test mode nothing is drawn and only Tterminacion is stored, 121 points above
         ' Tpiedepagina. For example, Tpiedepagina 60 gives 181. The drawing pass reads this stored
@@ -50,7 +50,7 @@ Partial Module OP_CFDI
         Try
             ' A missing or unreadable image shows a message and leaves the method, so the totals,
             ' branch text and amount in words are not drawn.
-            Dim png_inferiorizq As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            Dim png_inferiorizq As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
             png_inferiorizq.setAbsolutePosition(26, Tpiedepagina + 6.57)
             png_inferiorizq.scaleAbsolute(129.35, 71.86)
             doc_var.add(png_inferiorizq)
@@ -61,7 +61,7 @@ Partial Module OP_CFDI
 
         'IMAGEN INFERIOR DERECHA
         Try
-            Dim png_inferiorder As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            Dim png_inferiorder As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
             ' The height of 85 from Tpiedepagina matches the 85 in Tterminacion and the top of the
             ' branch text box.
             png_inferiorder.setAbsolutePosition(423, Tpiedepagina)
@@ -148,7 +148,7 @@ Partial Module OP_CFDI
 
         ' Text mode must end before ColumnText writes, because PDF text objects cannot be nested.
         cb.endText()
-        Dim ct As New com.lowagie.text.pdf.ColumnText(cb)
+        Dim ct As New iTextSharp.text.pdf.ColumnText(cb)
 
         'CUADRO DE LA DERECHA [[[4]]]
         Dim cuadroder As String
@@ -196,11 +196,11 @@ Partial Module OP_CFDI
 
     End Sub
 
-    Public Sub pie_pagina_base_CFD_cotiza(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As com.lowagie.text.pdf.PdfWriter)
+    Public Sub pie_pagina_base_CFD_cotiza(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal writer As iTextSharp.text.pdf.PdfWriter)
 
         'CUADRO INFERIOR IZQUIERDO ROJO
         Try
-            Dim png_rojo As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim png_rojo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
             png_rojo.setAbsolutePosition(27, 23)
             png_rojo.scaleAbsolute(554, 30)
             doc_var.add(png_rojo)
@@ -209,8 +209,8 @@ Partial Module OP_CFDI
         End Try
 
         cb.beginText()
-        Dim negrita As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-Bold", com.lowagie.text.pdf.BaseFont.CP1252, False)
-        Dim normal As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica", com.lowagie.text.pdf.BaseFont.CP1252, False)
+        Dim negrita As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-Bold", iTextSharp.text.pdf.BaseFont.CP1252, False)
+        Dim normal As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica", iTextSharp.text.pdf.BaseFont.CP1252, False)
 
         cb.setFontAndSize(normal, 6)
         cb.showTextAligned(0, "ESTE DOCUMENTO NO TIENE VALIDEZ FISCAL.", 26, 58, 0)
@@ -224,7 +224,7 @@ Partial Module OP_CFDI
         cb.addTemplate(template_n, 570, 58)
     End Sub
 
-    Public Sub cuadro_base_CFD_cotiza(ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
+    Public Sub cuadro_base_CFD_cotiza(ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
         cb.setRGBColorStroke(41, 73, 106) 'AZUL
         cb.setRGBColorFill(255, 255, 255) 'BLANCO
         cb.setLineWidth(0.5)
@@ -257,8 +257,8 @@ Partial Module OP_CFDI
         cb.setRGBColorFill(255, 255, 255) 'Blanco
 
         cb.beginText()
-        Dim bol_ob As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", com.lowagie.text.pdf.BaseFont.CP1252, False)
-        Dim normal As com.lowagie.text.pdf.BaseFont = com.lowagie.text.pdf.BaseFont.createFont("Helvetica", com.lowagie.text.pdf.BaseFont.CP1252, False)
+        Dim bol_ob As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", iTextSharp.text.pdf.BaseFont.CP1252, False)
+        Dim normal As iTextSharp.text.pdf.BaseFont = iTextSharp.text.pdf.BaseFont.createFont("Helvetica", iTextSharp.text.pdf.BaseFont.CP1252, False)
         cb.setFontAndSize(bol_ob, 7)
         cb.showTextAligned(1, "CÓDIGO", llx + col1x / 2, ruy - 14, 0)
         cb.showTextAligned(1, "D E S C R I P C I Ó N", llx + col1x + col2x / 2, Convert.ToSingle(New Decimal(ruy - 14)), 0)
@@ -278,12 +278,12 @@ Partial Module OP_CFDI
         cb.closePathStroke()
     End Sub
 
-    Public Sub calculamaxy_base_CFD_cotiza(ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal fuente As com.lowagie.text.Font, ByVal interlineado As Integer)
-        Dim ct As New com.lowagie.text.pdf.ColumnText(cb)
+    Public Sub calculamaxy_base_CFD_cotiza(ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal fuente As iTextSharp.text.Font, ByVal interlineado As Integer)
+        Dim ct As New iTextSharp.text.pdf.ColumnText(cb)
         ct.setSimpleColumn(30, 10, 576, 500, interlineado, 0)
         Dim texto As String
         texto = "EMISOR:" & vbLf & registro.Item("sello").ToString
-        ct.addText(New com.lowagie.text.Phrase(0, texto, fuente))
+        ct.addText(New iTextSharp.text.Phrase(0, texto, fuente))
         ' go(True) only simulates layout, so nothing reaches the page and getYLine shows how far
         ' the text ran down from the column top at 500.
         ct.go(True)
@@ -298,10 +298,10 @@ Partial Module OP_CFDI
         Do While texto.Length > 1000
             renglon = texto.Substring(0, 999)
             texto = texto.Substring(999)
-            ct.addText(New com.lowagie.text.Phrase(0, renglon, fuente))
+            ct.addText(New iTextSharp.text.Phrase(0, renglon, fuente))
             ct.go(True)
         Loop
-        ct.addText(New com.lowagie.text.Phrase(0, texto, fuente))
+        ct.addText(New iTextSharp.text.Phrase(0, texto, fuente))
         ct.go(True)
         maxCadenas = 500 - ct.getYLine
         maxCadenas = 0

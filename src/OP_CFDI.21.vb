@@ -1,8 +1,8 @@
 Imports System.Data.OleDb
 Imports MySql.Data.MySqlClient
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security
@@ -45,7 +45,7 @@ Partial Module OP_CFDI
         For Each Registro In Registros.Rows
             'nombre del archivo que se creará con la información del pdf
             'nomemclatura del archivo R.F.C._S(erie)_F(folio)
-            Dim doc As New com.lowagie.text.Document(com.lowagie.text.PageSize.LETTER)
+            Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
             Try
                 ' An empty serie or "VACIO" drops the serie part. For example, serie "A" and folio
                 ' 125 give "<RFC>_A_125", while no serie gives "<RFC>_125".
@@ -248,7 +248,7 @@ Partial Module OP_CFDI
         PRODUCTO_CONCEPTO_ANCHO = ALTO_TOTAL - CANTIDAD - UNIDAD - NoIdentificacion - PRODUCTO_CONCEPTO - VALOR_UNITARIO - IMPORTE
 
         Dim bf_fb, bf_fb_curvo, bf_f As BaseFont
-        Dim img As com.lowagie.text.Image
+        Dim img As iTextSharp.text.Image
         Dim columna As ColumnText
         Dim xpos, temporal_x As Single
         Dim yEncabezado As Single
@@ -337,7 +337,7 @@ Partial Module OP_CFDI
             Try
                 ' If the logo cannot be loaded, the sub exits here. The folio box, approval text,
                 ' title bars and side legends are then not drawn on this page.
-                img = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo))
+                img = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo))
                 img.setAbsolutePosition(27, 692)
                 img.scaleAbsolute(348.82, 92)
                 doc_var.add(img)

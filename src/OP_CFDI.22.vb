@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports MySql.Data.MySqlClient
 Imports Microsoft.Office.Interop
 Imports Microsoft.Reporting.WinForms

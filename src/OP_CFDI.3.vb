@@ -4,8 +4,8 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.Security
 Imports System.Xml
 
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFDI
 
@@ -273,7 +273,7 @@ Partial Module OP_CFDI
     ''' prefix that fits, and textoRestante returns the rest. Passing prueba as True measures
     ''' without drawing.
     ''' </summary>
-    Public Sub dividePartida(ByVal ct As ColumnText, ByVal xd As Single, ByVal yd As Single, ByVal xup As Single, ByVal yup As Single, ByVal interlineado As Single, ByVal alineacion As String, ByVal fuente As com.lowagie.text.Font, ByVal prueba As Boolean, ByRef texto As String, ByRef textoRestante As String)
+    Public Sub dividePartida(ByVal ct As ColumnText, ByVal xd As Single, ByVal yd As Single, ByVal xup As Single, ByVal yup As Single, ByVal interlineado As Single, ByVal alineacion As String, ByVal fuente As iTextSharp.text.Font, ByVal prueba As Boolean, ByRef texto As String, ByRef textoRestante As String)
 
         Dim linea As String = ""
         Dim partidaCopia As String = texto
@@ -328,7 +328,7 @@ Partial Module OP_CFDI
     ''' Writes one block and returns the column's Y after it, so the caller can place the next block
     ''' below it.
     ''' </summary>
-    Public Function cttexto(ByVal ct As ColumnText, ByVal xd As Single, ByVal yd As Single, ByVal xup As Single, ByVal yup As Single, ByVal interlineado As Single, ByVal alineacion As String, ByVal fuente As com.lowagie.text.Font, ByVal prueba As Boolean, ByVal texto As String) As Single
+    Public Function cttexto(ByVal ct As ColumnText, ByVal xd As Single, ByVal yd As Single, ByVal xup As Single, ByVal yup As Single, ByVal interlineado As Single, ByVal alineacion As String, ByVal fuente As iTextSharp.text.Font, ByVal prueba As Boolean, ByVal texto As String) As Single
 
         'Escribir un texto considerando posición, alineación y tamaño
         Select Case alineacion

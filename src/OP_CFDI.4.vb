@@ -7,8 +7,8 @@ Imports System.Xml.XPath
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Math
 Imports System.Security.Cryptography
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFDI
 
@@ -20,15 +20,15 @@ Partial Module OP_CFDI
 
         Dim nombreArchivoPDF As String = ""
 
-        Dim fuente As com.lowagie.text.pdf.BaseFont
-        Dim fuente_Bold As com.lowagie.text.pdf.BaseFont
+        Dim fuente As iTextSharp.text.pdf.BaseFont
+        Dim fuente_Bold As iTextSharp.text.pdf.BaseFont
 
 
-        Dim fuente_r As com.lowagie.text.pdf.BaseFont
-        Dim letraScalibriC5 As com.lowagie.text.Font
+        Dim fuente_r As iTextSharp.text.pdf.BaseFont
+        Dim letraScalibriC5 As iTextSharp.text.Font
 
 
-        Dim letraLucidaC8 As com.lowagie.text.Font
+        Dim letraLucidaC8 As iTextSharp.text.Font
 
         Dim fila_encab As DataRow
 
@@ -37,12 +37,12 @@ Partial Module OP_CFDI
         fuente_Bold = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         fuente = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED) ' CODE-PAGE    
         fuente_r = BaseFont.createFont(BaseFont.COURIER, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
-        letraScalibriC5 = New com.lowagie.text.Font(fuente, 5, 0)
+        letraScalibriC5 = New iTextSharp.text.Font(fuente, 5, 0)
 
         If General.empresa.Sucursal.pdf_imprimir_monoespacio Then
-            letraLucidaC8 = New com.lowagie.text.Font(fuente_r, 8, 0)
+            letraLucidaC8 = New iTextSharp.text.Font(fuente_r, 8, 0)
         Else
-            letraLucidaC8 = New com.lowagie.text.Font(fuente, 9, 0)
+            letraLucidaC8 = New iTextSharp.text.Font(fuente, 9, 0)
         End If
 
         ' Column widths in points, left to right: code, description, quantity, unit, unit price,
@@ -103,7 +103,7 @@ Partial Module OP_CFDI
                 SQLtext = "SELECT * FROM conceptos WHERE idfactura = " & fila_encab("Id").ToString & " ORDER BY Id"
                 Dim conceptos As DataTable = General.crearTablaDatos(SQLtext)
 
-                Dim maxy_linea_concepto As com.lowagie.text.pdf.ColumnText
+                Dim maxy_linea_concepto As iTextSharp.text.pdf.ColumnText
                 Dim maxy_columna As Boolean
                 Dim y_baja As Single
                 Dim maxy As Single
@@ -111,7 +111,7 @@ Partial Module OP_CFDI
 
                 Dim texto_r As String
                 Dim informacionAduanera As DataTable
-                maxy_linea_concepto = New com.lowagie.text.pdf.ColumnText(cb)
+                maxy_linea_concepto = New iTextSharp.text.pdf.ColumnText(cb)
                 maxy_columna = False
                 ' Line items start 30 points (23 + 7) below Tencabezado.
                 y_baja = Tencabezado - 23 - 7

@@ -16,7 +16,7 @@ Partial Friend Module OP_CFDI
     ''' With calcula True this only measures the two address columns, stores the resulting limit in
     ''' Tencabezado and returns before drawing the logo, boxes, titles or fiscal data.
     ''' </summary>
-    Public Sub encabezado_base_CFDi(ByRef doc_var As com.lowagie.text.Document, ByRef cb As com.lowagie.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal calcula As Boolean)
+    Public Sub encabezado_base_CFDi(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow, ByVal calcula As Boolean)
         Dim textoTemp As String
         Dim x1 As Single
         Dim anchoq1 As Decimal = 67
@@ -34,28 +34,28 @@ Partial Friend Module OP_CFDI
         Dim tiponetoVariable As Decimal
 
 
-        Dim FONTbold As com.lowagie.text.pdf.BaseFont
-        Dim FONT As com.lowagie.text.pdf.BaseFont
-        Dim FONTBoldOblique As com.lowagie.text.pdf.BaseFont
-        FONTbold = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-Bold", com.lowagie.text.pdf.BaseFont.CP1252, com.lowagie.text.pdf.BaseFont.NOT_EMBEDDED)
-        FONT = com.lowagie.text.pdf.BaseFont.createFont("Helvetica", com.lowagie.text.pdf.BaseFont.CP1252, com.lowagie.text.pdf.BaseFont.NOT_EMBEDDED)
-        FONTBoldOblique = com.lowagie.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", com.lowagie.text.pdf.BaseFont.CP1252, com.lowagie.text.pdf.BaseFont.NOT_EMBEDDED)
-        Dim fontBOLD8 As New com.lowagie.text.Font(FONTbold, 8, 0)
-        Dim font7 As New com.lowagie.text.Font(FONT, 7, 0)
-        Dim font6_5 As New com.lowagie.text.Font(FONT, 6.5, 0)
-        Dim fontBOLD6 As New com.lowagie.text.Font(FONTbold, 6, 0)
-        Dim font6 As New com.lowagie.text.Font(FONT, 6, 0)
+        Dim FONTbold As iTextSharp.text.pdf.BaseFont
+        Dim FONT As iTextSharp.text.pdf.BaseFont
+        Dim FONTBoldOblique As iTextSharp.text.pdf.BaseFont
+        FONTbold = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-Bold", iTextSharp.text.pdf.BaseFont.CP1252, iTextSharp.text.pdf.BaseFont.NOT_EMBEDDED)
+        FONT = iTextSharp.text.pdf.BaseFont.createFont("Helvetica", iTextSharp.text.pdf.BaseFont.CP1252, iTextSharp.text.pdf.BaseFont.NOT_EMBEDDED)
+        FONTBoldOblique = iTextSharp.text.pdf.BaseFont.createFont("Helvetica-BoldOblique", iTextSharp.text.pdf.BaseFont.CP1252, iTextSharp.text.pdf.BaseFont.NOT_EMBEDDED)
+        Dim fontBOLD8 As New iTextSharp.text.Font(FONTbold, 8, 0)
+        Dim font7 As New iTextSharp.text.Font(FONT, 7, 0)
+        Dim font6_5 As New iTextSharp.text.Font(FONT, 6.5, 0)
+        Dim fontBOLD6 As New iTextSharp.text.Font(FONTbold, 6, 0)
+        Dim font6 As New iTextSharp.text.Font(FONT, 6, 0)
 
-        Dim NAME11 As New com.lowagie.text.Font(FONTbold, 11, com.lowagie.text.Font.ITALIC)
-        Dim NAME10 As New com.lowagie.text.Font(FONTbold, 10, com.lowagie.text.Font.ITALIC)
-        Dim normal10 As New com.lowagie.text.Font(FONTbold, 10, 0)
-        Dim fontResalta As New com.lowagie.text.Font(FONTbold, 12, com.lowagie.text.Font.ITALIC)
+        Dim NAME11 As New iTextSharp.text.Font(FONTbold, 11, iTextSharp.text.Font.ITALIC)
+        Dim NAME10 As New iTextSharp.text.Font(FONTbold, 10, iTextSharp.text.Font.ITALIC)
+        Dim normal10 As New iTextSharp.text.Font(FONTbold, 10, 0)
+        Dim fontResalta As New iTextSharp.text.Font(FONTbold, 12, iTextSharp.text.Font.ITALIC)
 
-        Dim prasetralado As New com.lowagie.text.Font(FONT, 9, 0)
-        Dim prasetralados As New com.lowagie.text.Font(FONTbold, 9, com.lowagie.text.Font.ITALIC)
+        Dim prasetralado As New iTextSharp.text.Font(FONT, 9, 0)
+        Dim prasetralados As New iTextSharp.text.Font(FONTbold, 9, iTextSharp.text.Font.ITALIC)
 
-        Dim prasetra8 As New com.lowagie.text.Font(FONT, 8, 0)
-        Dim ct As New com.lowagie.text.pdf.ColumnText(cb)
+        Dim prasetra8 As New iTextSharp.text.Font(FONT, 8, 0)
+        Dim ct As New iTextSharp.text.pdf.ColumnText(cb)
 
         Dim contador As Integer = 0
         ' 680 is the y of the RECEPTOR/EMISOR title bars; the address text starts 6 points below
@@ -133,13 +133,13 @@ Partial Friend Module OP_CFDI
         End If
 
 
-        Dim imagen As com.lowagie.text.Image
+        Dim imagen As iTextSharp.text.Image
 
 
         ' If the logo cannot be loaded, the message is shown and nothing else of the header is
         ' drawn.
         Try
-            imagen = com.lowagie.text.Image.getInstance(New Bitmap(General.empresa.Sucursal.pdf_logotipo))
+            imagen = iTextSharp.text.Image.getInstance(New Bitmap(General.empresa.Sucursal.pdf_logotipo))
             ' 27 + 348.82 ends near x 376 and 692 + 92 reaches y 784, just left of the title box
             ' that starts at x 380.
             imagen.setAbsolutePosition(27, 692)
@@ -182,9 +182,9 @@ Partial Friend Module OP_CFDI
             cb.beginText()
             cb.setFontAndSize(FONTBoldOblique, 7)
 
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_numcli_titulo, CSng(x + (General.empresa.Sucursal.add_numcli_ancho / 2)), MAS - 2 - 11, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_numcli_titulo, CSng(x + (General.empresa.Sucursal.add_numcli_ancho / 2)), MAS - 2 - 11, 0)
             cb.setRGBColorFill(0, 0, 0)
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, registro("addNumcli").ToString, CSng(x + (General.empresa.Sucursal.add_numcli_ancho / 2)), MAS - 2 - 22, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, registro("addNumcli").ToString, CSng(x + (General.empresa.Sucursal.add_numcli_ancho / 2)), MAS - 2 - 22, 0)
 
             x += General.empresa.Sucursal.add_numcli_ancho
             cb.endText()
@@ -203,9 +203,9 @@ Partial Friend Module OP_CFDI
             cb.beginText()
             cb.setFontAndSize(FONTBoldOblique, 7)
 
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_ordcli_titulo, CSng(x + (General.empresa.Sucursal.add_ordcli_ancho / 2)), MAS - 2 - 11, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_ordcli_titulo, CSng(x + (General.empresa.Sucursal.add_ordcli_ancho / 2)), MAS - 2 - 11, 0)
             cb.setRGBColorFill(0, 0, 0)
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, registro("addOrdcli").ToString, CSng(x + (General.empresa.Sucursal.add_ordcli_ancho / 2)), MAS - 2 - 22, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, registro("addOrdcli").ToString, CSng(x + (General.empresa.Sucursal.add_ordcli_ancho / 2)), MAS - 2 - 22, 0)
 
             x += General.empresa.Sucursal.add_ordcli_ancho
             cb.endText()
@@ -224,9 +224,9 @@ Partial Friend Module OP_CFDI
             cb.beginText()
             cb.setFontAndSize(FONTBoldOblique, 7)
 
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_conpag_titulo, CSng(x + (General.empresa.Sucursal.add_conpag_ancho / 2)), MAS - 2 - 11, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, General.empresa.Sucursal.add_conpag_titulo, CSng(x + (General.empresa.Sucursal.add_conpag_ancho / 2)), MAS - 2 - 11, 0)
             cb.setRGBColorFill(0, 0, 0)
-            cb.showTextAligned(com.lowagie.text.pdf.PdfContentByte.ALIGN_CENTER, registro("condicionesDePago").ToString, CSng(x + (General.empresa.Sucursal.add_conpag_ancho / 2)), MAS - 2 - 22, 0)
+            cb.showTextAligned(iTextSharp.text.pdf.PdfContentByte.ALIGN_CENTER, registro("condicionesDePago").ToString, CSng(x + (General.empresa.Sucursal.add_conpag_ancho / 2)), MAS - 2 - 22, 0)
 
             x += General.empresa.Sucursal.add_conpag_ancho
             cb.endText()
@@ -247,7 +247,7 @@ Partial Friend Module OP_CFDI
         cb.endText()
 
         'llenar los datos del recuadro pdf
-        ct.setSimpleColumn(380, 600, 580, 724.8 + 12, 7, com.lowagie.text.Element.ALIGN_CENTER)
+        ct.setSimpleColumn(380, 600, 580, 724.8 + 12, 7, iTextSharp.text.Element.ALIGN_CENTER)
         '          JUNTAR VARIABLES PARA MANDAR A PDF
 
         'preparar variables para pdf
@@ -261,7 +261,7 @@ Partial Friend Module OP_CFDI
 
         ' The column above spans x 380 to 580 and y 600 to 736.8 with 7-point leading; lines past
         ' its bottom are not drawn by this single go().
-        ct.addText(New com.lowagie.text.Phrase(0, textoTemp, font6_5))
+        ct.addText(New iTextSharp.text.Phrase(0, textoTemp, font6_5))
         ct.go()
 
 

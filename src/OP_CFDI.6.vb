@@ -1,12 +1,12 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Xml.Serialization
 Imports System.Security.Cryptography
 Partial Module OP_CFDI
 
 #Region "formatos de pdf comunes"
 
-    Public Sub terminacion_base_CFDi(ByRef doc_var As com.lowagie.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean)
+    Public Sub terminacion_base_CFDi(ByRef doc_var As iTextSharp.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean)
 
         ' CP1252 covers the accented letters used in the labels, such as Ó and é.
         Dim bf_helBold As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)                     'Definimos del tipo de Helvética Negrita
@@ -47,7 +47,7 @@ Partial Module OP_CFDI
         Try
             ' A missing image ends the whole sub, so no QR, boxes, totals, seals or original
             ' string are drawn on that page.
-            Dim imaextra As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            Dim imaextra As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
             imaextra.setAbsolutePosition(113, Tpiedepagina + 6.57)
             imaextra.scaleAbsolute(129.35, 71.86)
             doc_var.add(imaextra)
@@ -57,7 +57,7 @@ Partial Module OP_CFDI
         End Try
 
         Try
-            Dim imapubli As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            Dim imapubli As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
             imapubli.setAbsolutePosition(423, Tpiedepagina)
             imapubli.scaleAbsolute(157, 85)
             doc_var.add(imapubli)
@@ -76,7 +76,7 @@ Partial Module OP_CFDI
             If Not qr.generar(cadenax) Then MsgBox(qr.cadError, MsgBoxStyle.Exclamation, nombrePrograma)
 
             Try
-                Dim imaQR As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(qr.QR_imagen)
+                Dim imaQR As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(qr.QR_imagen)
                 imaQR.setAbsolutePosition(26, Tpiedepagina)
                 imaQR.scaleAbsolute(85, 85)
                 doc_var.add(imaQR)
@@ -262,11 +262,11 @@ Partial Module OP_CFDI
         cttexto(ct, 26, 10, 26 + col1x + col2x + col3x, Tterminacion - 10, 10, "izq", fuentepequena, False, registro("totalLetra").ToString)
     End Sub
 
-    Public Sub pie_pagina_base_CFDi(ByRef doc_var As com.lowagie.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
+    Public Sub pie_pagina_base_CFDi(ByRef doc_var As iTextSharp.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
 
         Try
             ' Unlike the lower images, a missing footer image is ignored and the page continues.
-            Dim piex As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim piex As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
             piex.setAbsolutePosition(27, 23)
             piex.scaleAbsolute(554, 30)
             doc_var.add(piex)
@@ -283,7 +283,7 @@ Partial Module OP_CFDI
         'helvetica bold paginas de hojas
         cb.setFontAndSize(bf_helBold, 6)
         ' The trailing spaces leave room for template_n, added at x 570 just after.
-        cb.showTextAligned(com.lowagie.text.Element.ALIGN_RIGHT, "Página: " + writer.getPageNumber().ToString() + " de       ", 580, 58, 0)
+        cb.showTextAligned(iTextSharp.text.Element.ALIGN_RIGHT, "Página: " + writer.getPageNumber().ToString() + " de       ", 580, 58, 0)
         cb.endText()
         cb.addTemplate(template_n, 570, 58)
 

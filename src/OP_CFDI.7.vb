@@ -1,6 +1,6 @@
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 Partial Module OP_CFDI
 
@@ -22,13 +22,13 @@ Partial Module OP_CFDI
         Dim fuente_cy As BaseFont
         fuente_cy = BaseFont.createFont("Courier", "Cp1252", False)
 
-        Dim font_qr As com.lowagie.text.Font = New com.lowagie.text.Font(fuente, 5, com.lowagie.text.Font.NORMAL)
-        Dim font_datos_gen As com.lowagie.text.Font
+        Dim font_qr As iTextSharp.text.Font = New iTextSharp.text.Font(fuente, 5, iTextSharp.text.Font.NORMAL)
+        Dim font_datos_gen As iTextSharp.text.Font
         ' The monospaced font is set one point smaller than Helvetica.
         If empresa.Sucursal.pdf_imprimir_monoespacio = True Then
-            font_datos_gen = New com.lowagie.text.Font(fuente_cy, 8, com.lowagie.text.Font.NORMAL)
+            font_datos_gen = New iTextSharp.text.Font(fuente_cy, 8, iTextSharp.text.Font.NORMAL)
         Else
-            font_datos_gen = New com.lowagie.text.Font(fuente, 9, com.lowagie.text.Font.NORMAL)
+            font_datos_gen = New iTextSharp.text.Font(fuente, 9, iTextSharp.text.Font.NORMAL)
         End If
 
         ' Column widths add up to 554. Starting at x = 26 the last column ends at 580, the right

@@ -1,5 +1,5 @@
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports System.Data.OleDb
 Imports Microsoft.Web.Services2
 Imports ThoughtWorks.QRCode.Codec
@@ -46,7 +46,7 @@ Partial Module OP_CFDI
             im.scaleAbsolute(129.35, 71.86)
             doc_var.add(im)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.pdf_inferiorizq, 48, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
             ' A missing lower-left image ends the whole routine, so no totals, branch text or
             ' currency line are printed.
             Exit Sub
@@ -59,7 +59,7 @@ Partial Module OP_CFDI
             im.scaleAbsolute(157, 85)
             doc_var.add(im)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.pdf_inferiorder, 48, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
             ' The same applies to the lower-right image. This differs from the page footer, where
             ' a missing image is ignored.
             Exit Sub

@@ -49,7 +49,7 @@ Public Class Preferencias
 
             ' Shows or hides the test-mode marker on the main form at once, without waiting for a
             ' restart.
-            C_Principal.Label30.Visible = CheckBox5.Checked
+            CFDi_Principal.Label30.Visible = CheckBox5.Checked
 
             establecervalorsistema(nom_estacion, "mostrarPDF", CheckBox1.Checked.ToString)
             establecervalorsistema(nom_estacion, "enviarCorreo", CheckBox2.Checked.ToString)

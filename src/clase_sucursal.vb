@@ -1151,12 +1151,12 @@ Public Class clase_sucursal
             ' This mirrors the block above for the C_Principal form. Only one of the two blocks
             ' can run for a given tipo.
             If empresa.tipo = "CFD_FAC" Or empresa.tipo = "CFD_REC" Then
-                C_Principal.FileSystemWatcher5.Path = ruta5
+                CFDi_Principal.FileSystemWatcher5.Path = ruta5
                 If licenciaActual.Modo <> "NORMAL" Then
-                    C_Principal.FileSystemWatcher1.Path = ruta1
-                    C_Principal.FileSystemWatcher2.Path = ruta2
-                    C_Principal.FileSystemWatcher3.Path = ruta3
-                    C_Principal.FileSystemWatcher4.Path = ruta4
+                    CFDi_Principal.FileSystemWatcher1.Path = ruta1
+                    CFDi_Principal.FileSystemWatcher2.Path = ruta2
+                    CFDi_Principal.FileSystemWatcher3.Path = ruta3
+                    CFDi_Principal.FileSystemWatcher4.Path = ruta4
                 End If
             End If
 

@@ -9,8 +9,8 @@ Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography.Xml
 Imports System.Security.Cryptography
 Imports System.ComponentModel.DataAnnotations
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 Imports ThoughtWorks.QRCode.Codec
 Imports MySql.Data
 Imports MySql.Data.MySqlClient

@@ -1,7 +1,7 @@
 Imports System
 Imports System.IO
-Imports com.lowagie.text
-Imports com.lowagie.text.pdf
+Imports iTextSharp.text
+Imports iTextSharp.text.pdf
 
 
 Public Class pruebas_code
@@ -16,7 +16,7 @@ Public Class pruebas_code
 
             Try
                 ' A missing image only shows a message, and the PDF is still built.
-                Dim mark As Watermark = New Watermark(com.lowagie.text.Image.getInstance("c:\IPCnet\Inputs\watermark.jpg"), 200, 420)
+                Dim mark As Watermark = New Watermark(iTextSharp.text.Image.getInstance("c:\IPCnet\Inputs\watermark.jpg"), 200, 420)
                 doc.add(mark)
             Catch fondo As Exception
                 MsgBox("El archivo de fondo no esta disponible en la ruta: " & empresa.Sucursal.salida_PDF, MsgBoxStyle.Exclamation, nombrePrograma)
@@ -72,7 +72,7 @@ Public Class pruebas_code
     Sub encabezado(ByRef doc_var As Document)
 
         ' LOGOTIPO DE LA EMPRESA
-        Dim logo As com.lowagie.text.Image = com.lowagie.text.Image.getInstance(empresa.Sucursal.salida_PDF & "logocfd.png")
+        Dim logo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(empresa.Sucursal.salida_PDF & "logocfd.png")
         ' Points from the bottom-left corner, so a top edge near 774 sits just under the 792-point
         ' letter height.
         logo.setAbsolutePosition(17, 675)
