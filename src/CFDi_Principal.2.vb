@@ -36,6 +36,29 @@ Partial Public Class CFDi_Principal
      End Function
 
     ''' <summary>
+    ''' Records version '3.2': the account-statement tables (saldo, extras) and the mail lists of
+    ''' the manual invoice (facturas.email*). Same rules as migrarv3.
+    ''' </summary>
+    Private Function migrarv3_1() As Boolean
+        Dim sql As String = ""
+        Try
+            sql = "CREATE TABLE `saldo` (`Id` int(11) NOT NULL AUTO_INCREMENT,`facturaId` int(11) NOT NULL DEFAULT '0' COMMENT 'ID de factura correspondiente',`cfdi` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Importe del CFDi',`extras` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Total de cargos extra',`total` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Total del estado de cuenta',`anticipo` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Anticipo recibido',`saldo` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Saldo pendiente',PRIMARY KEY (`Id`)) ENGINE=MyISAM DEFAULT CHARSET=utf8 COLLATE=utf8_spanish_ci COMMENT='Saldos del estado de cuenta';"
+            General.ejecutarSQL(sql)
+            sql = "CREATE TABLE `extras` (`Id` int(11) NOT NULL AUTO_INCREMENT,`facturaId` int(11) NOT NULL DEFAULT '0' COMMENT 'ID de factura correspondiente',`descripcion` varchar(255) COLLATE utf8_spanish_ci NOT NULL DEFAULT '' COMMENT 'Descripción del cargo',`importe` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'Importe del cargo',`nota` text COLLATE utf8_spanish_ci COMMENT 'Notas del cargo',PRIMARY KEY (`Id`)) ENGINE=MyISAM DEFAULT CHARSET=utf8 COLLATE=utf8_spanish_ci COMMENT='Cargos extra del estado de cuenta';"
+            General.ejecutarSQL(sql)
+            sql = "ALTER TABLE `facturas` ADD COLUMN `email` text COLLATE utf8_spanish_ci COMMENT 'Correos para PDF y XML'; ALTER TABLE `facturas` ADD COLUMN `email_pdf` text COLLATE utf8_spanish_ci COMMENT 'Correos solo PDF'; ALTER TABLE `facturas` ADD COLUMN `email_xml` text COLLATE utf8_spanish_ci COMMENT 'Correos solo XML'; ALTER TABLE `facturas` ADD COLUMN `email_ambos` text COLLATE utf8_spanish_ci COMMENT 'Correos adicionales para PDF y XML'; ALTER TABLE `facturas` ADD COLUMN `email_ocultos` text COLLATE utf8_spanish_ci COMMENT 'Correos con copia oculta';"
+            General.ejecutarSQL(sql)
+            sql = "UPDATE valorsistema SET datosValor = '3.2' WHERE UCASE(nombreValor) = 'VERSIONBASEDATOS'"
+            General.ejecutarSQL(sql)
+
+            Return True
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, General.nombrePrograma)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Connects to the selected company and upgrades its schema if needed. It then loads the
     ''' licence and the station's settings, picks the processing mode and saves the selection. It
     ''' requires ComboBox1 and ComboBox2 to have a selected item.
