@@ -1,6 +1,9 @@
 Public Class Arranque
     <Fact>
-    Public Sub ElProgramaSeConstruye()
-        Assert.Equal("JaldaRel", GetType(JaldaRel.My.MySettings).Assembly.GetName().Name)
+    Public Sub UnMensajeNoDetieneLaPrueba()
+        Using d As New Dialogos
+            MsgBox("hola", MsgBoxStyle.Exclamation, "t")
+            Assert.Equal("hola", d.Todo)
+        End Using
     End Sub
 End Class
