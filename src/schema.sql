@@ -2,7 +2,7 @@
 -- crearDB runs it on a new, empty database; then General.agregarEstacion adds the first station.
 -- Tables created by migrarv2, migrarv3, migrarv3_1 and migrarv3_2 keep the definitions those
 -- steps give them (MyISAM, utf8 = utf8mb3 / latin1); the base tables are InnoDB, utf8.
--- User Administrador: empty password (clave = General.cifrarContraseña("1", "")).
+-- User Administrador: empty password (clave = General.cifrarContraseña of Id 1 and an empty password).
 
 CREATE TABLE `valorsistema` (`Id` int(11) NOT NULL AUTO_INCREMENT, `nombreValor` varchar(100) NOT NULL DEFAULT '', `datosValor` text, PRIMARY KEY (`Id`)) ENGINE=InnoDB DEFAULT CHARSET=utf8 COLLATE=utf8_spanish_ci;
 CREATE TABLE `valorsistemaestacion` (`Id` int(11) NOT NULL AUTO_INCREMENT, `estacion` varchar(100) NOT NULL DEFAULT '', `nombreValor` varchar(100) NOT NULL DEFAULT '', `datosValor` text, PRIMARY KEY (`Id`), KEY `estacion` (`estacion`)) ENGINE=InnoDB DEFAULT CHARSET=utf8 COLLATE=utf8_spanish_ci;
