@@ -218,8 +218,8 @@ Partial Public Class CFDi_Principal
         General.dbClavePrivada = ""
 
         'modificamos las direciones de destinos para los archivso temporales y de almacenamiento
-        General.destino_PDF = General.obtenervalorsistema(General.nom_estacion, "destino_PDF")
-        General.destino_XML = General.obtenervalorsistema(General.nom_estacion, "destino_XML")
+        General.destino_PDF = General.obtenervalorsistema(General.nom_estacion, "salida_PDF")
+        General.destino_XML = General.obtenervalorsistema(General.nom_estacion, "salida_XML")
         General.dir_entrada = General.obtenervalorsistema(General.nom_estacion, "dir_entrada")
 
         'Actualiza el nombre de la empresa segun la licencia
@@ -309,9 +309,9 @@ Partial Public Class CFDi_Principal
         End If
 
         'Cargamos las configuraciones para el servidor FTP
-        General.ftp = General.obtenervalorsistema("ftp")
-        General.ftpUsuario = General.obtenervalorsistema("ftpUsuario")
-        General.ftpContraseña = General.obtenervalorsistema("ftpContraseña")
+        General.ftp = General.obtenervalorsistema(General.nom_estacion, "ftp")
+        General.ftpUsuario = General.obtenervalorsistema(General.nom_estacion, "ftpUsuario")
+        General.ftpContraseña = General.obtenervalorsistema(General.nom_estacion, "ftpContraseña")
         ' This reads the same "upload" key that enabled Timer3 above.
         General.upload = CBool(General.obtenervalorsistema(General.nom_estacion, "upload"))
 

@@ -541,7 +541,7 @@ finalerror:
         Try
             ' The portal address comes from the system settings. Any failure to open it, including
             ' an empty value, goes to errorLocal.
-            Process.Start(obtenervalorsistema("portalCFDs"))
+            Process.Start(obtenervalorsistema(nom_estacion, "portalCFDs"))
         Catch ex As Exception
             errorLocal("No es posible abrir su portal de publicación de CFDs. Si no " + _
                        "tiene el servicio, lo puede solicitar con su distribuidor.", ex)

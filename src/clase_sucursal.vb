@@ -447,7 +447,7 @@ Public Class clase_sucursal
             ' cargar appends folder names to it directly.
             If value = "" Then value = "C:\"
             P_ruta_raiz = value
-            establecervalorsistema(nombreEstacion, "ruta_raiz", value)
+            establecervalorsistema(nombreEstacion, "dir_entrada", value)
         End Set
     End Property
     Public Property organizarCarpetas() As Boolean
@@ -456,7 +456,7 @@ Public Class clase_sucursal
         End Get
         Set(ByVal value As Boolean)
             P_organizarCarpetas = value
-            establecervalorsistema(nombreEstacion, "organizarCarpetas", value.ToString)
+            establecervalorsistema(nombreEstacion, "organizaCarpetas", value.ToString)
         End Set
     End Property
     Public Property mailFromDisplay() As String
@@ -675,7 +675,7 @@ Public Class clase_sucursal
         End Get
         Set(ByVal value As Integer)
             P_suc_Id = value
-            establecervalorsistema(nombreEstacion, "suc_Id", value.ToString)
+            establecervalorsistema(nombreEstacion, "sucursal", value.ToString)
         End Set
     End Property
     ''' <summary>
@@ -1078,7 +1078,7 @@ Public Class clase_sucursal
             Else : salida_XML = "c:\"
             End If
 
-            buff = obtenervalorsistema(nombreEstacion, "ruta_raiz")
+            buff = obtenervalorsistema(nombreEstacion, "dir_entrada")
             If buff <> "" Then
                 P_ruta_raiz = buff
             Else : ruta_raiz = "c:\"
@@ -1160,7 +1160,7 @@ Public Class clase_sucursal
                 End If
             End If
 
-            buff = obtenervalorsistema(nombreEstacion, "organizarCarpetas")
+            buff = obtenervalorsistema(nombreEstacion, "organizaCarpetas")
             If buff <> "" Then
                 P_organizarCarpetas = CBool(buff)
             Else : organizarCarpetas = True
@@ -1297,7 +1297,7 @@ Public Class clase_sucursal
             'a fuerzas se pone inválida la serie
             cfd_valido = False
 
-            buff = obtenervalorsistema(nombreEstacion, "suc_Id")
+            buff = obtenervalorsistema(nombreEstacion, "sucursal")
             If IsNumeric(buff) Then
                 P_suc_Id = CInt(buff)
             Else : suc_Id = 0
