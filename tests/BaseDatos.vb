@@ -19,7 +19,7 @@ Public Module BaseDatos
     ''' <summary>
     ''' Drops database nombre and makes it anew from the shipped schema. It becomes the only company
     ''' of the configuration (matEmpresas(1), My.Settings.conexionDB), is opened in General.ipcfdDB by
-    ''' General.conectarDB(1) as the program opens it, and gets station Estacion.
+    ''' General.conectarDB(1) as the program opens it, and gets station Estacion, whose folders are Carpeta(nombre).
     ''' </summary>
     Public Sub Crear(nombre As String)
         Using cnn As New MySqlConnection("server=127.0.0.1;user id=jaldarel;password=jaldarel;port=3306")
@@ -32,7 +32,15 @@ Public Module BaseDatos
         Assert.True(General.conectarDB(1))
         General.ejecutarSQL(Esquema())
         Assert.True(General.agregarEstacion(Estacion))
+        For Each clave In {"dir_entrada", "salida_PDF", "salida_XML"}
+            General.establecervalorsistema(Estacion, clave, Carpeta(nombre))
+        Next
     End Sub
+
+    ''' <summary>The station's root and output folders (not agregarEstacion's c:\): nombre under the temp folder, ending in a separator.</summary>
+    Public Function Carpeta(nombre As String) As String
+        Return Path.Combine(Path.GetTempPath(), nombre) & Path.DirectorySeparatorChar
+    End Function
 
     ''' <summary>The shipped schema, as the program reads it.</summary>
     Public Function Esquema() As String
