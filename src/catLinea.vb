@@ -278,7 +278,7 @@ ErrorHandler:
 
         ' The query compares UCASE(CLAVE) with the trimmed, upper-cased input, so names that
         ' differ only in case or surrounding spaces count as duplicates.
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
@@ -331,7 +331,7 @@ ErrorHandler:
 
         ' The selected record is not excluded from this check. Saving its current name, or a
         ' change in case only, is refused as a duplicate.
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
@@ -400,7 +400,7 @@ ErrorHandler:
 
         ' Duplicates are checked only among the sub-lines of the line chosen in ComboBox1, so the
         ' same name may exist under another line.
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
@@ -509,7 +509,7 @@ ErrorHandler:
             "UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox3.Text.ToUpper))
 
         ' As with lines, the record being edited is not excluded, so an unchanged name is refused.
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
@@ -570,7 +570,7 @@ ErrorHandler:
             " AND CLAVE_SUBLINEA1 = " & textoDB(ComboBox3.SelectedItem.ToString) &
             " AND UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox6.Text.ToUpper))
 
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
@@ -624,7 +624,7 @@ ErrorHandler:
             " AND CLAVE_SUBLINEA1 = " & textoDB(ComboBox3.SelectedItem.ToString) &
             " AND UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox5.Text.ToUpper))
 
-        Dim row As DataRow
+        Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
         If Not row Is Nothing Then
