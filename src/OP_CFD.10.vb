@@ -7,7 +7,7 @@ Partial Module OP_CFD
 
 #Region "ZALREREX"
 
-    Public Sub encabezado_zalrerex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub encabezado_covi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim logo As Image
         Try
             ' If the logo cannot be loaded, the user is warned and nothing else of the header is
@@ -322,7 +322,7 @@ Partial Module OP_CFD
 
     End Sub
 
-    Public Sub terminacion_zalrerex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub terminacion_covi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim logo As Image
         Try
             ' If this image cannot be loaded, the user is warned and nothing else of the closing
@@ -535,7 +535,7 @@ Partial Module OP_CFD
     End Sub
 
 
-    Public Sub cuadro_zalrerex(ByRef cb As PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
+    Public Sub cuadro_covi(ByRef cb As PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
         Dim posy As Single = 22.5
         ruy += Xconsignatario
         cb.setRGBColorFill(83, 44, 69)
@@ -557,7 +557,7 @@ Partial Module OP_CFD
         cb.closePathStroke()
     End Sub
 
-    Public Sub pie_pagina_zalrerex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
+    Public Sub pie_pagina_covi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
 
         cb.beginText()
 

@@ -4,10 +4,10 @@ Imports System.IO
 Partial Module OP_CFD
 
     ''' <summary>
-    ''' Measures the seal and chain heights for the zalrerex layout and sets the consignee flag. It
+    ''' Measures the seal and chain heights for the covi layout and sets the consignee flag. It
     ''' must run before anything that reads maxy, sd_y or co_y.
     ''' </summary>
-    Public Sub calculamaxy_zalrerex(ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub calculamaxy_covi(ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim bf_bold As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim bf_normal As BaseFont = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
 
@@ -374,7 +374,7 @@ Partial Module OP_CFD
     End Sub
 
     ''' <summary>
-    ''' Same as calculamaxy_zalrerex, but with 4-point text and no chunking, to match what
+    ''' Same as calculamaxy_covi, but with 4-point text and no chunking, to match what
     ''' terminacion_selnovan draws.
     ''' </summary>
     Public Sub calculamaxy_selnovan(ByRef cb As PdfContentByte, ByVal registro As DataRow)

@@ -328,7 +328,7 @@ Partial Module OP_CFD
                 template_n = cb.createTemplate(50, 50)
                 ' Heights and maxy must be known before any items are drawn, because the table
                 ' layout and page breaks depend on them.
-                calculamaxy_kirk(cb, drw_c)
+                calculamaxy_mst(cb, drw_c)
                 ' CONCEPTOS  
                 SQLtext = "SELECT * FROM conceptos WHERE idfactura = " & drw_c("Id").ToString
                 Dim REG_CON As DataTable = crearTablaDatos(SQLtext)

@@ -12,7 +12,7 @@ Partial Module OP_CFD
     ''' Draws the invoice header: logo, document box, data table, client, optional consignee and
     ''' notes boxes. It leaves empiezaPartidas just below a 1-pt rule, where the line items begin.
     ''' </summary>
-    Sub encabezado_telnerex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Sub encabezado_mst(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
 
         ' Column widths of the data table. The six fixed widths total 406, so x_7 takes the rest
         ' of the 554-pt table width (148). Cells start at x=26 and end at 580.
@@ -379,7 +379,7 @@ Partial Module OP_CFD
     ''' Draws the footer: extra logo, contact block, original chain, digital seal, totals and amount
     ''' in words. It uses the column widths and maxy kept at module level.
     ''' </summary>
-    Public Sub terminacion_telnerex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub terminacion_mst(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
 
         ' Agregamos la imagen extra a la terminación
         '**************************************************************

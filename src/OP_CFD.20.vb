@@ -181,7 +181,7 @@ Partial Module OP_CFD
 
 #Region "belvonia"
 
-    Public Sub Genera_PDF_belvonia(ByVal par_Id As Long, ByRef serie As String)
+    Public Sub Genera_PDF_mary(ByVal par_Id As Long, ByRef serie As String)
         Dim nombreArchivoPDF As String = ""
         Dim helb As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim cancelado As Boolean = False

@@ -4,7 +4,7 @@ Imports iTextSharp.text
 Imports iTextSharp.text.pdf
 Partial Module OP_CFD
 
-    Public Sub terminacion_mary(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub terminacion_belvonia(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim totalLetra As String
 
         'pasamos la imagen a la posicion solicitada
@@ -129,7 +129,7 @@ Partial Module OP_CFD
 
     End Sub
 
-    Public Sub cuadro_mary(ByRef cb As PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
+    Public Sub cuadro_belvonia(ByRef cb As PdfContentByte, ByVal llx As Single, ByVal lly As Single, ByVal rux As Single, ByVal ruy As Single)
         Dim alto_tabla As Single = 22.5
         cb.setLineWidth(1)
         cb.rectangle(llx, lly, rux - llx, ruy - lly)
@@ -156,7 +156,7 @@ Partial Module OP_CFD
         cb.endText()
         cb.closePathStroke()
     End Sub
-    Sub pie_pagina_mary(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
+    Sub pie_pagina_belvonia(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
         'en el pie de pagina.
         cb.beginText()
 
@@ -180,10 +180,10 @@ Partial Module OP_CFD
 
     ''' <summary>
     ''' Measures the seal and original string without drawing (go(True)) and sets sd_y, co_y and
-    ''' maxy, so it must run before terminacion_mary, which places every box and total from these
+    ''' maxy, so it must run before terminacion_belvonia, which places every box and total from these
     ''' fields.
     ''' </summary>
-    Public Sub calculamaxy_mary(ByRef cb As PdfContentByte, ByVal registro As DataRow)
+    Public Sub calculamaxy_belvonia(ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim f_neg As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim f_nor As BaseFont = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim columnx As New ColumnText(cb)

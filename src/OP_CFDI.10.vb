@@ -398,7 +398,7 @@ Partial Module OP_CFDI
         Try
             ' If the logo fails to load, a message is shown and the sub exits. The folio box, the
             ' frames and the side legends are then missing on this page.
-            pagina = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo))
+            pagina = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
             ' The logo occupies y 692 to 784, which is 92 points high from 782 - 90.
             pagina.setAbsolutePosition(27, 782 - 90)
             pagina.scaleAbsolute(348.82, 92)

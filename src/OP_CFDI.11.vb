@@ -42,7 +42,7 @@ Partial Module OP_CFDI
         End If
 
         Try
-            Dim jpg1 As Image = Image.GetInstance(New Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            Dim jpg1 As Image = Image.GetInstance(imagenPNG(New Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             jpg1.SetAbsolutePosition(113, Tpiedepagina + 6.57)
             jpg1.ScaleAbsolute(129.35, 71.86)
             doc_var.Add(jpg1)
@@ -54,7 +54,7 @@ Partial Module OP_CFDI
         End Try
 
         Try
-            Dim jpg1 As Image = Image.GetInstance(New Bitmap(empresa.Sucursal.pdf_inferiorder))
+            Dim jpg1 As Image = Image.GetInstance(imagenPNG(New Bitmap(empresa.Sucursal.pdf_inferiorder)))
             jpg1.SetAbsolutePosition(423, Tpiedepagina)
             jpg1.ScaleAbsolute(157#, 85#)
             doc_var.Add(jpg1)
@@ -79,7 +79,7 @@ Partial Module OP_CFDI
             End If
 
             Try
-                Dim jpg1 As Image = Image.GetInstance(CBB.QR_imagen)
+                Dim jpg1 As Image = Image.GetInstance(imagenPNG(CBB.QR_imagen))
                 jpg1.SetAbsolutePosition(26, Tpiedepagina)
                 jpg1.ScaleAbsolute(85.0F, 85.0F) '1 pixel = aprox. 0.6 mm
                 doc_var.Add(jpg1)
@@ -176,7 +176,7 @@ Partial Module OP_CFDI
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'figuras decorativas en marco
         Try
-            Dim jpg01 As Image = Image.GetInstance(New Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim jpg01 As Image = Image.GetInstance(imagenPNG(New Bitmap(empresa.Sucursal.pdf_piedepagina)))
             jpg01.SetAbsolutePosition(27, 23)
             jpg01.ScaleAbsolute(554.0F, 30.0F) 'original 687 ancho
             doc_var.Add(jpg01)

@@ -147,7 +147,7 @@ Partial Module OP_CFDI
         Dim pic As Image
         Try
 
-            pic = Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo))
+            pic = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo)))
 
 
             ' 692 + 92 puts the logo top at 784, level with the top of the number box (738.98 +

@@ -15,7 +15,7 @@ Partial Module OP_CFDI
     ''' Tterminacion and returns. The drawing pass places every totals row relative to that stored
     ''' value, so the measuring call has to come first for the same layout.
     ''' </summary>
-    Public Sub terminacion_salnor_CFDi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean) 'Nota: El proceso de cantellado debe empezar debajo de la tercera linea de salto
+    Public Sub terminacion_altefen_CFDi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal prueba As Boolean) 'Nota: El proceso de cantellado debe empezar debajo de la tercera linea de salto
         Dim G_BaseCurier As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED) 'Coumer
         Dim G_BaseArial As BaseFont = BaseFont.createFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim BAbAr_10 As BaseFont
@@ -66,7 +66,7 @@ Partial Module OP_CFDI
                 MsgBox(QRcodigo.cadError, MsgBoxStyle.Exclamation, nombrePrograma)
             End If
             Try
-                impagen = iTextSharp.text.Image.getInstance(QRcodigo.QR_imagen)
+                impagen = iTextSharp.text.Image.getInstance(imagenPNG(QRcodigo.QR_imagen))
                 ' The image sits at x 443 and is 85 points square. That height is the 85 that
                 ' every box and text position below adds to Tpiedepagina.
                 impagen.setAbsolutePosition(443, Tpiedepagina)

@@ -155,7 +155,7 @@ Partial Module OP_CFDI
                 ' If the logo can't be loaded, the message is shown and the sub exits before the
                 ' frames, series, date and certificate text are drawn. The header is then
                 ' incomplete.
-                png = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo))
+                png = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
 
                 png.setAbsolutePosition(27, 692)
                 ' The logo is forced to 348.82 x 92 points whatever its aspect ratio, so it spans

@@ -7,7 +7,6 @@ Imports ThoughtWorks.QRCode.Codec
 Imports System.Data.SqlClient
 Imports MySql.Data.MySqlClient
 Imports Microsoft.Office.Interop
-Imports Microsoft.VisualBasic.CallType
 
 Partial Module OP_CFDI
 #Region "Esqueletos de CFD"
@@ -46,7 +45,7 @@ Partial Module OP_CFDI
         'cuadros SELLOS
         Dim img_publicidad As Image
         Try
-            img_publicidad = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            img_publicidad = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             img_publicidad.setAbsolutePosition(26, Tpiedepagina + 6.57)
             img_publicidad.scaleAbsolute(129.35, 71.86)
             doc_var.add(img_publicidad)
@@ -58,7 +57,7 @@ Partial Module OP_CFDI
         End Try
 
         Try
-            img_publicidad = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            img_publicidad = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder)))
             ' Its height of 85 matches the 85-point band added above Tpiedepagina in the box
             ' offsets.
             img_publicidad.setAbsolutePosition(423, Tpiedepagina)
@@ -245,7 +244,7 @@ Partial Module OP_CFDI
         ' Unlike the ad images, a missing footer image is ignored and the footer text is still
         ' drawn.
         Try
-            img_pie_pagina = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            img_pie_pagina = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))
             img_pie_pagina.setAbsolutePosition(27, 23)
             img_pie_pagina.scaleAbsolute(554, 30)
             doc_var.add(img_pie_pagina)

@@ -108,7 +108,7 @@ Partial Module OP_CFDI
         Else
             'se debe de colocar esto para que no lo ponga al final del documento
             Try
-                Dim logotipo As Image = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo))
+                Dim logotipo As Image = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
                 logotipo.setAbsolutePosition(27, 692)
                 logotipo.scaleAbsolute(348.82, 92)
                 doc_var.add(logotipo)

@@ -50,7 +50,7 @@ Partial Module OP_CFDI
         Try
             ' A missing or unreadable image shows a message and leaves the method, so the totals,
             ' branch text and amount in words are not drawn.
-            Dim png_inferiorizq As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            Dim png_inferiorizq As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             png_inferiorizq.setAbsolutePosition(26, Tpiedepagina + 6.57)
             png_inferiorizq.scaleAbsolute(129.35, 71.86)
             doc_var.add(png_inferiorizq)
@@ -61,7 +61,7 @@ Partial Module OP_CFDI
 
         'IMAGEN INFERIOR DERECHA
         Try
-            Dim png_inferiorder As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            Dim png_inferiorder As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder)))
             ' The height of 85 from Tpiedepagina matches the 85 in Tterminacion and the top of the
             ' branch text box.
             png_inferiorder.setAbsolutePosition(423, Tpiedepagina)
@@ -200,7 +200,7 @@ Partial Module OP_CFDI
 
         'CUADRO INFERIOR IZQUIERDO ROJO
         Try
-            Dim png_rojo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim png_rojo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))
             png_rojo.setAbsolutePosition(27, 23)
             png_rojo.scaleAbsolute(554, 30)
             doc_var.add(png_rojo)

@@ -337,7 +337,7 @@ Partial Module OP_CFDI
             Try
                 ' If the logo cannot be loaded, the sub exits here. The folio box, approval text,
                 ' title bars and side legends are then not drawn on this page.
-                img = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo))
+                img = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo)))
                 img.setAbsolutePosition(27, 692)
                 img.scaleAbsolute(348.82, 92)
                 doc_var.add(img)

@@ -38,7 +38,7 @@ Partial Module OP_CFDI
             Tterminacion = Tpiedepagina + 85 + 4 + 30
         Else
             Try
-                Dim imagen_qr As Image = Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_inferiorizq))
+                Dim imagen_qr As Image = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_inferiorizq)))
                 imagen_qr.setAbsolutePosition(26, Tpiedepagina)
                 imagen_qr.scaleAbsolute(129.35, 71.86)
                 doc_var.Add(imagen_qr)
@@ -50,7 +50,7 @@ Partial Module OP_CFDI
             End Try
             Try
                 ' Agrega la imagen del logotipo
-                Dim imagen_logotipo As Image = Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_inferiorder))
+                Dim imagen_logotipo As Image = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_inferiorder)))
                 imagen_logotipo.setAbsolutePosition(423, Tpiedepagina)
                 imagen_logotipo.scaleAbsolute(157, 85)
                 doc_var.Add(imagen_logotipo)
@@ -108,7 +108,7 @@ Partial Module OP_CFDI
         Dim fuente As BaseFont
         Try
             ' A missing footer image is ignored, so the page text is still drawn.
-            Dim imagen_piedepag As Image = Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_piedepagina))
+            Dim imagen_piedepag As Image = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_piedepagina)))
             imagen_piedepag.setAbsolutePosition(27, 23)
             imagen_piedepag.scaleAbsolute(554, 30)
             doc_var.Add(imagen_piedepag)

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports vb = Microsoft.VisualBasic
-Imports System.Data.DataTableReader
 Imports System.Timers
 Imports System.IO
 Imports System.Xml.XPath

@@ -139,7 +139,7 @@ Partial Friend Module OP_CFDI
         ' If the logo cannot be loaded, the message is shown and nothing else of the header is
         ' drawn.
         Try
-            imagen = iTextSharp.text.Image.getInstance(New Bitmap(General.empresa.Sucursal.pdf_logotipo))
+            imagen = iTextSharp.text.Image.getInstance(imagenPNG(New Bitmap(General.empresa.Sucursal.pdf_logotipo)))
             ' 27 + 348.82 ends near x 376 and 692 + 92 reaches y 784, just left of the title box
             ' that starts at x 380.
             imagen.setAbsolutePosition(27, 692)

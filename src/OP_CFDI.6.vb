@@ -47,7 +47,7 @@ Partial Module OP_CFDI
         Try
             ' A missing image ends the whole sub, so no QR, boxes, totals, seals or original
             ' string are drawn on that page.
-            Dim imaextra As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            Dim imaextra As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             imaextra.setAbsolutePosition(113, Tpiedepagina + 6.57)
             imaextra.scaleAbsolute(129.35, 71.86)
             doc_var.add(imaextra)
@@ -57,7 +57,7 @@ Partial Module OP_CFDI
         End Try
 
         Try
-            Dim imapubli As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            Dim imapubli As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder)))
             imapubli.setAbsolutePosition(423, Tpiedepagina)
             imapubli.scaleAbsolute(157, 85)
             doc_var.add(imapubli)
@@ -76,7 +76,7 @@ Partial Module OP_CFDI
             If Not qr.generar(cadenax) Then MsgBox(qr.cadError, MsgBoxStyle.Exclamation, nombrePrograma)
 
             Try
-                Dim imaQR As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(qr.QR_imagen)
+                Dim imaQR As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(qr.QR_imagen))
                 imaQR.setAbsolutePosition(26, Tpiedepagina)
                 imaQR.scaleAbsolute(85, 85)
                 doc_var.add(imaQR)
@@ -266,7 +266,7 @@ Partial Module OP_CFDI
 
         Try
             ' Unlike the lower images, a missing footer image is ignored and the page continues.
-            Dim piex As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim piex As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))
             piex.setAbsolutePosition(27, 23)
             piex.scaleAbsolute(554, 30)
             doc_var.add(piex)

@@ -153,7 +153,7 @@ Partial Module OP_CFDI
             Try
                 ' If the logo cannot be loaded, the sub exits after the message. The title box,
                 ' series, folio, date, frame and band labels are then not drawn.
-                unImage = iTextSharp.text.Image.getInstance(New Bitmap(General.empresa.Sucursal.pdf_logotipo)) 'pdf_logotipo
+                unImage = iTextSharp.text.Image.getInstance(imagenPNG(New Bitmap(General.empresa.Sucursal.pdf_logotipo))) 'pdf_logotipo
                 ' The logo is fixed at (27, 692) and scaled to 348.82 by 92, so its top reaches
                 ' 784. The title box at 380 to 580 ends about 784.33.
                 unImage.setAbsolutePosition(27, 692) 'izquierda, abajo

@@ -41,7 +41,7 @@ Partial Module OP_CFDI
         End If
         Dim im As Image
         Try
-            im = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq))
+            im = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             im.setAbsolutePosition(26, Tpiedepagina + 6.57)
             im.scaleAbsolute(129.35, 71.86)
             doc_var.add(im)
@@ -54,7 +54,7 @@ Partial Module OP_CFDI
 
 
         Try
-            im = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder))
+            im = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorder)))
             im.setAbsolutePosition(423, Tpiedepagina)
             im.scaleAbsolute(157, 85)
             doc_var.add(im)
@@ -189,7 +189,7 @@ Partial Module OP_CFDI
     Public Sub pie_pagina_base_CFDi_cotiza(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
         ' A missing footer image is ignored, and the rest of the footer still prints.
         Try
-            Dim im As Image = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina))
+            Dim im As Image = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))
             im.setAbsolutePosition(27, 23)
             im.scaleAbsolute(554, 30)
             doc_var.add(im)

@@ -1,0 +1,47 @@
+''' <summary>
+''' The iText calls written in Java style (getYLine, getPageNumber, setHeader, setFooter) that the
+''' package iTextSharp.LGPLv2.Core names otherwise, and the picture type its Image.GetInstance lacks.
+''' </summary>
+Module itext_java
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function getYLine(ByVal ct As iTextSharp.text.pdf.ColumnText) As Single
+        Return ct.YLine
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Function getPageNumber(ByVal writer As iTextSharp.text.pdf.PdfWriter) As Integer
+        Return writer.PageNumber
+    End Function
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Sub setHeader(ByVal doc As iTextSharp.text.Document, ByVal encabezado As iTextSharp.text.HeaderFooter)
+        doc.Header = encabezado
+    End Sub
+
+    <System.Runtime.CompilerServices.Extension()>
+    Public Sub setFooter(ByVal doc As iTextSharp.text.Document, ByVal pie As iTextSharp.text.HeaderFooter)
+        doc.Footer = pie
+    End Sub
+
+    ' Image.getInstance takes no System.Drawing picture here: it gets the picture as PNG bytes.
+    Public Function imagenPNG(ByVal imagen As System.Drawing.Image) As Byte()
+        Dim datos As New IO.MemoryStream
+        imagen.Save(datos, System.Drawing.Imaging.ImageFormat.Png)
+        Return datos.ToArray()
+    End Function
+
+End Module
+
+''' <summary>
+''' iText's Watermark, which the package lacks: the picture placed at the given offset.
+''' </summary>
+Public Class Watermark
+    Inherits iTextSharp.text.Image
+
+    Public Sub New(ByVal imagen As iTextSharp.text.Image, ByVal offsetX As Single, ByVal offsetY As Single)
+        MyBase.New(imagen)
+        SetAbsolutePosition(offsetX, offsetY)
+    End Sub
+
+End Class
