@@ -434,7 +434,6 @@ Public Class Generador
                 ' FileMode.Create overwrites an earlier PDF with the same name.
                 Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivo & ".pdf", FileMode.Create))
 
-                Dim cb As PdfContentByte = writer.DirectContent
 
                 documento.addTitle("Factura Electrónica")
                 documento.addSubject("Folio: " & registro_fac_ex.Item("folio").ToString)
@@ -442,6 +441,7 @@ Public Class Generador
                 documento.addAuthor(registro_fac_ex.Item("E_nombre").ToString)
 
                 documento.open()
+                Dim cb As PdfContentByte = writer.DirectContent
 
 
                 ' Filled in only once the page count is known, at the end of Genera_PDF.

@@ -433,7 +433,6 @@ Partial Module OP_CFD
                 writer = PdfWriter.getInstance(doc, New FileStream(empresa.Sucursal.salida_PDF & archivo & ".pdf", FileMode.Create))
 
                 Dim cb As PdfContentByte
-                cb = writer.DirectContent ' ahora en dc asignamos un administrador de contenido 
 
                 doc.addTitle("Comprobante Fiscal Digital - CFD.")
 
@@ -443,6 +442,7 @@ Partial Module OP_CFD
                 doc.addCreator("ipCFD. Soluciones Ejemplo, S.A. de C.V.")
                 doc.addAuthor(dbRazonSocial)
                 doc.open()
+                cb = writer.DirectContent ' ahora en dc asignamos un administrador de contenido 
 
                 'Para calcular MAXY
                 template_n = cb.createTemplate(50, 50)

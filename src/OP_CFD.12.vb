@@ -47,13 +47,13 @@ Partial Module OP_CFD
                 End If
                 Dim oWriter As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.getInstance(oDoc, New FileStream(General.empresa.Sucursal.salida_PDF & nomarch & ".pdf", FileMode.Create))
                 Dim cb As iTextSharp.text.pdf.PdfContentByte
-                cb = oWriter.directContent
                 oDoc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drArchivos("serie").ToString
                 oDoc.addSubject("Folio: " & drArchivos("serie").ToString & " " & drArchivos("folio").ToString)
                 oDoc.addCreator("ipCFD. Soluciones Ejemplo, S.A. de C.V.")
                 oDoc.addAuthor(General.dbRazonSocial)
                 oDoc.open()
+                cb = oWriter.directContent
                 template_n = cb.createTemplate(50, 50)
 
                 calculamaxy_brinetro(cb, drArchivos)

@@ -83,7 +83,6 @@ Module OP_CFD
 
                 'Agregamos el documento de salida
                 Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(empresa.Sucursal.salida_PDF & nom_arch_pdf & ".pdf", IO.FileMode.Create))
-                Dim cb As PdfContentByte = writer.DirectContent
 
                 '*** Para especificar las propiedades del PDF
                 documento.addTitle("Comprobante Fiscal Digital - CFD.")
@@ -94,6 +93,7 @@ Module OP_CFD
                 documento.addCreator("CFD. Empresa Ejemplo, S.A. de C.V.   www.empresa.example")
                 documento.addAuthor(dbRazonSocial)
                 documento.open()
+                Dim cb As PdfContentByte = writer.DirectContent
 
                 ' Filled only after the last page is laid out, so the number it shows is the final
                 ' page count.

@@ -318,13 +318,13 @@ Partial Module OP_CFD
                 End If
                 ' FileMode.Create overwrites any earlier PDF with the same name.
                 Dim writer As PdfWriter = PdfWriter.getInstance(div_doc, New FileStream(empresa.Sucursal.salida_PDF & PDF & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = writer.directContent
                 div_doc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drw_c.Item("serie").ToString
                 div_doc.addSubject("Folio: " & drw_c("serie").ToString & " " & drw_c("folio").ToString)
                 div_doc.addCreator("ipCFD. Desarrolladora de Sistemas, S.A. de C.V.")
                 div_doc.addAuthor(dbRazonSocial)
                 div_doc.open()
+                Dim cb As PdfContentByte = writer.directContent
                 template_n = cb.createTemplate(50, 50)
                 ' Heights and maxy must be known before any items are drawn, because the table
                 ' layout and page breaks depend on them.

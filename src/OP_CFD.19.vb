@@ -231,7 +231,6 @@ Partial Module OP_CFD
                 ' FileMode.Create overwrites an existing PDF with the same name.
                 writer = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
 
-                cb = writer.directContent
 
                 doc_var.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drFactura("serie").ToString
@@ -241,6 +240,7 @@ Partial Module OP_CFD
 
 
                 doc_var.open()
+                cb = writer.directContent
 
                 template_n = cb.createTemplate(50, 50)
 

@@ -214,7 +214,6 @@ Partial Module OP_CFD
                 End If
                 ' FileMode.Create overwrites an earlier PDF with the same name.
                 writer = PdfWriter.getInstance(re, New FileStream(empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
-                cb = writer.directContent
 
                 re.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = row_f("serie").ToString()
@@ -223,6 +222,7 @@ Partial Module OP_CFD
                 re.addAuthor(dbRazonSocial)
 
                 re.open()
+                cb = writer.directContent
 
                 ' This is a placeholder for the total page count. Every footer places it after
                 ' "de", and it is filled with the final page number only after the last page has

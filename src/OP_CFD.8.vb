@@ -35,7 +35,6 @@ Partial Module OP_CFD
                     nombreDeArchivo = registro.Item("E_rfc").ToString.ToUpper & "_" & registro.Item("serie").ToString & "_" & registro.Item("folio").ToString
                 End If
                 Dim wri_var As PdfWriter = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombreDeArchivo & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = wri_var.directContent
                 'metadatos...
                 doc_var.AddTitle("Comprobante Fiscal Digital - CFD.")
                 serie = registro.Item("serie").ToString
@@ -43,6 +42,7 @@ Partial Module OP_CFD
                 doc_var.AddCreator("Facturador Digital. Sistemas Contoso")
                 doc_var.AddAuthor(dbRazonSocial)
                 doc_var.Open()  'abrimos el documento
+                Dim cb As PdfContentByte = wri_var.directContent
 
                 template_n = cb.CreateTemplate(50, 50)
                 calculamaxy_base(cb, registro)

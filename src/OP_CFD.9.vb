@@ -97,13 +97,13 @@ Partial Module OP_CFD
 
                 '*******************
                 'PROPIEDADES DEL DOCUMENTO
-                cb = writer.DirectContent
                 document.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = registro.Item("serie").ToString
                 document.addSubject("Folio: " & registro.Item("serie").ToString & " " & registro.Item("folio").ToString)
                 document.addCreator("ipCFD. Incorporación de Tecnología a la Vida Empresarial")
                 document.addAuthor(dbRazonSocial)
                 document.open()
+                cb = writer.DirectContent
                 template_n = cb.createTemplate(50, 50)
                 calculamaxy_covi(cb, registro)
 

@@ -58,13 +58,13 @@ Partial Module OP_CFDI
                 End If
                 ' FileMode.Create overwrites an earlier PDF of the same invoice.
                 writer = PdfWriter.getInstance(documento, New System.IO.FileStream(destino_PDF & doc_nombre & ".pdf", System.IO.FileMode.Create))
-                cb = writer.directContent
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & rw("serie").ToString & " " & rw("folio").ToString)
                 documento.addCreator("evroTo. Soluciones Ejemplo, S.A. de C.V.")
                 documento.addAuthor(dbRazonSocial)
                 documento.open()
+                cb = writer.directContent
 
                 template_n = cb.createTemplate(50, 50)
                 ' This measuring call only sets Tencabezado. Tencabezado must be set before the

@@ -49,7 +49,6 @@ Partial Module OP_CFDI
                 ' FileMode.Create overwrites an earlier PDF for the same invoice.
                 Dim wri As PdfWriter = PdfWriter.getInstance(docGeneraPDF, New FileStream(destino_PDF + nombre_archivo + ".pdf", FileMode.Create))
                 'Genero el PDF
-                Dim cb As PdfContentByte = wri.directContent
 
                 docGeneraPDF.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 docGeneraPDF.addSubject("Folio: " + facturarow.Item("serie").ToString + " " + facturarow.Item("folio").ToString)
@@ -59,6 +58,7 @@ Partial Module OP_CFDI
                 End If
 
                 docGeneraPDF.open()
+                Dim cb As PdfContentByte = wri.directContent
                 template_n = cb.createTemplate(50, 50)
 
                 encabezado_altefen_CFDi(docGeneraPDF, cb, facturarow, True)

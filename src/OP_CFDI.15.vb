@@ -206,7 +206,6 @@ Partial Module OP_CFDI
 
                 '----Asociamos el objeto PdfContentByte con
 
-                Dim cb As PdfContentByte = writer.directContent
 
 
                 '*******************************************************
@@ -218,6 +217,7 @@ Partial Module OP_CFDI
                 If empresa.razonSocial <> vbNullString Then doc_var.addAuthor(empresa.razonSocial)
                 ' The metadata must be added before open to be written into the file.
                 doc_var.open()
+                Dim cb As PdfContentByte = writer.directContent
 
 
                 ' Creamos el numero de pagina.

@@ -70,7 +70,6 @@ Partial Module OP_CFDI
                 End If
                 ' FileMode.Create replaces an existing file with the same name.
                 writer = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF + archivo_pdf + ".pdf", FileMode.Create))
-                cb = writer.DirectContent
                 If Dr_Factura.Item("sello").ToString = "COTIZACIÓN" Then
                     documento.addTitle("DOCUMENTO DIGITAL DE COTIZACIÓN.")
                 Else
@@ -82,6 +81,7 @@ Partial Module OP_CFDI
                     documento.addAuthor(General.empresa.razonSocial)
                 End If
                 documento.open()
+                cb = writer.DirectContent
                 ' The template is written only at the end, when writer.getPageNumber is the last
                 ' page number, so it carries the total page count.
                 template_n = cb.createTemplate(50, 50)

@@ -57,12 +57,12 @@ Partial Module OP_CFDI
                 ' FileMode.Create overwrites an earlier file with the same name. salida_PDF must
                 ' end with a path separator, since the name is appended directly.
                 Dim writer As PdfWriter = PdfWriter.getInstance(doc, New FileStream(General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
-                pdfc = writer.DirectContent
                 doc.addTitle("Comprobante Fiscal.")
                 doc.addSubject("Folio: " & Registro("serie").ToString & " " & Registro("folio").ToString)
                 doc.addCreator("evroTo. Incorporación Tecnológica BelroRel, S.A. de C.V.")
                 doc.addAuthor(General.dbRazonSocial)
                 doc.open()
+                pdfc = writer.DirectContent
                 template_n = pdfc.createTemplate(50, 50)
 
                 ' Measuring mode sets Tencabezado without drawing anything, so it must come before

@@ -72,7 +72,6 @@ Partial Module OP_CFDI
 
                 ' FileMode.Create overwrites an earlier PDF with the same name.
                 Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = writer.directContent
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & fila_encab("serie").ToString & " " & fila_encab("folio").ToString)
@@ -83,6 +82,7 @@ Partial Module OP_CFDI
                 End If
 
                 documento.open()
+                Dim cb As PdfContentByte = writer.directContent
 
                 ' --- Template
                 template_n = cb.createTemplate(50, 50)

@@ -63,7 +63,6 @@ Partial Module OP_CFDI
 
                 ' FileMode.Create replaces any existing file with the same name.
                 Dim w As PdfWriter = PdfWriter.getInstance(doc, New FileStream(empresa.Sucursal.salida_PDF & NomArchPDF & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = w.directContent
 
                 If dr_docto("sello").ToString = "COTIZACIÓN" Then
                     doc.addTitle("DOCUMENTO DIGITAL DE COTIZACIÓN.")
@@ -75,6 +74,7 @@ Partial Module OP_CFDI
                 If empresa.razonSocial <> Nothing Then doc.addAuthor(empresa.razonSocial)
 
                 doc.open()
+                Dim cb As PdfContentByte = w.directContent
 
                 ' The template is written only after the last page, so it receives the final page
                 ' number.
