@@ -432,7 +432,7 @@ Public Class Generador
                 End If
 
                 ' FileMode.Create overwrites an earlier PDF with the same name.
-                Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivo & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivo & ".pdf", FileMode.Create))
 
 
                 documento.addTitle("Factura Electrónica")

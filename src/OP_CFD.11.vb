@@ -430,7 +430,7 @@ Partial Module OP_CFD
                     archivo = reg1.Item("E_rfc").ToString.ToUpper & "_" & reg1.Item("serie").ToString & "_" & reg1.Item("folio").ToString
                 End If
 
-                writer = PdfWriter.getInstance(doc, New FileStream(empresa.Sucursal.salida_PDF & archivo & ".pdf", FileMode.Create))
+                writer = escritorPDF(doc, New FileStream(empresa.Sucursal.salida_PDF & archivo & ".pdf", FileMode.Create))
 
                 Dim cb As PdfContentByte
 

@@ -45,7 +45,7 @@ Partial Module OP_CFD
                 Else
                     nomarch = drArchivos.Item("E_rfc").ToString.ToUpper & "_" & drArchivos.Item("serie").ToString & "_" & drArchivos.Item("folio").ToString
                 End If
-                Dim oWriter As iTextSharp.text.pdf.PdfWriter = iTextSharp.text.pdf.PdfWriter.getInstance(oDoc, New FileStream(General.empresa.Sucursal.salida_PDF & nomarch & ".pdf", FileMode.Create))
+                Dim oWriter As iTextSharp.text.pdf.PdfWriter = escritorPDF(oDoc, New FileStream(General.empresa.Sucursal.salida_PDF & nomarch & ".pdf", FileMode.Create))
                 Dim cb As iTextSharp.text.pdf.PdfContentByte
                 oDoc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drArchivos("serie").ToString

@@ -82,7 +82,7 @@ Module OP_CFD
                 numCliente = drfact("addNumcli").ToString
 
                 'Agregamos el documento de salida
-                Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(empresa.Sucursal.salida_PDF & nom_arch_pdf & ".pdf", IO.FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(documento, New FileStream(empresa.Sucursal.salida_PDF & nom_arch_pdf & ".pdf", IO.FileMode.Create))
 
                 '*** Para especificar las propiedades del PDF
                 documento.addTitle("Comprobante Fiscal Digital - CFD.")

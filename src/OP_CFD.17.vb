@@ -317,7 +317,7 @@ Partial Module OP_CFD
                     PDF = drw_c.Item("E_rfc").ToString.ToUpper & "_" & drw_c.Item("serie").ToString & "_" & drw_c.Item("folio").ToString
                 End If
                 ' FileMode.Create overwrites any earlier PDF with the same name.
-                Dim writer As PdfWriter = PdfWriter.getInstance(div_doc, New FileStream(empresa.Sucursal.salida_PDF & PDF & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(div_doc, New FileStream(empresa.Sucursal.salida_PDF & PDF & ".pdf", FileMode.Create))
                 div_doc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drw_c.Item("serie").ToString
                 div_doc.addSubject("Folio: " & drw_c("serie").ToString & " " & drw_c("folio").ToString)

@@ -229,7 +229,7 @@ Partial Module OP_CFD
 
 
                 ' FileMode.Create overwrites an existing PDF with the same name.
-                writer = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
+                writer = escritorPDF(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
 
 
                 doc_var.addTitle("Comprobante Fiscal Digital - CFD.")

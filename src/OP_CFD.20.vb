@@ -213,7 +213,7 @@ Partial Module OP_CFD
                     nombreArchivoPDF = row_f("E_rfc").ToString().ToUpper() & "_" & row_f("serie").ToString() & "_" & row_f("folio").ToString()
                 End If
                 ' FileMode.Create overwrites an earlier PDF with the same name.
-                writer = PdfWriter.getInstance(re, New FileStream(empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
+                writer = escritorPDF(re, New FileStream(empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
 
                 re.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = row_f("serie").ToString()

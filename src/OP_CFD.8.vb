@@ -34,7 +34,7 @@ Partial Module OP_CFD
                 Else
                     nombreDeArchivo = registro.Item("E_rfc").ToString.ToUpper & "_" & registro.Item("serie").ToString & "_" & registro.Item("folio").ToString
                 End If
-                Dim wri_var As PdfWriter = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombreDeArchivo & ".pdf", FileMode.Create))
+                Dim wri_var As PdfWriter = escritorPDF(doc_var, New FileStream(empresa.Sucursal.salida_PDF & nombreDeArchivo & ".pdf", FileMode.Create))
                 'metadatos...
                 doc_var.AddTitle("Comprobante Fiscal Digital - CFD.")
                 serie = registro.Item("serie").ToString

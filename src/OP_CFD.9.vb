@@ -93,7 +93,7 @@ Partial Module OP_CFD
 
                 ' FileMode.Create replaces any earlier PDF with the same name.
                 Dim FILE_PDF As FileStream = New FileStream(empresa.Sucursal.salida_PDF & archivo_nom & ".pdf", FileMode.Create)
-                writer = PdfWriter.getInstance(document, FILE_PDF)
+                writer = escritorPDF(document, FILE_PDF)
 
                 '*******************
                 'PROPIEDADES DEL DOCUMENTO

@@ -57,7 +57,7 @@ Partial Module OP_CFDI
                     doc_nombre = rw("E_rfc").ToString.ToUpper & "_" & rw("serie").ToString & "_" & rw("folio").ToString
                 End If
                 ' FileMode.Create overwrites an earlier PDF of the same invoice.
-                writer = PdfWriter.getInstance(documento, New System.IO.FileStream(destino_PDF & doc_nombre & ".pdf", System.IO.FileMode.Create))
+                writer = escritorPDF(documento, New System.IO.FileStream(destino_PDF & doc_nombre & ".pdf", System.IO.FileMode.Create))
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & rw("serie").ToString & " " & rw("folio").ToString)

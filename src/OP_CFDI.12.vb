@@ -47,7 +47,7 @@ Partial Module OP_CFDI
                 End If
 
                 ' FileMode.Create overwrites an earlier PDF for the same invoice.
-                Dim wri As PdfWriter = PdfWriter.getInstance(docGeneraPDF, New FileStream(destino_PDF + nombre_archivo + ".pdf", FileMode.Create))
+                Dim wri As PdfWriter = escritorPDF(docGeneraPDF, New FileStream(destino_PDF + nombre_archivo + ".pdf", FileMode.Create))
                 'Genero el PDF
 
                 docGeneraPDF.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")

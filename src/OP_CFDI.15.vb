@@ -202,7 +202,7 @@ Partial Module OP_CFDI
                 '**************************************************************************************
                 '---- Indicamos donde vamos a guardar el documento
 
-                Dim writer As PdfWriter = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF + archivo_salida & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(doc_var, New FileStream(empresa.Sucursal.salida_PDF + archivo_salida & ".pdf", FileMode.Create))
 
                 '----Asociamos el objeto PdfContentByte con
 

@@ -69,7 +69,7 @@ Partial Module OP_CFDI
                     archivo_pdf = Dr_Factura.Item("E_rfc").ToString.ToUpper + "_" + Dr_Factura.Item("serie").ToString + "_" + Dr_Factura.Item("folio").ToString
                 End If
                 ' FileMode.Create replaces an existing file with the same name.
-                writer = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF + archivo_pdf + ".pdf", FileMode.Create))
+                writer = escritorPDF(documento, New FileStream(General.empresa.Sucursal.salida_PDF + archivo_pdf + ".pdf", FileMode.Create))
                 If Dr_Factura.Item("sello").ToString = "COTIZACIÓN" Then
                     documento.addTitle("DOCUMENTO DIGITAL DE COTIZACIÓN.")
                 Else

@@ -56,7 +56,7 @@ Partial Module OP_CFDI
                 End If
                 ' FileMode.Create overwrites an earlier file with the same name. salida_PDF must
                 ' end with a path separator, since the name is appended directly.
-                Dim writer As PdfWriter = PdfWriter.getInstance(doc, New FileStream(General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(doc, New FileStream(General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
                 doc.addTitle("Comprobante Fiscal.")
                 doc.addSubject("Folio: " & Registro("serie").ToString & " " & Registro("folio").ToString)
                 doc.addCreator("evroTo. Incorporación Tecnológica BelroRel, S.A. de C.V.")

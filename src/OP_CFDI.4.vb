@@ -71,7 +71,7 @@ Partial Module OP_CFDI
 
 
                 ' FileMode.Create overwrites an earlier PDF with the same name.
-                Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & fila_encab("serie").ToString & " " & fila_encab("folio").ToString)

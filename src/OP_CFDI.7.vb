@@ -62,7 +62,7 @@ Partial Module OP_CFDI
                 End If
 
                 ' FileMode.Create replaces any existing file with the same name.
-                Dim w As PdfWriter = PdfWriter.getInstance(doc, New FileStream(empresa.Sucursal.salida_PDF & NomArchPDF & ".pdf", FileMode.Create))
+                Dim w As PdfWriter = escritorPDF(doc, New FileStream(empresa.Sucursal.salida_PDF & NomArchPDF & ".pdf", FileMode.Create))
 
                 If dr_docto("sello").ToString = "COTIZACIÓN" Then
                     doc.addTitle("DOCUMENTO DIGITAL DE COTIZACIÓN.")

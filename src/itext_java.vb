@@ -24,6 +24,27 @@ Module itext_java
         doc.Footer = pie
     End Sub
 
+    ' PdfWriter.getInstance of the package flushes the file when the document closes but leaves it open,
+    ' and Mono then refuses to copy, mail or write it again: this one also closes it then.
+    Public Function escritorPDF(ByVal doc As iTextSharp.text.Document, ByVal archivo As IO.Stream) As iTextSharp.text.pdf.PdfWriter
+        escritorPDF = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, archivo)
+        doc.AddDocListener(New cierraArchivo(archivo))
+    End Function
+
+    Private Class cierraArchivo
+        Inherits iTextSharp.text.DocWriter
+
+        Private ReadOnly archivo As IO.Stream
+
+        Public Sub New(ByVal archivo As IO.Stream)
+            Me.archivo = archivo
+        End Sub
+
+        Public Overrides Sub Close()
+            archivo.Close()
+        End Sub
+    End Class
+
     ' Image.getInstance takes no System.Drawing picture here: it gets the picture as PNG bytes.
     Public Function imagenPNG(ByVal imagen As System.Drawing.Image) As Byte()
         Dim datos As New IO.MemoryStream

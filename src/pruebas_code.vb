@@ -12,7 +12,7 @@ Public Class pruebas_code
         Try
 
             ' salida_PDF must end with a path separator, since the file name is appended directly.
-            Dim pdfWrite As PdfWriter = PdfWriter.getInstance(doc, New FileStream(empresa.Sucursal.salida_PDF & "prueba.pdf", FileMode.Create))
+            Dim pdfWrite As PdfWriter = escritorPDF(doc, New FileStream(empresa.Sucursal.salida_PDF & "prueba.pdf", FileMode.Create))
 
             Try
                 ' A missing image only shows a message, and the PDF is still built.

@@ -89,7 +89,6 @@ Public Class PDFs
     <InlineData("cfd_cotiza", "Estándar", 1)>
     Public Sub ElPDFLlevaLosDatosDelComprobante(rutina As String, formato As String, estado As Integer)
         Dim archivo = factura.Carpeta & "EMP010101AB1_PDFX_4711.pdf"
-        File.Delete(archivo)
         General.empresa.Sucursal.pdf_formato = formato
         General.ejecutarSQL("UPDATE facturas SET Estado = " & estado & " WHERE Id = " & factura.Id)
         General.pasarela_error = ""
