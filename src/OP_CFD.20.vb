@@ -181,7 +181,7 @@ Partial Module OP_CFD
 
 #Region "belvonia"
 
-    Public Sub Genera_PDF_belvonia(ByVal par_Id As Long, ByRef serie As String)
+    Public Sub Genera_PDF_mary(ByVal par_Id As Long, ByRef serie As String)
         Dim nombreArchivoPDF As String = ""
         Dim helb As BaseFont = BaseFont.createFont(BaseFont.HELVETICA_BOLD, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
         Dim cancelado As Boolean = False
@@ -213,8 +213,7 @@ Partial Module OP_CFD
                     nombreArchivoPDF = row_f("E_rfc").ToString().ToUpper() & "_" & row_f("serie").ToString() & "_" & row_f("folio").ToString()
                 End If
                 ' FileMode.Create overwrites an earlier PDF with the same name.
-                writer = PdfWriter.getInstance(re, New FileStream(empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
-                cb = writer.directContent
+                writer = escritorPDF(re, New FileStream(empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
 
                 re.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = row_f("serie").ToString()
@@ -223,6 +222,7 @@ Partial Module OP_CFD
                 re.addAuthor(dbRazonSocial)
 
                 re.open()
+                cb = writer.directContent
 
                 ' This is a placeholder for the total page count. Every footer places it after
                 ' "de", and it is filled with the final page number only after the last page has

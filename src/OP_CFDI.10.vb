@@ -57,14 +57,14 @@ Partial Module OP_CFDI
                     doc_nombre = rw("E_rfc").ToString.ToUpper & "_" & rw("serie").ToString & "_" & rw("folio").ToString
                 End If
                 ' FileMode.Create overwrites an earlier PDF of the same invoice.
-                writer = PdfWriter.getInstance(documento, New System.IO.FileStream(destino_PDF & doc_nombre & ".pdf", System.IO.FileMode.Create))
-                cb = writer.directContent
+                writer = escritorPDF(documento, New System.IO.FileStream(destino_PDF & doc_nombre & ".pdf", System.IO.FileMode.Create))
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & rw("serie").ToString & " " & rw("folio").ToString)
                 documento.addCreator("evroTo. Soluciones Ejemplo, S.A. de C.V.")
                 documento.addAuthor(dbRazonSocial)
                 documento.open()
+                cb = writer.directContent
 
                 template_n = cb.createTemplate(50, 50)
                 ' This measuring call only sets Tencabezado. Tencabezado must be set before the
@@ -398,7 +398,7 @@ Partial Module OP_CFDI
         Try
             ' If the logo fails to load, a message is shown and the sub exits. The folio box, the
             ' frames and the side legends are then missing on this page.
-            pagina = Image.getInstance(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo))
+            pagina = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
             ' The logo occupies y 692 to 784, which is 92 points high from 782 - 90.
             pagina.setAbsolutePosition(27, 782 - 90)
             pagina.scaleAbsolute(348.82, 92)

@@ -56,13 +56,13 @@ Partial Module OP_CFDI
                 End If
                 ' FileMode.Create overwrites an earlier file with the same name. salida_PDF must
                 ' end with a path separator, since the name is appended directly.
-                Dim writer As PdfWriter = PdfWriter.getInstance(doc, New FileStream(General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
-                pdfc = writer.DirectContent
+                Dim writer As PdfWriter = escritorPDF(doc, New FileStream(General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf", FileMode.Create))
                 doc.addTitle("Comprobante Fiscal.")
                 doc.addSubject("Folio: " & Registro("serie").ToString & " " & Registro("folio").ToString)
                 doc.addCreator("evroTo. Incorporación Tecnológica BelroRel, S.A. de C.V.")
                 doc.addAuthor(General.dbRazonSocial)
                 doc.open()
+                pdfc = writer.DirectContent
                 template_n = pdfc.createTemplate(50, 50)
 
                 ' Measuring mode sets Tencabezado without drawing anything, so it must come before
@@ -337,7 +337,7 @@ Partial Module OP_CFDI
             Try
                 ' If the logo cannot be loaded, the sub exits here. The folio box, approval text,
                 ' title bars and side legends are then not drawn on this page.
-                img = iTextSharp.text.Image.getInstance(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo))
+                img = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo)))
                 img.setAbsolutePosition(27, 692)
                 img.scaleAbsolute(348.82, 92)
                 doc_var.add(img)

@@ -1,6 +1,5 @@
 Imports System.Data.SqlClient
 Imports vb = Microsoft.VisualBasic
-Imports System.Data.DataTableReader
 Imports System.Timers
 Imports System.IO
 Imports System.Xml.XPath
@@ -72,8 +71,7 @@ Partial Module OP_CFDI
 
 
                 ' FileMode.Create overwrites an earlier PDF with the same name.
-                Dim writer As PdfWriter = PdfWriter.getInstance(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = writer.directContent
+                Dim writer As PdfWriter = escritorPDF(documento, New FileStream(General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf", FileMode.Create))
 
                 documento.addTitle("Comprobante Fiscal Digital por Internet - CFDi.")
                 documento.addSubject("Folio: " & fila_encab("serie").ToString & " " & fila_encab("folio").ToString)
@@ -84,6 +82,7 @@ Partial Module OP_CFDI
                 End If
 
                 documento.open()
+                Dim cb As PdfContentByte = writer.directContent
 
                 ' --- Template
                 template_n = cb.createTemplate(50, 50)
