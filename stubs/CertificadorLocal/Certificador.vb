@@ -169,7 +169,7 @@ Public Module Certificador
         Dim valores As New List(Of String)
         Dim lista As String() = Nothing
         If atributos.TryGetValue(nodo.LocalName, lista) Then
-            valores.AddRange(lista.Where(Function(n) nodo.HasAttribute(n)).Select(Function(n) Regex.Replace(nodo.GetAttribute(n), "\s+", " ").Trim))
+            valores.AddRange(lista.Where(Function(n) nodo.HasAttribute(n)).Select(Function(n) Regex.Replace(nodo.GetAttribute(n), "[ \t\r\n\f\v]+", " ").Trim))
         ElseIf Not contenedores.Contains(nodo.LocalName) Then
             Return valores
         End If
