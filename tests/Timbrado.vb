@@ -91,10 +91,10 @@ Public Class Timbrado
 
     ''' <summary>A wrong CSD password, or a folio the licence does not cover, end in proceso 11 with the reason.</summary>
     <Theory>
-    <InlineData("sello_pwd", 3, "sello del documento")>
-    <InlineData("", 101, "validación de su licencia")>
-    Public Sub LosErroresQuedanEnProceso11(valor As String, folio As Integer, notas As String)
-        If valor <> "" Then empresa.sello_pwd = "otra clave"
+    <InlineData("otra clave", 3, "sello del documento")>
+    <InlineData("12345678a", 101, "validación de su licencia")>
+    Public Sub LosErroresQuedanEnProceso11(contraseña As String, folio As Integer, notas As String)
+        empresa.sello_pwd = contraseña
         Dim fila = Procesar(Factura(folio))
 
         Assert.Equal(11, CInt(fila("proceso")))
