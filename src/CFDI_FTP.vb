@@ -22,6 +22,10 @@ Public Class CFDI_FTP
             General.empresa.Sucursal.ftpUsuario = TextBox8.Text
             General.empresa.Sucursal.ftpContraseña = TextBox6.Text
             General.empresa.Sucursal.upload = CheckBox5.Checked
+            ' subirArchivos uploads with these globals, so they take the saved values at once.
+            General.ftp = TextBox4.Text
+            General.ftpUsuario = TextBox8.Text
+            General.ftpContraseña = TextBox6.Text
 
             ' The build decides which main form owns Timer3; its Enabled state always follows the
             ' checkbox.
@@ -72,7 +76,8 @@ Public Class CFDI_FTP
                 file.Close()
                 file.Dispose()
                 file = Nothing
-                My.Computer.Network.UploadFile(My.Computer.FileSystem.CurrentDirectory & "\prueba.txt", TextBox4.Text & "prueba.txt", TextBox8.Text, TextBox6.Text, True, 10000)
+                ' No progress window: Mono's throws NullReferenceException, which would read as a failed upload.
+                My.Computer.Network.UploadFile(My.Computer.FileSystem.CurrentDirectory & "\prueba.txt", TextBox4.Text & "prueba.txt", TextBox8.Text, TextBox6.Text, False, 10000)
 
                 ' Reached only after a successful upload; on failure prueba.txt stays in the
                 ' current directory and is overwritten by the next test.
@@ -104,8 +109,13 @@ Public Class CFDI_FTP
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         Try
             If My.Computer.Network.IsAvailable Then
-                OP_CFD.subirArchivos(True)
-                MsgBox("Carga al sitio FTP completa.", MsgBoxStyle.Information, General.nombrePrograma)
+                ' subirArchivos reports a failed upload by returning False (without the progress
+                ' window, as in the test above).
+                If OP_CFD.subirArchivos(False) Then
+                    MsgBox("Carga al sitio FTP completa.", MsgBoxStyle.Information, General.nombrePrograma)
+                Else
+                    MsgBox("No fue posible subir los archivos al sitio FTP, revise la dirección, el usuario y la contraseña.", MsgBoxStyle.Exclamation, General.nombrePrograma)
+                End If
             Else
                 MsgBox("No hay una conexión a la red habilitada.", MsgBoxStyle.Exclamation, General.nombrePrograma)
             End If
