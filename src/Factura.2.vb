@@ -12,9 +12,10 @@ Partial Public Class Factura
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Rebuilds the totals from the ListView1 rows, then from the ListView2 tax rows, which replace
-    ''' the withholdings when present. Label text is written with "#,##0.00" and read back with
-    ''' CDec. That only works while the current culture uses comma grouping and a dot decimal.
+    ''' Rebuilds the totals from the ListView1 rows, then adds the ListView2 local-tax rows to the
+    ''' total; Label19 and Label17 keep the federal withholdings. Label text is written with
+    ''' "#,##0.00" and read back with CDec. That only works while the current culture uses comma
+    ''' grouping and a dot decimal.
     ''' </summary>
     Private Sub calcular()
         Dim i As Integer
@@ -97,15 +98,11 @@ Partial Public Class Factura
 
         Label31.Text = Format(infoIsr, "#,##0.00")
         Label16.Text = Format(infoIva, "#,##0.00")
-        ' These overwrite the withholdings computed from the company percentages above, so once
-        ' the tax list has rows its amounts are the ones shown and used for the total.
-        Label19.Text = Format(infoIsr, "#,##0.00")
-        Label17.Text = Format(infoIva, "#,##0.00")
 
         If infoIsr > 0 Or infoIva > 0 Then
             ' Applied only when the tax list gave a non-zero amount. RETENCION rows are subtracted
-            ' from Label9 and the other rows added: 11,600.00 - 1,000.00 + 1,600.00 = 12,200.00.
-            Label14.Text = Format(CDec(Label9.Text) - CDec(Label19.Text) + CDec(Label17.Text), "#,##0.00") 'TOTAL con retenciones de impuestos
+            ' from Label14 and the other rows added: 11,600.00 - 1,000.00 + 1,600.00 = 12,200.00.
+            Label14.Text = Format(CDec(Label14.Text) - infoIsr + infoIva, "#,##0.00") 'TOTAL con retenciones de impuestos
         End If
     End Sub
 

@@ -27,10 +27,10 @@ Partial Public Class Factura
 
             Label5.Text = "SUB TOTAL: $"
             Label10.Text = "SUB TOTAL: $"
-            ' Showing the panel makes Label10 a subtotal, because the local retentions and
-            ' transfers are shown next to it.
-            Label20.Text = "Impuestos Locales Retenciones: $"
-            Label18.Text = "Impuestos Locales Traslados: $"
+            ' Showing the panel makes Label10 a subtotal, because the withholdings and the local
+            ' taxes (in the panel) count towards the total below it.
+            Label20.Text = "Retención ISR: $"
+            Label18.Text = "Retención I.V.A.: $"
 
             Label20.Visible = True
             Label18.Visible = True
@@ -253,5 +253,11 @@ merr:
     Private Sub LinkLabel8_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel8.LinkClicked
         datosAdicionales.mostrar(add_d1, add_d2)
     End Sub
+
+    ' Validación del certificado del servidor (Sub New la instala para todo el proceso): se acepta
+    ' cualquier certificado.
+    Private Function b(ByVal sender As Object, ByVal cert As X509Certificate, ByVal chain As X509Chain, ByVal errors As SslPolicyErrors) As Boolean
+        Return True
+    End Function
 
 End Class

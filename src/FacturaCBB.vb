@@ -6,7 +6,7 @@
 ''' </summary>
 Public Class FacturaCBB
 
-    Dim Fproducto As objProducto
+    Dim Fproducto As New objProducto
     Dim accion As Int32
 
     Dim cliente As New objcliente
@@ -363,18 +363,18 @@ Public Class FacturaCBB
 
         If Partidas.agregar(Fproducto, cliente.tipoRazonSocial) Then
 
-            nuevoItem = ListView1.Items.Add(p_codigo)
+            nuevoItem = ListView1.Items.Add(Fproducto.CLAVE)
 
             ' Lets the quantity cell below have its own colour and font.
             nuevoItem.UseItemStyleForSubItems = False
 
-            nuevoItem.SubItems.Add(p_unidad)
-            nuevoItem.SubItems.Add(Format(p_cantidad, "#,##0.00###"), Color.Blue, Color.WhiteSmoke, fuente)
-            nuevoItem.SubItems.Add(p_descripcion)
-            nuevoItem.SubItems.Add(Format(p_pu, "#,##0.00###"))
-            nuevoItem.SubItems.Add(Format(p_importe, "#,##0.00###"))
-            nuevoItem.SubItems.Add(p_impuesto.ToString)
-            nuevoItem.SubItems.Add(p_tasa.ToString)
+            nuevoItem.SubItems.Add(Fproducto.U_USO)
+            nuevoItem.SubItems.Add(Format(Fproducto.CANTIDAD, "#,##0.00###"), Color.Blue, Color.WhiteSmoke, fuente)
+            nuevoItem.SubItems.Add(Fproducto.DESCRIPCION)
+            nuevoItem.SubItems.Add(Format(Fproducto.PU, "#,##0.00###"))
+            nuevoItem.SubItems.Add(Format(Fproducto.IMPORTE, "#,##0.00###"))
+            nuevoItem.SubItems.Add(Fproducto.TOTAL_IMPUESTO.ToString)
+            nuevoItem.SubItems.Add(Fproducto.TASA.ToString)
 
             calcular()
 
@@ -389,7 +389,7 @@ Public Class FacturaCBB
     End Sub
 
     ''' <summary>
-    ''' The selected row is copied into the p_ fields before Partidas.editar runs. It is written
+    ''' The selected row is copied into Fproducto before Partidas.editar runs. It is written
     ''' back only when editar returns True, while calcular runs either way. Written-back numbers
     ''' keep two decimals, whereas rows added by f_agregar keep up to five.
     ''' </summary>
@@ -397,24 +397,25 @@ Public Class FacturaCBB
 
         If ListView1.SelectedItems.Count = 0 Then Exit Sub
 
-        p_codigo = ListView1.SelectedItems(0).Text
-        p_unidad = ListView1.SelectedItems(0).SubItems(1).Text
-        p_cantidad = ListView1.SelectedItems(0).SubItems(2).Text
-        p_descripcion = ListView1.SelectedItems(0).SubItems(3).Text
-        p_pu = ListView1.SelectedItems(0).SubItems(4).Text
-        p_importe = ListView1.SelectedItems(0).SubItems(5).Text
-        p_impuesto = ListView1.SelectedItems(0).SubItems(6).Text
-        p_tasa = ListView1.SelectedItems(0).SubItems(7).Text
+        Fproducto.CLAVE = ListView1.SelectedItems(0).Text
+        Fproducto.U_USO = ListView1.SelectedItems(0).SubItems(1).Text
+        Fproducto.CANTIDAD = ListView1.SelectedItems(0).SubItems(2).Text
+        Fproducto.DESCRIPCION = ListView1.SelectedItems(0).SubItems(3).Text
+        Fproducto.PU = ListView1.SelectedItems(0).SubItems(4).Text
+        Fproducto.IMPORTE = ListView1.SelectedItems(0).SubItems(5).Text
+        Fproducto.TOTAL_IMPUESTO = ListView1.SelectedItems(0).SubItems(6).Text
+        Fproducto.TASA = ListView1.SelectedItems(0).SubItems(7).Text
+        Fproducto.DESCUENTO = Fproducto.CANTIDAD * Fproducto.PU - Fproducto.IMPORTE ' the row has no discount column
 
         If Partidas.editar(Fproducto, cliente.tipoRazonSocial) Then
-            ListView1.SelectedItems(0).SubItems(0).Text = p_codigo
-            ListView1.SelectedItems(0).SubItems(1).Text = p_unidad
-            ListView1.SelectedItems(0).SubItems(2).Text = Format(p_cantidad, "#,##0.00")
-            ListView1.SelectedItems(0).SubItems(3).Text = p_descripcion
-            ListView1.SelectedItems(0).SubItems(4).Text = Format(p_pu, "#,##0.00")
-            ListView1.SelectedItems(0).SubItems(5).Text = Format(p_importe, "#,##0.00")
-            ListView1.SelectedItems(0).SubItems(6).Text = Format(p_impuesto, "#,##0.00")
-            ListView1.SelectedItems(0).SubItems(7).Text = Format(p_tasa, "#,##0.00")
+            ListView1.SelectedItems(0).SubItems(0).Text = Fproducto.CLAVE
+            ListView1.SelectedItems(0).SubItems(1).Text = Fproducto.U_USO
+            ListView1.SelectedItems(0).SubItems(2).Text = Format(Fproducto.CANTIDAD, "#,##0.00")
+            ListView1.SelectedItems(0).SubItems(3).Text = Fproducto.DESCRIPCION
+            ListView1.SelectedItems(0).SubItems(4).Text = Format(Fproducto.PU, "#,##0.00")
+            ListView1.SelectedItems(0).SubItems(5).Text = Format(Fproducto.IMPORTE, "#,##0.00")
+            ListView1.SelectedItems(0).SubItems(6).Text = Format(Fproducto.TOTAL_IMPUESTO, "#,##0.00")
+            ListView1.SelectedItems(0).SubItems(7).Text = Format(Fproducto.TASA, "#,##0.00")
         End If
 
         calcular()
