@@ -405,7 +405,7 @@ Partial Class Factura
         '
         Me.LinkLabel1.AutoSize = True
         Me.LinkLabel1.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
-        Me.LinkLabel1.Location = New System.Drawing.Point(245, 470)
+        Me.LinkLabel1.Location = New System.Drawing.Point(265, 470)
         Me.LinkLabel1.Name = "LinkLabel1"
         Me.LinkLabel1.TabIndex = 27
         Me.LinkLabel1.TabStop = True
@@ -415,7 +415,7 @@ Partial Class Factura
         '
         Me.LinkLabel3.AutoSize = True
         Me.LinkLabel3.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
-        Me.LinkLabel3.Location = New System.Drawing.Point(325, 470)
+        Me.LinkLabel3.Location = New System.Drawing.Point(350, 470)
         Me.LinkLabel3.Name = "LinkLabel3"
         Me.LinkLabel3.TabIndex = 28
         Me.LinkLabel3.TabStop = True
