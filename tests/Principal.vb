@@ -1,5 +1,4 @@
 Imports System.Reflection
-Imports MySql.Data.MySqlClient
 
 ''' <summary>The main window as the program starts it: login panel, company and station lists, login key.</summary>
 Public Class Principal
@@ -25,25 +24,18 @@ Public Class Principal
 
     <Fact>
     Public Sub ListaLasEmpresasDeLaConfiguracionYLasEstacionesDeLaGuardada()
-        Using cn As New MySqlConnection("server=127.0.0.1;user id=jaldarel;password=jaldarel")
-            cn.Open()
-            For Each orden In {"DROP DATABASE IF EXISTS jr_mw_principal", "CREATE DATABASE jr_mw_principal",
-                             "CREATE TABLE jr_mw_principal.valorsistemaestacion (estacion varchar(50), nombreValor varchar(50), datosValor text)",
-                             "INSERT INTO jr_mw_principal.valorsistemaestacion VALUES ('CAJA2','upload','0'), ('CAJA1','upload','0'), ('CAJA1','replica','0')"}
-                Call New MySqlCommand(orden, cn).ExecuteNonQuery()
-            Next
-        End Using
+        BaseDatos.Crear("jr_mw_principal")
+        Assert.True(General.agregarEstacion("CAJA0"))
         Dim s = Global.JaldaRel.My.MySettings.Default
-        s.conexionDB = "server=127.0.0.1;user id=jaldarel;password=jaldarel;database=jr_mw_ninguna;rfc=XAXX010101000;empresa=Empresa Norte|" &
-                       "server=127.0.0.1;user id=jaldarel;password=jaldarel;database=jr_mw_principal;rfc=AAA010101AAA; Empresa = Empresa Sur|"
-        s.empresa = "Empresa Sur"
+        s.conexionDB = BaseDatos.Entrada("jr_mw_ninguna") & "|" & BaseDatos.Entrada("jr_mw_principal").Replace(";empresa=", "; Empresa = ") & "|"
+        s.empresa = "jr_mw_principal"
         s.estacion = ""
         Dim f = Global.JaldaRel.My.MyProject.Forms.CFDi_Principal
         Try
             f.Show()
-            Assert.Equal({"Empresa Norte", "Empresa Sur"}, f.ComboBox1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
-            Assert.Equal("Empresa: Empresa Sur", f.Label44.Text)
-            Assert.Equal({"CAJA1", "CAJA2"}, f.ComboBox2.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal({"jr_mw_ninguna", "jr_mw_principal"}, f.ComboBox1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+            Assert.Equal("Empresa: jr_mw_principal", f.Label44.Text)
+            Assert.Equal({"CAJA0", BaseDatos.Estacion}, f.ComboBox2.Items.Cast(Of Object).Select(Function(x) x.ToString()))
         Finally
             f.Close()
         End Try
