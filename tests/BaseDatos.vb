@@ -22,6 +22,7 @@ Public Module BaseDatos
     ''' General.conectarDB(1) as the program opens it, and gets station Estacion.
     ''' </summary>
     Public Sub Crear(nombre As String)
+        ServicioLocal.Iniciar() ' no test reaches the service addresses written in the code
         Using cnn As New MySqlConnection("server=127.0.0.1;user id=jaldarel;password=jaldarel;port=3306")
             cnn.Open()
             Call New MySqlCommand("DROP DATABASE IF EXISTS `" & nombre & "`; CREATE DATABASE `" & nombre & "`", cnn).ExecuteNonQuery()
