@@ -317,18 +317,18 @@ Partial Module OP_CFD
                     PDF = drw_c.Item("E_rfc").ToString.ToUpper & "_" & drw_c.Item("serie").ToString & "_" & drw_c.Item("folio").ToString
                 End If
                 ' FileMode.Create overwrites any earlier PDF with the same name.
-                Dim writer As PdfWriter = PdfWriter.getInstance(div_doc, New FileStream(empresa.Sucursal.salida_PDF & PDF & ".pdf", FileMode.Create))
-                Dim cb As PdfContentByte = writer.directContent
+                Dim writer As PdfWriter = escritorPDF(div_doc, New FileStream(empresa.Sucursal.salida_PDF & PDF & ".pdf", FileMode.Create))
                 div_doc.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = drw_c.Item("serie").ToString
                 div_doc.addSubject("Folio: " & drw_c("serie").ToString & " " & drw_c("folio").ToString)
                 div_doc.addCreator("ipCFD. Desarrolladora de Sistemas, S.A. de C.V.")
                 div_doc.addAuthor(dbRazonSocial)
                 div_doc.open()
+                Dim cb As PdfContentByte = writer.directContent
                 template_n = cb.createTemplate(50, 50)
                 ' Heights and maxy must be known before any items are drawn, because the table
                 ' layout and page breaks depend on them.
-                calculamaxy_kirk(cb, drw_c)
+                calculamaxy_mst(cb, drw_c)
                 ' CONCEPTOS  
                 SQLtext = "SELECT * FROM conceptos WHERE idfactura = " & drw_c("Id").ToString
                 Dim REG_CON As DataTable = crearTablaDatos(SQLtext)
