@@ -118,7 +118,6 @@ Partial Class Clientes
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(80, 20)
         Me.NumericUpDown1.TabIndex = 2
-        Me.NumericUpDown1.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
         'Label4
         '

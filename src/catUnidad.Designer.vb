@@ -68,8 +68,7 @@ Partial Class catUnidad
         Me.Label43.Name = "Label43"
         Me.Label43.Size = New System.Drawing.Size(447, 22)
         Me.Label43.TabIndex = 109
-        Me.Label43.Text = "Utilice este módulo para agregar las unidades de medida de los productos y conceptos" & _
-            " (PZ, KG, SERVICIO...). "
+        Me.Label43.Text = "Utilice este módulo para agregar las unidades de medida de los productos."
         Me.Label43.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         '
         'Label42

@@ -174,7 +174,7 @@ Partial Class usuarios
         Me.Label43.Name = "Label43"
         Me.Label43.Size = New System.Drawing.Size(353, 36)
         Me.Label43.TabIndex = 13
-        Me.Label43.Text = "Datos de acceso del usuario. Al editar, deje la contraseña vacía para conservar la actual; un usuario bloqueado no puede iniciar sesión."
+        Me.Label43.Text = "Datos de acceso del usuario. Al editar, deje vacía la contraseña para conservar la actual."
         Me.Label43.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         '
         'Label3
