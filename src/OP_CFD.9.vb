@@ -93,17 +93,17 @@ Partial Module OP_CFD
 
                 ' FileMode.Create replaces any earlier PDF with the same name.
                 Dim FILE_PDF As FileStream = New FileStream(empresa.Sucursal.salida_PDF & archivo_nom & ".pdf", FileMode.Create)
-                writer = PdfWriter.getInstance(document, FILE_PDF)
+                writer = escritorPDF(document, FILE_PDF)
 
                 '*******************
                 'PROPIEDADES DEL DOCUMENTO
-                cb = writer.DirectContent
                 document.addTitle("Comprobante Fiscal Digital - CFD.")
                 serie = registro.Item("serie").ToString
                 document.addSubject("Folio: " & registro.Item("serie").ToString & " " & registro.Item("folio").ToString)
                 document.addCreator("ipCFD. Incorporación de Tecnología a la Vida Empresarial")
                 document.addAuthor(dbRazonSocial)
                 document.open()
+                cb = writer.DirectContent
                 template_n = cb.createTemplate(50, 50)
                 calculamaxy_covi(cb, registro)
 

@@ -202,11 +202,10 @@ Partial Module OP_CFDI
                 '**************************************************************************************
                 '---- Indicamos donde vamos a guardar el documento
 
-                Dim writer As PdfWriter = PdfWriter.getInstance(doc_var, New FileStream(empresa.Sucursal.salida_PDF + archivo_salida & ".pdf", FileMode.Create))
+                Dim writer As PdfWriter = escritorPDF(doc_var, New FileStream(empresa.Sucursal.salida_PDF + archivo_salida & ".pdf", FileMode.Create))
 
                 '----Asociamos el objeto PdfContentByte con
 
-                Dim cb As PdfContentByte = writer.directContent
 
 
                 '*******************************************************
@@ -218,6 +217,7 @@ Partial Module OP_CFDI
                 If empresa.razonSocial <> vbNullString Then doc_var.addAuthor(empresa.razonSocial)
                 ' The metadata must be added before open to be written into the file.
                 doc_var.open()
+                Dim cb As PdfContentByte = writer.directContent
 
 
                 ' Creamos el numero de pagina.
