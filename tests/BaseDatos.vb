@@ -33,8 +33,8 @@ Public Module BaseDatos
         Assert.True(General.conectarDB(1))
         General.ejecutarSQL(Esquema())
         Assert.True(General.agregarEstacion(Estacion))
-        For Each clave In {"dir_entrada", "salida_PDF", "salida_XML"}
-            General.establecervalorsistema(Estacion, clave, Carpeta(nombre))
+        For Each nombreValor As String In {"dir_entrada", "salida_PDF", "salida_XML"}
+            General.establecervalorsistema(Estacion, nombreValor, Carpeta(nombre))
         Next
     End Sub
 
