@@ -3,6 +3,8 @@ Imports System.IO
 Partial Public Class C_Mantenimiento
     Inherits System.Windows.Forms.Form
 
+    Dim textoSQL, cad_conexion As String
+
     ''' <summary>
     ''' Writes each field to the store and copies it into the matching global, so the rest of the
     ''' program sees the change without reloading.
@@ -123,7 +125,7 @@ Partial Public Class C_Mantenimiento
 
     End Function
 
-    Private Sub Mantenimiento_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Mantenimiento_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         PopulateCurrentValues()
 
