@@ -1826,7 +1826,7 @@ Partial Class CFDi_Principal
         Me.LinkLabel27.TabIndex = 21
         Me.LinkLabel27.TabStop = True
         Me.LinkLabel27.Text = "Opciones   /\"
-        Me.LinkLabel27.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.LinkLabel27.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'Panel3
         '
