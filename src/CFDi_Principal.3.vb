@@ -465,11 +465,11 @@ errores:
 
         If RadioButton3.Checked Then
             Timer1.Enabled = False
-            For Each archivo In My.Computer.FileSystem.GetFiles(ruta1, FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+            For Each archivo In My.Computer.FileSystem.GetFiles(ruta1, FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
                 ' ruta1 is joined to "Tradicional\" with no separator, so it must end with a
                 ' backslash. The same holds for ruta2 and ruta3. With overwrite set to True, a
                 ' file of the same name already in the target folder is replaced.
-                My.Computer.FileSystem.MoveFile(archivo, ruta1 & "Tradicional\" & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo, ruta1 & "Tradicional\" & IO.Path.GetFileName(archivo), True)
                 ' The resting tray text is saved and put back after the balloon, so each notice
                 ' leaves NotifyIcon1.BalloonTipText unchanged.
                 msgtooltip = NotifyIcon1.BalloonTipText
@@ -485,7 +485,7 @@ errores:
             Try
                 ' Comprobar si hay archivos en la carpeta de archivos de entrada para generar el CFDi
                 Timer1.Enabled = False
-                For Each archivo In My.Computer.FileSystem.GetFiles(ruta1, FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+                For Each archivo In My.Computer.FileSystem.GetFiles(ruta1, FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
 
                     numCliente = ""
                     serie = ""
@@ -497,7 +497,7 @@ errores:
                     ' A foldID of -88 marks a document cancelled in the ERP. The file goes to the
                     ' Error subfolder and nothing is stamped or stored.
                     If foldID = -88 Then
-                        My.Computer.FileSystem.MoveFile(archivo, ruta1 & "Error\" & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                        My.Computer.FileSystem.MoveFile(archivo, ruta1 & "Error\" & IO.Path.GetFileName(archivo), True)
                         msgtooltip = NotifyIcon1.BalloonTipText
                         NotifyIcon1.BalloonTipText = "Se canceló un documento en el ERP, recuerde cancelarlo en el módulo de Facturación Electrónica."
                         NotifyIcon1.ShowBalloonTip(2)
@@ -534,17 +534,17 @@ errores:
                         NotifyIcon1.ShowBalloonTip(2)
                         NotifyIcon1.BalloonTipText = msgtooltip
 
-                        My.Computer.FileSystem.MoveFile(archivo, ruta2 & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                        My.Computer.FileSystem.MoveFile(archivo, ruta2 & IO.Path.GetFileName(archivo), True)
                         GoTo noencontrado
                     End If
 
                     ' On success the input file goes to ruta2, on failure to ruta3. Either way it
                     ' leaves ruta1, so the next tick won't pick it up again.
                     If procesar_sql(COLUMNA_ERROR) Then
-                        My.Computer.FileSystem.MoveFile(archivo, ruta2 & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                        My.Computer.FileSystem.MoveFile(archivo, ruta2 & IO.Path.GetFileName(archivo), True)
                         GoTo noencontrado
                     Else
-                        My.Computer.FileSystem.MoveFile(archivo, ruta3 & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                        My.Computer.FileSystem.MoveFile(archivo, ruta3 & IO.Path.GetFileName(archivo), True)
                         GoTo noencontrado
                     End If
 
@@ -564,7 +564,7 @@ noencontrado:
                 NotifyIcon1.BalloonTipText = msgtooltip
                 ' archivo is declared outside the loop, so here it still holds the file that was
                 ' being processed when the exception was raised.
-                My.Computer.FileSystem.MoveFile(archivo, ruta3 & GetSubStr(archivo, "\", CountSubStr(archivo, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo, ruta3 & IO.Path.GetFileName(archivo), True)
 
             End Try
         End If

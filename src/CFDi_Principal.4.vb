@@ -410,8 +410,7 @@ finalerror:
             If resultado_validacion = -88 Then
                 ' A result of -88 means the document was cancelled in the ERP. It is not stamped,
                 ' and the file goes to Error.
-                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & GetSubStr(archivo_txt, "\", _
-                                        CountSubStr(archivo_txt, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & IO.Path.GetFileName(archivo_txt), True)
                 Original = NotifyIcon1.BalloonTipText
                 NotifyIcon1.BalloonTipText = "Se canceló un documento en el ERP, recuerde cancelarlo en el módulo " & _
                 "de Facturación Electrónica."
@@ -459,8 +458,7 @@ finalerror:
                 NotifyIcon1.BalloonTipText = Original
 
                 'Mueve el archivo hacia hecho 
-                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Hecho\" & GetSubStr(archivo_txt, "\", _
-                                         CountSubStr(archivo_txt, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Hecho\" & IO.Path.GetFileName(archivo_txt), True)
 
                 MsgBox("Copia del CFDi generada", vbInformation, nombrePrograma)
                 Exit Sub
@@ -470,11 +468,9 @@ finalerror:
             If procesar_sql(id_sql) Then
                 ' procesar_sql also returns True when only the XML or PDF file failed after
                 ' stamping, so such files still go to Hecho.
-                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Hecho\" & GetSubStr(archivo_txt, "\", _
-                            CountSubStr(archivo_txt, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Hecho\" & IO.Path.GetFileName(archivo_txt), True)
             Else
-                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & GetSubStr(archivo_txt, "\", _
-                            CountSubStr(archivo_txt, "\") + 1), True)
+                My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & IO.Path.GetFileName(archivo_txt), True)
             End If
         Catch ex As Exception
             Original = NotifyIcon1.BalloonTipText
@@ -485,8 +481,7 @@ finalerror:
 
             ' The file goes to Error on any exception, including failures in cargar_XML or
             ' guardar_XML.
-            My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & GetSubStr(archivo_txt, "\", _
-                                        CountSubStr(archivo_txt, "\") + 1), True)
+            My.Computer.FileSystem.MoveFile(archivo_txt, ruta1 & "Error\" & IO.Path.GetFileName(archivo_txt), True)
             MsgBox("Error en la lectura de archivos, no se generó el CFD", vbInformation, nombrePrograma)
         End Try
     End Sub
@@ -646,7 +641,7 @@ finalerror:
                 dirInfo = New IO.DirectoryInfo(ruta5)
             End If
 
-            archivos = dirInfo.GetFiles("*.xml")
+            archivos = dirInfo.GetFiles("*.*").Where(Function(f) f.Extension.ToLower = ".xml").ToArray()
             ' The *.xml listing above still runs for ruta5 and is then replaced.
             If RadioButton8.Checked Then
                 archivos = dirInfo.GetFiles("*.*")

@@ -224,7 +224,7 @@ Partial Module OP_CFD
                     Dim oarchImiAcrobat As New Process
                     oarchImiAcrobat.StartInfo.FileName = rutaAcrobat
                     ' /t tells Acrobat to print the file to the given printer.
-                    sArchvals = "/t " & Chr(34) & nomArchivo & Chr(34) & " " & Chr(34) & matImpresoras(i, 3)
+                    sArchvals = "/t " & Chr(34) & nomArchivo & Chr(34) & " " & Chr(34) & matImpresoras(i, 3) & Chr(34)
                     oarchImiAcrobat.StartInfo.Arguments = sArchvals
                     oarchImiAcrobat.StartInfo.CreateNoWindow = True
                     oarchImiAcrobat.StartInfo.ErrorDialog = False
