@@ -1,5 +1,6 @@
 Imports System.Globalization
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports MySql.Data.MySqlClient
 
@@ -104,6 +105,108 @@ Public Class Automatizacion
         Assert.Equal({"venta1.xml", "venta2.XML"}, principal.ListBox1.Items.Cast(Of Object).Select(Function(x) x.ToString()).OrderBy(Function(x) x))
         principal.RadioButton7.Checked = True
         Assert.Equal({"venta3.XML"}, principal.ListBox1.Items.Cast(Of Object).Select(Function(x) x.ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub UnArchivoElegidoEnModoManual()
+        Llamar("modos", 2)
+        Assert.True(principal.Button5.Enabled)
+        principal.TextBox3.Text = ArchivoERP("venta7.XML", 7)
+        Using dialogos As New Dialogos
+            Llamar("Button5_Click", Nothing, EventArgs.Empty)
+            Assert.Empty(dialogos.Textos)
+        End Using
+        Assert.Equal({"venta7.XML"}, Carpeta(ruta2))
+        Assert.Equal(3, CInt(ejecutarSQLregresar("SELECT proceso FROM facturas WHERE ventaOriginal = '01000007'")))
+    End Sub
+
+    ''' <summary>A row an outside ERP left waiting for the database engine (proceso 10), for customer 7.</summary>
+    Private Function Factura(folio As Integer) As Integer
+        Dim comando As New MySqlCommand("INSERT INTO facturas SET serie='A', folio=@folio, fecha=NOW(), tipoDeComprobante='ingreso', formaDePago='PAGO EN UNA SOLA EXHIBICION', " &
+            "metodoDePago='EFECTIVO', LugarExpedicion='MONTERREY, NUEVO LEON', subTotal=100, total=116, I_totalImpuestosTrasladados=16, moneda='MXN', " &
+            "E_rfc='EPR120101KJ3', E_nombre='EMPRESA DE PRUEBA SA DE CV', E_UF_calle='JUAREZ', E_UF_municipio='MONTERREY', E_UF_estado='NUEVO LEON', " &
+            "E_UF_pais='MEXICO', E_UF_codigoPostal='64000', E_EE_pais='MEXICO', RegimenFiscal='REGIMEN GENERAL DE LEY', R_rfc='XAXX010101000', " &
+            "R_nombre='PUBLICO EN GENERAL', R_DM_pais='MEXICO', addNumcli='7', proceso=10", ipcfdDB)
+        comando.Parameters.AddWithValue("@folio", folio)
+        comando.ExecuteNonQuery()
+        Dim id = CInt(comando.LastInsertedId)
+        comando = New MySqlCommand("INSERT INTO conceptos SET idfactura=@id, cantidad=2, unidad='PZ', descripcion='TORNILLO', valorUnitario=50, importe=100; " &
+            "INSERT INTO traslados SET idFactura=@id, impuesto='IVA', tasa=16, importe=16", ipcfdDB)
+        comando.Parameters.AddWithValue("@id", id)
+        comando.ExecuteNonQuery()
+        Return id
+    End Function
+
+    <Fact>
+    Public Sub MotorDeBaseDeDatos()
+        Licencia("SQL")
+        Llamar("modos", 1)
+        Assert.True(principal.Timer5.Enabled)
+        Dim ids = {Factura(1), Factura(2), Factura(101)} ' the licence covers folios 1 to 100
+        For i = 1 To 3 ' one row per tick
+            Tick("Timer5")
+        Next
+        Dim filas = ids.Select(Function(id) crearTablaDatos("SELECT proceso, notas FROM facturas WHERE Id = " & id).Rows(0)).ToArray()
+        Assert.Equal({3, 3, 11}, filas.Select(Function(f) CInt(f("proceso"))))
+        Assert.Contains("validación de su licencia", filas(2)("notas").ToString)
+        Assert.True(File.Exists(raiz & "EPR120101KJ3_A_2.pdf"))
+    End Sub
+
+    ''' <summary>
+    ''' Waits (10 s at most) until cumple holds, running the window's events (mail is sent and background
+    ''' jobs end through them); the test's own synchronization context is put back after.
+    ''' </summary>
+    Private Sub Esperar(cumple As Func(Of Boolean))
+        Dim contexto = SynchronizationContext.Current
+        Dim limite = Now.AddSeconds(10)
+        While Not cumple() AndAlso Now < limite
+            Windows.Forms.Application.DoEvents()
+            Thread.Sleep(50)
+        End While
+        SynchronizationContext.SetSynchronizationContext(contexto)
+        Assert.True(cumple())
+    End Sub
+
+    <Fact>
+    Public Sub DespuesDelDocumentoCorreoImpresionYCopias()
+        Licencia("SQL")
+        Llamar("modos", 1)
+        ' Customer 7 and its contacts: PDF and XML, PDF only, XML only.
+        ejecutarSQL("INSERT INTO clientes SET Id = 5, numcli = 7, nombre = 'CLIENTE', razonSocial = 'CLIENTE SA', rfc = 'XAXX010101000'; " &
+            "INSERT INTO contactoscliente (clienteId, nombre, apellidos, correo, enviarCorreo, enviarXML) VALUES " &
+            "(5, 'Ana', 'Lopez', 'ana@cliente.mx', 1, 1), (5, 'Beto', 'Diaz', 'beto@cliente.mx', 1, 0), (5, 'Caro', 'Ruiz', 'caro@cliente.mx', 0, 1); " &
+            "INSERT INTO reglasimpresion (serie, copias, impresora, estacion) VALUES ('A', 2, 'Caja HP', 'CAJA1'), ('B', 1, 'Otra', 'CAJA1')")
+        Dim impresiones = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "impresiones.txt")
+        File.Delete(impresiones)
+        Using smtp = ServidorLocal.Smtp()
+            ' The station's settings as the connection loads them.
+            With empresa.Sucursal
+                .mailServer = "127.0.0.1" : .mailPuerto = smtp.Puerto.ToString : .mailFrom = "facturas@empresa.mx" : .imprimirPDF = True
+            End With
+            pEnviarCorreo = True : pAdjuntarFolio = True : activarRespaldos = True : organizaCarpetas = True
+            rutaAcrobat = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ImpresoraLocal.exe")
+            cargarreglasimpresion()
+            Factura(1)
+            Using dialogos As New Dialogos
+                Tick("Timer5")
+            End Using
+
+            Esperar(Function() Regex.Matches(smtp.Texto, "END MESSAGE").Count = 3)
+            Dim correos = smtp.Texto.Split({"MESSAGE FOLLOWS"}, StringSplitOptions.None)
+            For Each esperado In {"ana@cliente.mx pdf xml", "beto@cliente.mx pdf", "caro@cliente.mx xml"}
+                Dim partes = esperado.Split(" "c)
+                Dim correo = correos.Single(Function(c) c.Contains(partes(0)))
+                Assert.Contains("Factura A 1", correo)
+                Assert.Equal(partes.Contains("pdf"), correo.Contains("EPR120101KJ3_A_1.pdf"))
+                Assert.Equal(partes.Contains("xml"), correo.Contains("EPR120101KJ3_A_1.xml"))
+            Next
+        End Using
+        ' Two copies for the rule of serie A, none for B.
+        Esperar(Function() File.Exists(impresiones) AndAlso File.ReadAllLines(impresiones).Length = 2)
+        Assert.All(File.ReadAllLines(impresiones), Sub(l) Assert.Equal(archivo_pdf & vbTab & "Caja HP", l))
+        For Each copia In {"Upload", "Backup", "7"}
+            Assert.Equal({"EPR120101KJ3_A_1.pdf", "EPR120101KJ3_A_1.xml"}, Carpeta(raiz & copia))
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
