@@ -209,6 +209,43 @@ Public Class Automatizacion
         Next
     End Sub
 
+    <Fact>
+    Public Sub SubeLosArchivosDeUploadAlFtp()
+        Dim sitio = raiz & "ftp/"
+        Using ftp = ServidorLocal.Ftp(sitio)
+            ' The station's FTP settings as the connection loads them.
+            General.ftp = "ftp://127.0.0.1:" & ftp.Puerto & "/" : ftpUsuario = "jaldarel" : ftpContraseña = "jaldarel"
+            File.WriteAllText(ruta5 & "EPR120101KJ3_A_1.xml", "<cfdi/>")
+            File.WriteAllText(ruta5 & "EPR120101KJ3_A_1.pdf", "%PDF")
+            Tick("Timer3")
+            Esperar(Function() principal.Timer3.Enabled) ' the upload ended
+        End Using
+        Assert.Equal({"EPR120101KJ3_A_1.pdf", "EPR120101KJ3_A_1.xml"}, Carpeta(sitio))
+        Assert.Equal("<cfdi/>", File.ReadAllText(sitio & "EPR120101KJ3_A_1.xml"))
+        Assert.Equal({"EPR120101KJ3_A_1.pdf", "EPR120101KJ3_A_1.xml"}, Carpeta(ruta5 & "Hecho"))
+        Assert.Empty(Carpeta(ruta5))
+    End Sub
+
+    <Fact>
+    Public Sub RespaldaLosArchivosDeBackupEnCarpetaYFtp()
+        Dim sitio = raiz & "ftp/"
+        Using ftp = ServidorLocal.Ftp(sitio)
+            Dim destino = "ftp://127.0.0.1:" & ftp.Puerto & "/|jaldarel|jaldarel"
+            ejecutarSQL("INSERT INTO respaldos (tipo, ruta) VALUES ('XML', " & textoDB(raiz & "xml/") & "), ('PDF', " & textoDB(raiz & "pdf/") & "), " &
+                "('FTPXML', " & textoDB(destino) & "), ('FTPPDF', " & textoDB(destino) & ")")
+            activarRespaldos = True
+            cargarRespaldos()
+            File.WriteAllText(ruta6 & "EPR120101KJ3_A_1.xml", "<cfdi/>")
+            File.WriteAllText(ruta6 & "EPR120101KJ3_A_1.pdf", "%PDF")
+            Tick("Timer4")
+            Esperar(Function() principal.Timer4.Enabled) ' the backup ended
+        End Using
+        Assert.Equal({"EPR120101KJ3_A_1.xml"}, Carpeta(raiz & "xml"))
+        Assert.Equal({"EPR120101KJ3_A_1.pdf"}, Carpeta(raiz & "pdf"))
+        Assert.Equal({"EPR120101KJ3_A_1.pdf", "EPR120101KJ3_A_1.xml"}, Carpeta(sitio))
+        Assert.Empty(Carpeta(ruta6))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         principal.Timer1.Enabled = False
         principal.Timer5.Enabled = False
