@@ -8,7 +8,7 @@ Partial Module OP_CFD
         archNombre = ""
         Try
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.xml")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 ' Each file is uploaded before it is moved. If the upload fails, it stays in ruta5
                 ' for the next run, but the exception stops the whole batch and the function
                 ' returns False. The timeout is 10000 ms.
@@ -20,19 +20,19 @@ Partial Module OP_CFD
             ' Files moved by the earlier pass are no longer in ruta5, so this pass only sees what
             ' remains.
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
 
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.pdf")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
 
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
@@ -48,7 +48,7 @@ Partial Module OP_CFD
         archNombre = ""
         Try
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 ' Rows are read from index 1 until the first empty type. The matrix must hold an
                 ' empty row after the last entry, or indexing runs past its end and the method
@@ -72,7 +72,7 @@ Partial Module OP_CFD
             ' Only top-level files are taken. Each must go to every PDF or FTPPDF destination
             ' before it is deleted.
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 While General.matRespaldos(i, 1) <> ""
                     If General.matRespaldos(i, 1) = "PDF" Then

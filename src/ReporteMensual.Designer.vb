@@ -139,7 +139,6 @@ Partial Class ReporteMensual
         Me.FileSystemWatcher1.NotifyFilter = CType((((System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.DirectoryName) _
                     Or System.IO.NotifyFilters.Attributes) _
                     Or System.IO.NotifyFilters.LastWrite), System.IO.NotifyFilters)
-        Me.FileSystemWatcher1.Path = "c:\"
         Me.FileSystemWatcher1.SynchronizingObject = Me
         '
         'Button8
@@ -268,7 +267,6 @@ Partial Class ReporteMensual
         Me.FileSystemWatcher2.NotifyFilter = CType((((System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.DirectoryName) _
                     Or System.IO.NotifyFilters.Attributes) _
                     Or System.IO.NotifyFilters.LastWrite), System.IO.NotifyFilters)
-        Me.FileSystemWatcher2.Path = "c:\"
         Me.FileSystemWatcher2.SynchronizingObject = Me
         '
         'Label8

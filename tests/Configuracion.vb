@@ -1,0 +1,326 @@
+Imports System.Windows.Forms
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Issue 7: the settings hub's dialogs, each through its own handlers, on a company database of
+''' its own (jr_i7_*) with the station PRUEBA whose folders are under a temporary folder.
+''' </summary>
+Public Class Configuracion
+    Implements IDisposable
+
+    Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "jr_i7_" & Guid.NewGuid().ToString("N").Substring(0, 8)) & "/"
+    Private ReadOnly dialogos As New Dialogos
+    Private ReadOnly Formas As JaldaRel.My.MyProject.MyForms = JaldaRel.My.MyProject.Forms
+
+    Private Sub Preparar(ByVal nombre As String)
+        Directory.CreateDirectory(carpeta)
+        CrearBase(nombre)
+        For Each clave As String In {"ruta_raiz", "salida_PDF", "salida_XML"}
+            General.establecervalorsistema("PRUEBA", clave, carpeta)
+        Next
+        General.nom_estacion = "PRUEBA"
+        General.licenciaActual.Modo = "NORMAL"
+        Assert.True(General.empresa.cargar("PRUEBA"), General.empresa.mensajes)
+    End Sub
+
+    ' Until issue 3's tests/BaseDatos.vb lands: the company database from the shipped schema.
+    Private Shared Sub CrearBase(ByVal nombre As String)
+        Dim cs As String = "server=127.0.0.1;user id=jaldarel;password=jaldarel;charset=utf8mb4;"
+        Using c As New MySqlConnection(cs)
+            c.Open()
+            Call New MySqlCommand("DROP DATABASE IF EXISTS " & nombre & "; CREATE DATABASE " & nombre & " CHARACTER SET utf8mb4; USE " & nombre & ";" & File.ReadAllText("../../../../src/schema.sql"), c).ExecuteNonQuery()
+        End Using
+        General.ipcfdDB = New MySqlConnection(cs & "database=" & nombre)
+        General.ipcfdDB.Open()
+    End Sub
+
+    Private Function Sql(ByVal texto As String) As Object
+        Return General.ejecutarSQLregresar(texto)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        dialogos.Dispose()
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Hide()
+        Next
+        General.ipcfdDB.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmpresaYSucursalAgregarEditarMostrar()
+        Preparar("jr_i7_empresa")
+        Sql("DELETE FROM sucursales")
+        Dim f = Formas.CFDI_datos_empresa
+        f.Show()
+        dialogos.AlAbrir = Sub(d)
+                               Dim s = CType(d, Sucursales)
+                               s.TextBox1.Text &= "Matriz"
+                               s.TextBox3.Text = "Reforma"
+                               s.Button7.PerformClick()
+                               If s.DialogResult = DialogResult.None Then s.DialogResult = DialogResult.Abort
+                           End Sub
+        f.Button18.PerformClick()
+        Assert.True(1 = f.ListView2.Items.Count, dialogos.Todo)
+        f.ListView2.Items(0).Selected = True
+        Formas.Sucursales = Nothing
+        f.Button17.PerformClick()
+        Assert.Equal("MatrizMatriz", Sql("SELECT nombre FROM sucursales"))
+        Assert.Equal("Reforma", Sql("SELECT d_calle FROM sucursales"))
+        Dim visto As String = ""
+        dialogos.AlAbrir = Sub(d)
+                               visto = CType(d, Sucursales).TextBox1.Text & CType(d, Sucursales).Button7.Visible.ToString
+                               d.DialogResult = DialogResult.Cancel
+                           End Sub
+        Formas.Sucursales = Nothing
+        f.ListView2.Items(0).Selected = True
+        f.Button15.PerformClick()
+        Assert.Equal("MatrizMatrizFalse", visto)
+        f.TextBox5.Text = "601"
+        f.Button7.PerformClick()
+        Assert.Equal("601", General.obtenervalorsistema("regimen_fiscal"))
+    End Sub
+
+    <Fact>
+    Public Sub EstacionSeGuardaYSeLeeAlConectar()
+        Preparar("jr_i7_estacion")
+        Sql("INSERT INTO sucursales SET numero = 1, nombre = 'Centro'")
+        Dim f = Formas.CFDI_estacion
+        f.Show()
+        f.TextBox4.Text = carpeta & "raiz/"
+        f.TextBox6.Text = carpeta & "pdf/"
+        f.ComboBox1.SelectedIndex = 0
+        f.CheckBox1.Checked = False
+        f.Button7.PerformClick()
+        Dim leida As New clase_sucursal With {.nombreEstacion = "PRUEBA"}
+        leida.cargar()
+        Assert.Equal(carpeta & "raiz/", leida.ruta_raiz)
+        Assert.Equal(carpeta & "pdf/", leida.salida_PDF)
+        Assert.False(leida.organizarCarpetas)
+        Assert.Equal(CInt(Sql("SELECT Id FROM sucursales")), leida.suc_Id)
+        Assert.True(Directory.Exists(carpeta & "raiz/Upload"))
+    End Sub
+
+    <Fact>
+    Public Sub CorreoDePruebaLlegaAlServidorSmtp()
+        Preparar("jr_i7_correo")
+        Dim salida As String = carpeta & "smtp.txt"
+        Using servidor = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 -u -m smtpd -n -c DebuggingServer 127.0.0.1:2525 > " & salida & " 2>&1""") With {.UseShellExecute = False})
+            Threading.Thread.Sleep(1500)
+            Try
+                Dim f = Formas.CFDI_correo
+                f.Show()
+                f.TextBox11.Text = "Facturación"
+                f.TextBox12.Text = "facturas@prueba.example"
+                f.TextBox13.Text = "127.0.0.1"
+                f.TextBox16.Text = "2525"
+                f.TextBox17.Text = "Asunto de prueba i7"
+                f.CheckBox6.Checked = False
+                f.Button12.PerformClick()
+                Assert.Contains("ha sido enviado", dialogos.Todo)
+                f.Button7.PerformClick()
+                Assert.Equal("127.0.0.1", General.obtenervalorsistema("PRUEBA", "mailServer"))
+                Assert.Equal("2525", General.obtenervalorsistema("PRUEBA", "mailPuerto"))
+            Finally
+                servidor.Kill()
+                servidor.WaitForExit(5000)
+            End Try
+        End Using
+        Assert.Contains("Asunto de prueba i7", File.ReadAllText(salida))
+    End Sub
+
+    <Fact>
+    Public Sub SubirAhoraAlFtpYContrasenaErronea()
+        Preparar("jr_i7_ftp")
+        Dim sitio As String = carpeta & "ftp/"
+        Directory.CreateDirectory(sitio)
+        Using servidor = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2131 -u jr -P clave -w -d " & sitio & " 2>/dev/null""") With {.UseShellExecute = False})
+            Threading.Thread.Sleep(1500)
+            Try
+                Dim f = Formas.CFDI_FTP
+                f.Show()
+                f.TextBox4.Text = "ftp://127.0.0.1:2131/"
+                f.TextBox8.Text = "jr"
+                f.TextBox6.Text = "clave"
+                f.Button7.PerformClick()
+                Assert.Equal("jr", General.obtenervalorsistema("PRUEBA", "ftpUsuario"))
+                File.WriteAllText(General.ruta5 & "A_1.xml", "<a/>")
+                f.Show()
+                f.Button9.PerformClick()
+                Assert.Contains("completa", dialogos.Todo)
+                Assert.True(File.Exists(sitio & "A_1.xml"))
+
+                File.WriteAllText(General.ruta5 & "A_2.xml", "<a/>")
+                f.TextBox6.Text = "mala"
+                f.Button7.PerformClick()
+                f.Show()
+                f.Button9.PerformClick()
+                Assert.Contains("No fue posible subir", dialogos.Todo)
+                Assert.False(File.Exists(sitio & "A_2.xml"))
+            Finally
+                servidor.Kill()
+                servidor.WaitForExit(5000)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReglaDeImpresionConImpresora()
+        Preparar("jr_i7_pref")
+        Dim impresoras = Drawing.Printing.PrinterSettings.InstalledPrinters
+        Assert.True(impresoras.Count > 0, "no hay impresoras instaladas (CUPS)")
+        Dim f = Formas.Preferencias
+        f.Show()
+        f.TabControl1.SelectedTab = f.TabPage2
+        f.CheckBox3.Checked = True
+        dialogos.AlAbrir = Sub(d) CType(d, Impresoras).Button7.PerformClick()
+        f.Button1.PerformClick()
+        f.TextBox19.Text = "a"
+        f.NumericUpDown1.Value = 2
+        f.Button13.PerformClick()
+        Assert.Equal(impresoras(0), Sql("SELECT impresora FROM reglasimpresion WHERE serie = 'A' AND copias = 2 AND estacion = 'PRUEBA'"))
+        Assert.Equal(impresoras(0), General.matImpresoras(1, 3))
+    End Sub
+
+    <Fact>
+    Public Sub CargarCsdYRechazarContrasenaErronea()
+        Preparar("jr_i7_csd")
+        Dim csd As String = Path.GetFullPath("../../../csd/")
+        Dim f = Formas.CFDI_cargar_certificado
+        f.Show()
+        f.TextBox1.Text = csd & "csd_prueba.cer"
+        f.TextBox2.Text = csd & "csd_prueba.key"
+        f.TextBox3.Text = "equivocada"
+        f.Button7.PerformClick()
+        Assert.Contains("No es posible abrir la llave privada", dialogos.Todo)
+        Assert.Equal("", General.obtenervalorsistema("sello_numero"))
+
+        f.TextBox3.Text = "12345678a"
+        f.Button7.PerformClick()
+        Assert.Equal("30001000000300023708", General.obtenervalorsistema("sello_numero"))
+        Dim guardado As Byte() = Nothing
+        Assert.True(General.obtenervalorarchivo("sys_empresa", "sello_key", guardado))
+        Assert.Equal(File.ReadAllBytes(csd & "csd_prueba.key"), guardado)
+        Assert.True(General.empresa.sello_hasta > Now)
+        Assert.NotEqual("", OP_CFD.sellar("||cadena||", General.empresa.sello_numero))
+    End Sub
+
+    <Fact>
+    Public Sub RespaldoEnCarpetaCopiaElArchivo()
+        Preparar("jr_i7_respaldo")
+        Dim destino As String = carpeta & "respaldo/"
+        Directory.CreateDirectory(destino)
+        Dim f = Formas.Respaldos
+        dialogos.AlAbrir = Sub(d)
+                               f.ComboBox1.SelectedItem = "XML"
+                               f.TextBox1.Text = destino
+                               f.Button2.PerformClick()
+                               f.CheckBox1.Checked = True
+                               f.Button7.PerformClick()
+                           End Sub
+        f.mostrar()
+        Assert.Equal("True", General.obtenervalorsistema("activarRespaldos"))
+        Assert.True(General.activarRespaldos)
+        File.WriteAllText(General.ruta6 & "A_7.XML", "<a/>")
+        OP_CFD.respaldarArchivos(False)
+        Assert.True(File.Exists(destino & "A_7.XML"))
+    End Sub
+
+    <Fact>
+    Public Sub FormatoPdfYDatosCbbSeLeenDeNuevo()
+        Preparar("jr_i7_pdf")
+        dialogos.AlAbrir = Sub(d)
+                               Dim p = CType(d, CFDi_FormatoPDF)
+                               p.ComboBox1.SelectedItem = "Estado de Cuenta"
+                               p.TextBox2.Text = "Tel. 555 0100"
+                               p.Button7.PerformClick()
+                           End Sub
+        Formas.CFDi_FormatoPDF.mostrar()
+        dialogos.AlAbrir = Sub(d)
+                               Dim c = CType(d, CBBdatos)
+                               c.TextBox1.Text = "778899"
+                               c.DateTimePicker1.Value = New Date(2012, 3, 4)
+                               c.Button7.PerformClick()
+                           End Sub
+        Formas.CBBdatos.mostrar()
+        Dim leida As New clase_sucursal With {.nombreEstacion = "PRUEBA"}
+        leida.cargar()
+        Assert.Equal("Estado de Cuenta", leida.pdf_formato)
+        Assert.Equal("Tel. 555 0100", leida.pdf_renglon2)
+        Assert.Equal("778899", leida.CBBnumAprobacion)
+        Assert.Equal(New Date(2012, 3, 4), CDate(leida.CBBfechaAprobacion))
+    End Sub
+
+    <Fact>
+    Public Sub CertificadosAgregarEditarMostrar()
+        Preparar("jr_i7_certs")
+        General.dbRFC = "AAA010101AAA"
+        Dim f = Formas.CFDi_certificados
+        f.Show()
+        dialogos.AlAbrir = Sub(d)
+                               Dim m = CType(d, CFDi_modCertificados)
+                               m.TextBox1.Text = "30001000000300023708"
+                               m.Button7.PerformClick()
+                               If m.DialogResult = DialogResult.None Then m.DialogResult = DialogResult.Abort
+                           End Sub
+        f.ActAdd.PerformClick()
+        Assert.True(f.ListView1.Items.Count = 1, dialogos.Todo)
+        Assert.Equal("NO VALIDADO", f.ListView1.Items(0).SubItems(3).Text)
+        f.ListView1.Items(0).Selected = True
+        Formas.CFDi_modCertificados = Nothing
+        dialogos.AlAbrir = Sub(d)
+                               CType(d, CFDi_modCertificados).ComboBox1.SelectedItem = EvroTo.EstadosCertificados.Activo
+                               CType(d, CFDi_modCertificados).Button7.PerformClick()
+                           End Sub
+        f.Button1.PerformClick()
+        Assert.Equal("ACTIVO", f.ListView1.Items(0).SubItems(3).Text)
+        Dim numero As String = ""
+        dialogos.AlAbrir = Sub(d)
+                               numero = CType(d, CFDi_modCertificados).TextBox1.Text
+                               d.DialogResult = DialogResult.Cancel
+                           End Sub
+        f.ListView1.Items(0).Selected = True
+        Formas.CFDi_modCertificados = Nothing
+        f.Button4.PerformClick()
+        Assert.Equal("30001000000300023708", numero)
+    End Sub
+
+    <Fact>
+    Public Sub ReporteMensualConEmitidaYCancelada()
+        Preparar("jr_i7_reporte")
+        General.dbRFC = "aaa010101aaa"
+        Sql("INSERT INTO facturas SET serie = 'A', folio = 1, fecha = '2011-03-05 10:20:30', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 116, tipoDeComprobante = 'ingreso', Estado = 1")
+        Sql("INSERT INTO traslados SET idFactura = LAST_INSERT_ID(), impuesto = 'IVA', importe = 16")
+        Sql("INSERT INTO facturas SET serie = 'A', folio = 2, fecha = '2011-02-20 09:00:00', fechaCancelacion = '2011-03-07 12:00:00', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 58, tipoDeComprobante = 'egreso', Estado = 0")
+        Dim f = Formas.ReporteMensual
+        f.Show()
+        f.TextBox4.Text = carpeta
+        f.ComboBox1.SelectedIndex = 2
+        f.NumericUpDown1.Value = 2011
+        f.Button1.PerformClick()
+        Assert.Contains("generado", dialogos.Todo)
+        Dim lineas = File.ReadAllLines(carpeta & "1AAA010101AAA032011.txt")
+        Assert.Equal({"|XAXX010101000|A|1|2011123|05/03/2011 10:20:30|116.00|16.00|1|I||||",
+                      "|XAXX010101000|A|2|2011123|20/02/2011 09:00:00|58.00|0.00|0|E||||"}, lineas)
+    End Sub
+
+    <Fact>
+    Public Sub LicenciaConFirmaQueNoVerifica()
+        Preparar("jr_i7_licencia")
+        Dim firma As String = Convert.ToBase64String(New Byte(255) {})
+        General.empresa.licencia_archivo = Text.Encoding.UTF8.GetBytes(
+            "<Licencia><LicenciaPara>OTRA EMPRESA</LicenciaPara><Signature xmlns=""http://www.w3.org/2000/09/xmldsig#""><SignedInfo>" &
+            "<CanonicalizationMethod Algorithm=""http://www.w3.org/TR/2001/REC-xml-c14n-20010315"" /><SignatureMethod Algorithm=""http://www.w3.org/2000/09/xmldsig#rsa-sha1"" />" &
+            "<Reference URI=""""><Transforms><Transform Algorithm=""http://www.w3.org/2000/09/xmldsig#enveloped-signature"" /></Transforms>" &
+            "<DigestMethod Algorithm=""http://www.w3.org/2000/09/xmldsig#sha1"" /><DigestValue>AAAAAAAAAAAAAAAAAAAAAAAAAAA=</DigestValue></Reference></SignedInfo>" &
+            "<SignatureValue>" & firma & "</SignatureValue></Signature></Licencia>")
+        General.licenciaActual = General.ExaminarLicencia(General.LicenciasSeries)
+        Assert.Equal(General.EstatusLicencia.FirmaNoValida, General.licenciaActual.Estatus)
+        Dim estado As String = ""
+        dialogos.AlAbrir = Sub(d)
+                               estado = CType(d, Licencia).Label4.Text & CType(d, Licencia).Label6.Text
+                               d.DialogResult = DialogResult.Cancel
+                           End Sub
+        Formas.Licencia.mostrar()
+        Assert.Equal("Estado de licencia: La firma no es válida, el archivo de licencia ha sido alterado.---", estado)
+    End Sub
+End Class
