@@ -1,37 +1,24 @@
 Imports System.Windows.Forms
-Imports MySql.Data.MySqlClient
 
 ''' <summary>
 ''' Issue 7: the settings hub's dialogs, each through its own handlers, on a company database of
-''' its own (jr_i7_*) with the station PRUEBA whose folders are under a temporary folder.
+''' its own (jr_i7_*, BaseDatos) whose station folders are under the temporary folder.
 ''' </summary>
 Public Class Configuracion
     Implements IDisposable
 
-    Private ReadOnly carpeta As String = Path.Combine(Path.GetTempPath(), "jr_i7_" & Guid.NewGuid().ToString("N").Substring(0, 8)) & "/"
+    Private carpeta As String
     Private ReadOnly dialogos As New Dialogos
     Private ReadOnly Formas As JaldaRel.My.MyProject.MyForms = JaldaRel.My.MyProject.Forms
 
     Private Sub Preparar(ByVal nombre As String)
+        BaseDatos.Crear(nombre)
+        carpeta = BaseDatos.Carpeta(nombre)
         Directory.CreateDirectory(carpeta)
-        CrearBase(nombre)
-        For Each clave As String In {"ruta_raiz", "salida_PDF", "salida_XML"}
-            General.establecervalorsistema("PRUEBA", clave, carpeta)
-        Next
-        General.nom_estacion = "PRUEBA"
+        General.establecervalorsistema(BaseDatos.Estacion, "ruta_raiz", carpeta)
+        General.nom_estacion = BaseDatos.Estacion
         General.licenciaActual.Modo = "NORMAL"
-        Assert.True(General.empresa.cargar("PRUEBA"), General.empresa.mensajes)
-    End Sub
-
-    ' Until issue 3's tests/BaseDatos.vb lands: the company database from the shipped schema.
-    Private Shared Sub CrearBase(ByVal nombre As String)
-        Dim cs As String = "server=127.0.0.1;user id=jaldarel;password=jaldarel;charset=utf8mb4;"
-        Using c As New MySqlConnection(cs)
-            c.Open()
-            Call New MySqlCommand("DROP DATABASE IF EXISTS " & nombre & "; CREATE DATABASE " & nombre & " CHARACTER SET utf8mb4; USE " & nombre & ";" & File.ReadAllText("../../../../src/schema.sql"), c).ExecuteNonQuery()
-        End Using
-        General.ipcfdDB = New MySqlConnection(cs & "database=" & nombre)
-        General.ipcfdDB.Open()
+        Assert.True(General.empresa.cargar(BaseDatos.Estacion), General.empresa.mensajes)
     End Sub
 
     Private Function Sql(ByVal texto As String) As Object
@@ -83,7 +70,6 @@ Public Class Configuracion
     <Fact>
     Public Sub EstacionSeGuardaYSeLeeAlConectar()
         Preparar("jr_i7_estacion")
-        Sql("INSERT INTO sucursales SET numero = 1, nombre = 'Centro'")
         Dim f = Formas.CFDI_estacion
         f.Show()
         f.TextBox4.Text = carpeta & "raiz/"
@@ -91,7 +77,7 @@ Public Class Configuracion
         f.ComboBox1.SelectedIndex = 0
         f.CheckBox1.Checked = False
         f.Button7.PerformClick()
-        Dim leida As New clase_sucursal With {.nombreEstacion = "PRUEBA"}
+        Dim leida As New clase_sucursal With {.nombreEstacion = BaseDatos.Estacion}
         leida.cargar()
         Assert.Equal(carpeta & "raiz/", leida.ruta_raiz)
         Assert.Equal(carpeta & "pdf/", leida.salida_PDF)
@@ -118,8 +104,8 @@ Public Class Configuracion
                 f.Button12.PerformClick()
                 Assert.Contains("ha sido enviado", dialogos.Todo)
                 f.Button7.PerformClick()
-                Assert.Equal("127.0.0.1", General.obtenervalorsistema("PRUEBA", "mailServer"))
-                Assert.Equal("2525", General.obtenervalorsistema("PRUEBA", "mailPuerto"))
+                Assert.Equal("127.0.0.1", General.obtenervalorsistema(BaseDatos.Estacion, "mailServer"))
+                Assert.Equal("2525", General.obtenervalorsistema(BaseDatos.Estacion, "mailPuerto"))
             Finally
                 servidor.Kill()
                 servidor.WaitForExit(5000)
@@ -142,7 +128,7 @@ Public Class Configuracion
                 f.TextBox8.Text = "jr"
                 f.TextBox6.Text = "clave"
                 f.Button7.PerformClick()
-                Assert.Equal("jr", General.obtenervalorsistema("PRUEBA", "ftpUsuario"))
+                Assert.Equal("jr", General.obtenervalorsistema(BaseDatos.Estacion, "ftpUsuario"))
                 File.WriteAllText(General.ruta5 & "A_1.xml", "<a/>")
                 f.Show()
                 f.Button9.PerformClick()
@@ -177,14 +163,14 @@ Public Class Configuracion
         f.TextBox19.Text = "a"
         f.NumericUpDown1.Value = 2
         f.Button13.PerformClick()
-        Assert.Equal(impresoras(0), Sql("SELECT impresora FROM reglasimpresion WHERE serie = 'A' AND copias = 2 AND estacion = 'PRUEBA'"))
+        Assert.Equal(impresoras(0), Sql("SELECT impresora FROM reglasimpresion WHERE serie = 'A' AND copias = 2 AND estacion = '" & BaseDatos.Estacion & "'"))
         Assert.Equal(impresoras(0), General.matImpresoras(1, 3))
     End Sub
 
     <Fact>
     Public Sub CargarCsdYRechazarContrasenaErronea()
         Preparar("jr_i7_csd")
-        Dim csd As String = Path.GetFullPath("../../../csd/")
+        Dim csd As String = Path.GetFullPath("csd/")
         Dim f = Formas.CFDI_cargar_certificado
         f.Show()
         f.TextBox1.Text = csd & "csd_prueba.cer"
@@ -242,7 +228,7 @@ Public Class Configuracion
                                c.Button7.PerformClick()
                            End Sub
         Formas.CBBdatos.mostrar()
-        Dim leida As New clase_sucursal With {.nombreEstacion = "PRUEBA"}
+        Dim leida As New clase_sucursal With {.nombreEstacion = BaseDatos.Estacion}
         leida.cargar()
         Assert.Equal("Estado de Cuenta", leida.pdf_formato)
         Assert.Equal("Tel. 555 0100", leida.pdf_renglon2)
