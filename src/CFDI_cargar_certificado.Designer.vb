@@ -102,7 +102,7 @@ Partial Class CFDI_cargar_certificado
         'TextBox3
         '
         Me.TextBox3.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.TextBox3.Location = New System.Drawing.Point(200, 191)
+        Me.TextBox3.Location = New System.Drawing.Point(215, 191)
         Me.TextBox3.Name = "TextBox3"
         Me.TextBox3.Size = New System.Drawing.Size(170, 20)
         Me.TextBox3.TabIndex = 7
