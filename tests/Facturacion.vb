@@ -9,8 +9,8 @@ Public Class Facturacion
     Implements IDisposable
     Private ReadOnly cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
     Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "jr_i8") & "/"
-    Private ReadOnly lineas As New Queue(Of String())   ' clave, cantidad, descuento (and descripcion, precio of a free line)
-    Private temporal As String()                     ' razonSocial, rfc of the one-off customer
+    Private ReadOnly lineas As New Queue(Of String())       ' clave, cantidad, descuento (and descripcion, precio of a free line)
+    Private temporal As String()                            ' razonSocial, rfc of the one-off customer
     Private guion As Action(Of Form)                        ' what the user does in Factura / FacturaCBB
 
     Public Sub New()
@@ -107,7 +107,8 @@ Public Class Facturacion
         End Select
     End Sub
 
-    Private Function Capturar(accion As Integer, Optional cbb As Boolean = False) As Dialogos
+    ''' <summary>Opens the capture with the main window's link (35 invoice, 59 quote, 60 order, 61 credit note).</summary>
+    Private Function Capturar(enlace As Integer) As Dialogos
         Dim formas = Global.JaldaRel.My.MyProject.Forms
         formas.Factura = Nothing : formas.FacturaCBB = Nothing
         Dim d As New Dialogos With {.AlAbrir = AddressOf Contestar}
@@ -115,7 +116,7 @@ Public Class Facturacion
         Dim reloj As New Timer With {.Interval = 60000, .Enabled = True}
         AddHandler reloj.Tick, Sub() Application.OpenForms.Cast(Of Form).ToList().ForEach(Sub(x) x.Close())
         Try
-            If cbb Then formas.FacturaCBB.nueva() Else formas.Factura.nueva(accion)
+            Clic(formas.CFDi_Principal, "LinkLabel" & enlace & "_LinkClicked")
         Finally
             reloj.Dispose()
             d.Dispose()
@@ -146,7 +147,7 @@ Public Class Facturacion
                     fa.TextBox2.Text = "compras@example.com"
                     fa.Button3.PerformClick()
                 End Sub
-        Dim d = Capturar(1)
+        Dim d = Capturar(35)
 
         Assert.Contains("GENERACION DE CFDI", d.Todo)
         Dim f = Filas("SELECT * FROM facturas")(0)
@@ -172,13 +173,13 @@ Public Class Facturacion
 
     <Fact>
     Public Sub CotizacionYPedidoConSuPDF()
-        For Each doc In {New With {.accion = 2, .serie = "COT", .sello = "COTIZACIÓN"}, New With {.accion = 3, .serie = "PED", .sello = "PEDIDO"}}
+        For Each doc In {New With {.enlace = 59, .serie = "COT", .sello = "COTIZACIÓN"}, New With {.enlace = 60, .serie = "PED", .sello = "PEDIDO"}}
             lineas.Enqueue({"", "1", "0", "INSTALACION DE EQUIPO", "580"})    ' price with IVA (the station default)
             guion = Sub(v)
                         Clic(v, "LinkLabel4_LinkClicked")
                         DirectCast(v, Factura).Button3.PerformClick()
                     End Sub
-            Capturar(doc.accion)
+            Capturar(doc.enlace)
 
             Dim f = Filas("SELECT * FROM facturas WHERE serie = '" & doc.serie & "'")(0)
             Assert.Equal({doc.sello, "500.000000", "580.000000"}, {f("sello").ToString(), f("subTotal").ToString(), f("total").ToString()})
@@ -193,7 +194,7 @@ Public Class Facturacion
                     Clic(v, "LinkLabel2_LinkClicked")
                     DirectCast(v, Factura).Button3.PerformClick()
                 End Sub
-        Assert.Contains("GENERACION DE CFDI", Capturar(4).Todo)
+        Assert.Contains("GENERACION DE CFDI", Capturar(61).Todo)
         Dim f = Filas("SELECT * FROM facturas")(0)
         Assert.Equal({"NC", "egreso"}, {f("serie").ToString(), f("tipoDeComprobante").ToString()})
         Assert.NotEmpty(f("UUID").ToString())
@@ -209,12 +210,13 @@ Public Class Facturacion
                     DirectCast(v, Factura).Button3.PerformClick()
                     v.Close()
                 End Sub
-        Assert.Contains("R_rfc", Capturar(1).Todo)
+        Assert.Contains("R_rfc", Capturar(35).Todo)
         Assert.Equal(0L, CLng(ejecutarSQLregresar("SELECT COUNT(*) FROM facturas")))
     End Sub
 
     <Fact>
     Public Sub FacturaCBBConDosPartidas()
+        licenciaActual.Modo = "CBB"
         cfd_tipo = "10"
         objSucursal.cargar(1)
         establecervalorsistema("SSF01", "A")
@@ -226,7 +228,7 @@ Public Class Facturacion
                     Clic(v, "LinkLabel2_LinkClicked")
                     DirectCast(v, FacturaCBB).Button3.PerformClick()
                 End Sub
-        Assert.Contains("GENERACION DE CBB", Capturar(1, True).Todo)
+        Assert.Contains("GENERACION DE CBB", Capturar(35).Todo)
         Dim id = Filas("SELECT * FROM facturas")(0)("Id")
         Assert.Equal({"TOR-1 PZ 4.000000 10.000000 40.000000", "FLE-1 SERV 1.000000 100.000000 100.000000"},
                      Filas("SELECT * FROM conceptos WHERE idfactura = " & id).Cast(Of DataRow).Select(Function(c) String.Join(" ", c("noIdentificacion"), c("unidad"), c("cantidad"), c("valorUnitario"), c("importe"))))
