@@ -14,6 +14,7 @@ Public Class Configuracion
     Private Sub Preparar(ByVal nombre As String)
         BaseDatos.Crear(nombre)
         carpeta = BaseDatos.Carpeta(nombre)
+        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
         Directory.CreateDirectory(carpeta)
         General.establecervalorsistema(BaseDatos.Estacion, "ruta_raiz", carpeta)
         General.nom_estacion = BaseDatos.Estacion
@@ -126,22 +127,21 @@ Public Class Configuracion
                 f.Show()
                 f.TextBox4.Text = "ftp://127.0.0.1:2131/"
                 f.TextBox8.Text = "jr"
-                f.TextBox6.Text = "clave"
+                f.TextBox6.Text = "mala"
                 f.Button7.PerformClick()
                 Assert.Equal("jr", General.obtenervalorsistema(BaseDatos.Estacion, "ftpUsuario"))
                 File.WriteAllText(General.ruta5 & "A_1.xml", "<a/>")
                 f.Show()
                 f.Button9.PerformClick()
-                Assert.Contains("completa", dialogos.Todo)
-                Assert.True(File.Exists(sitio & "A_1.xml"))
+                Assert.Contains("No fue posible subir", dialogos.Todo)
+                Assert.False(File.Exists(sitio & "A_1.xml"))
 
-                File.WriteAllText(General.ruta5 & "A_2.xml", "<a/>")
-                f.TextBox6.Text = "mala"
+                f.TextBox6.Text = "clave"
                 f.Button7.PerformClick()
                 f.Show()
                 f.Button9.PerformClick()
-                Assert.Contains("No fue posible subir", dialogos.Todo)
-                Assert.False(File.Exists(sitio & "A_2.xml"))
+                Assert.Contains("completa", dialogos.Todo)
+                Assert.True(File.Exists(sitio & "A_1.xml"))
             Finally
                 servidor.Kill()
                 servidor.WaitForExit(5000)
