@@ -71,6 +71,11 @@ Partial Public Class CFDi_Principal
             If aFiles.Count > 0 Then GoTo inicio
             aFiles = dirInfo.GetFiles("*.PDF")
             If aFiles.Count > 0 Then GoTo inicio
+            ' Names match by case on Linux; the program's own copies end in .xml and .pdf.
+            aFiles = dirInfo.GetFiles("*.xml")
+            If aFiles.Count > 0 Then GoTo inicio
+            aFiles = dirInfo.GetFiles("*.pdf")
+            If aFiles.Count > 0 Then GoTo inicio
         Catch ex As Exception
 
         End Try
@@ -442,6 +447,11 @@ inicio:
             Dim aFiles As FileInfo() = dirInfo.GetFiles("*.XML")
             If aFiles.Count > 0 Then GoTo inicio
             aFiles = dirInfo.GetFiles("*.PDF")
+            If aFiles.Count > 0 Then GoTo inicio
+            ' Names match by case on Linux; the program's own copies end in .xml and .pdf.
+            aFiles = dirInfo.GetFiles("*.xml")
+            If aFiles.Count > 0 Then GoTo inicio
+            aFiles = dirInfo.GetFiles("*.pdf")
             If aFiles.Count > 0 Then GoTo inicio
         Catch ex As Exception
 

@@ -47,7 +47,7 @@ Partial Module OP_CFD
         Dim i As Integer
         archNombre = ""
         Try
-            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
+            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
                 archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 ' Rows are read from index 1 until the first empty type. The matrix must hold an
@@ -65,13 +65,14 @@ Partial Module OP_CFD
                     i = i + 1
                 End While
                 ' The source is sent to the recycle bin only after every destination succeeds. A
-                ' failure leaves it in ruta6 and stops the run.
-                My.Computer.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                ' failure leaves it in ruta6 and stops the run. (Mono's My.Computer.FileSystem.DeleteFile
+                ' with these options deletes a folder by that name, so FileIO.FileSystem's is called.)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Next
 
             ' Only top-level files are taken. Each must go to every PDF or FTPPDF destination
             ' before it is deleted.
-            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF")
+            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF", "*.pdf")
                 archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 While General.matRespaldos(i, 1) <> ""
@@ -83,7 +84,7 @@ Partial Module OP_CFD
                     End If
                     i = i + 1
                 End While
-                My.Computer.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Next
 
             Return True
