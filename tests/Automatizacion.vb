@@ -176,8 +176,8 @@ Public Class Automatizacion
             "INSERT INTO contactoscliente (clienteId, nombre, apellidos, correo, enviarCorreo, enviarXML) VALUES " &
             "(5, 'Ana', 'Lopez', 'ana@cliente.mx', 1, 1), (5, 'Beto', 'Diaz', 'beto@cliente.mx', 1, 0), (5, 'Caro', 'Ruiz', 'caro@cliente.mx', 0, 1); " &
             "INSERT INTO reglasimpresion (serie, copias, impresora, estacion) VALUES ('A', 2, 'Caja HP', 'CAJA1'), ('B', 1, 'Otra', 'CAJA1')")
-        Dim impresiones = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "impresiones.txt")
-        File.Delete(impresiones)
+        Dim impresiones = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "impresiones")
+        If Directory.Exists(impresiones) Then Directory.Delete(impresiones, True)
         Using smtp = ServidorLocal.Smtp()
             ' The station's settings as the connection loads them.
             With empresa.Sucursal
@@ -202,8 +202,8 @@ Public Class Automatizacion
             Next
         End Using
         ' Two copies for the rule of serie A, none for B.
-        Esperar(Function() File.Exists(impresiones) AndAlso File.ReadAllLines(impresiones).Length = 2)
-        Assert.All(File.ReadAllLines(impresiones), Sub(l) Assert.Equal(archivo_pdf & vbTab & "Caja HP", l))
+        Esperar(Function() Directory.Exists(impresiones) AndAlso Directory.GetFiles(impresiones).Length = 2)
+        Assert.All(Directory.GetFiles(impresiones), Sub(f) Assert.Equal(archivo_pdf & vbTab & "Caja HP", File.ReadAllText(f)))
         For Each copia In {"Upload", "Backup", "7"}
             Assert.Equal({"EPR120101KJ3_A_1.pdf", "EPR120101KJ3_A_1.xml"}, Carpeta(raiz & copia))
         Next
@@ -230,9 +230,11 @@ Public Class Automatizacion
     Public Sub RespaldaLosArchivosDeBackupEnCarpetaYFtp()
         Dim sitio = raiz & "ftp/"
         Using ftp = ServidorLocal.Ftp(sitio)
-            Dim destino = "ftp://127.0.0.1:" & ftp.Puerto & "/|jaldarel|jaldarel"
-            ejecutarSQL("INSERT INTO respaldos (tipo, ruta) VALUES ('XML', " & textoDB(raiz & "xml/") & "), ('PDF', " & textoDB(raiz & "pdf/") & "), " &
-                "('FTPXML', " & textoDB(destino) & "), ('FTPPDF', " & textoDB(destino) & ")")
+            Dim comando As New MySqlCommand("INSERT INTO respaldos (tipo, ruta) VALUES ('XML', @xml), ('PDF', @pdf), ('FTPXML', @ftp), ('FTPPDF', @ftp)", ipcfdDB)
+            comando.Parameters.AddWithValue("@xml", raiz & "xml/")
+            comando.Parameters.AddWithValue("@pdf", raiz & "pdf/")
+            comando.Parameters.AddWithValue("@ftp", "ftp://127.0.0.1:" & ftp.Puerto & "/|jaldarel|jaldarel")
+            comando.ExecuteNonQuery()
             activarRespaldos = True
             cargarRespaldos()
             File.WriteAllText(ruta6 & "EPR120101KJ3_A_1.xml", "<cfdi/>")
@@ -247,8 +249,10 @@ Public Class Automatizacion
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        principal.Timer1.Enabled = False
-        principal.Timer5.Enabled = False
+        For Each reloj In {principal.Timer1, principal.Timer3, principal.Timer4, principal.Timer5}
+            reloj.Enabled = False
+        Next
+        pEnviarCorreo = False : pAdjuntarFolio = False : activarRespaldos = False : organizaCarpetas = False
         Thread.CurrentThread.CurrentCulture = cultura
     End Sub
 End Class

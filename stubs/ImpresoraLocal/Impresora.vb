@@ -1,6 +1,7 @@
 ' Stands in for Acrobat Reader as the program prints with it (station setting rutaAcrobat,
 ' OP_CFD.ImprimePDF): "/t "file" "printer" sends a PDF to a printer. No printer can be had here, so
-' each request is recorded as one line, file TAB printer, in impresiones.txt beside this program.
+' each request is recorded as a file of its own (one line: file TAB printer) in the folder
+' impresiones beside this program; copies are started at once, so they are not written to one file.
 ' Run: mono ImpresoraLocal.exe /t ARCHIVO IMPRESORA
 Public Module Impresora
 
@@ -14,7 +15,8 @@ Public Module Impresora
             Console.Error.WriteLine("No existe el archivo " & args(1))
             Return 1
         End If
-        File.AppendAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "impresiones.txt"), args(1) & vbTab & args(2) & vbLf)
+        Dim cola = Directory.CreateDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "impresiones")).FullName
+        File.WriteAllText(Path.Combine(cola, Guid.NewGuid().ToString() & ".txt"), args(1) & vbTab & args(2))
         Return 0
     End Function
 End Module
