@@ -90,62 +90,52 @@ Public Class Configuracion
     <Fact>
     Public Sub CorreoDePruebaLlegaAlServidorSmtp()
         Preparar("jr_i7_correo")
-        Dim salida As String = carpeta & "smtp.txt"
-        Using servidor = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 -u -m smtpd -n -c DebuggingServer 127.0.0.1:2525 > " & salida & " 2>&1""") With {.UseShellExecute = False})
-            Threading.Thread.Sleep(1500)
-            Try
-                Dim f = Formas.CFDI_correo
-                f.Show()
-                f.TextBox11.Text = "Facturación"
-                f.TextBox12.Text = "facturas@prueba.example"
-                f.TextBox13.Text = "127.0.0.1"
-                f.TextBox16.Text = "2525"
-                f.TextBox17.Text = "Asunto de prueba i7"
-                f.CheckBox6.Checked = False
-                f.Button12.PerformClick()
-                Assert.Contains("ha sido enviado", dialogos.Todo)
-                f.Button7.PerformClick()
-                Assert.Equal("127.0.0.1", General.obtenervalorsistema(BaseDatos.Estacion, "mailServer"))
-                Assert.Equal("2525", General.obtenervalorsistema(BaseDatos.Estacion, "mailPuerto"))
-            Finally
-                servidor.Kill()
-                servidor.WaitForExit(5000)
-            End Try
+        Using servidor = ServidorLocal.Smtp()
+            Dim f = Formas.CFDI_correo
+            f.Show()
+            f.TextBox11.Text = "Facturación"
+            f.TextBox12.Text = "facturas@prueba.example"
+            f.TextBox13.Text = "127.0.0.1"
+            f.TextBox16.Text = CStr(servidor.Puerto)
+            f.TextBox17.Text = "Asunto de prueba i7"
+            f.CheckBox6.Checked = False
+            f.Button12.PerformClick()
+            Assert.Contains("ha sido enviado", dialogos.Todo)
+            f.Button7.PerformClick()
+            Assert.Equal("127.0.0.1", General.obtenervalorsistema(BaseDatos.Estacion, "mailServer"))
+            Assert.Equal(CStr(servidor.Puerto), General.obtenervalorsistema(BaseDatos.Estacion, "mailPuerto"))
+            Dim limite = Now.AddSeconds(10)
+            Do Until servidor.Texto.Contains("Asunto de prueba i7") OrElse Now > limite
+                Threading.Thread.Sleep(100)
+            Loop
+            Assert.Contains("Asunto de prueba i7", servidor.Texto)
         End Using
-        Assert.Contains("Asunto de prueba i7", File.ReadAllText(salida))
     End Sub
 
     <Fact>
     Public Sub SubirAhoraAlFtpYContrasenaErronea()
         Preparar("jr_i7_ftp")
         Dim sitio As String = carpeta & "ftp/"
-        Directory.CreateDirectory(sitio)
-        Using servidor = Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 -m pyftpdlib -i 127.0.0.1 -p 2131 -u jr -P clave -w -d " & sitio & " 2>/dev/null""") With {.UseShellExecute = False})
-            Threading.Thread.Sleep(1500)
-            Try
-                Dim f = Formas.CFDI_FTP
-                f.Show()
-                f.TextBox4.Text = "ftp://127.0.0.1:2131/"
-                f.TextBox8.Text = "jr"
-                f.TextBox6.Text = "mala"
-                f.Button7.PerformClick()
-                Assert.Equal("jr", General.obtenervalorsistema(BaseDatos.Estacion, "ftpUsuario"))
-                File.WriteAllText(General.ruta5 & "A_1.xml", "<a/>")
-                f.Show()
-                f.Button9.PerformClick()
-                Assert.Contains("No fue posible subir", dialogos.Todo)
-                Assert.False(File.Exists(sitio & "A_1.xml"))
+        Using servidor = ServidorLocal.Ftp(sitio)
+            Dim f = Formas.CFDI_FTP
+            f.Show()
+            f.TextBox4.Text = "ftp://127.0.0.1:" & servidor.Puerto & "/"
+            f.TextBox8.Text = "jaldarel"
+            f.TextBox6.Text = "mala"
+            f.Button7.PerformClick()
+            Assert.Equal("jaldarel", General.obtenervalorsistema(BaseDatos.Estacion, "ftpUsuario"))
+            File.WriteAllText(General.ruta5 & "A_1.xml", "<a/>")
+            f.Show()
+            f.Button9.PerformClick()
+            Assert.Contains("No fue posible subir", dialogos.Todo)
+            Assert.False(File.Exists(sitio & "A_1.xml"))
 
-                f.TextBox6.Text = "clave"
-                f.Button7.PerformClick()
-                f.Show()
-                f.Button9.PerformClick()
-                Assert.Contains("completa", dialogos.Todo)
-                Assert.True(File.Exists(sitio & "A_1.xml"))
-            Finally
-                servidor.Kill()
-                servidor.WaitForExit(5000)
-            End Try
+            f.TextBox6.Text = "jaldarel"
+            f.Button7.PerformClick()
+            f.Show()
+            f.Button9.PerformClick()
+            Assert.Contains("completa", dialogos.Todo)
+            Assert.True(File.Exists(sitio & "A_1.xml"))
         End Using
     End Sub
 
