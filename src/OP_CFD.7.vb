@@ -8,7 +8,7 @@ Partial Module OP_CFD
         archNombre = ""
         Try
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.xml")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 ' Each file is uploaded before it is moved. If the upload fails, it stays in ruta5
                 ' for the next run, but the exception stops the whole batch and the function
                 ' returns False. The timeout is 10000 ms.
@@ -20,19 +20,19 @@ Partial Module OP_CFD
             ' Files moved by the earlier pass are no longer in ruta5, so this pass only sees what
             ' remains.
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
 
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.pdf")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
 
             For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta5, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+                archNombre = System.IO.Path.GetFileName(archivo)
                 My.Computer.Network.UploadFile(archivo, General.ftp & archNombre, General.ftpUsuario, General.ftpContraseña, ver, 10000)
                 My.Computer.FileSystem.MoveFile(archivo, General.ruta5 & "Hecho\" & archNombre, True)
             Next
@@ -47,8 +47,8 @@ Partial Module OP_CFD
         Dim i As Integer
         archNombre = ""
         Try
-            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.XML", "*.xml")
+                archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 ' Rows are read from index 1 until the first empty type. The matrix must hold an
                 ' empty row after the last entry, or indexing runs past its end and the method
@@ -65,14 +65,15 @@ Partial Module OP_CFD
                     i = i + 1
                 End While
                 ' The source is sent to the recycle bin only after every destination succeeds. A
-                ' failure leaves it in ruta6 and stops the run.
-                My.Computer.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                ' failure leaves it in ruta6 and stops the run. (Mono's My.Computer.FileSystem.DeleteFile
+                ' with these options deletes a folder by that name, so FileIO.FileSystem's is called.)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Next
 
             ' Only top-level files are taken. Each must go to every PDF or FTPPDF destination
             ' before it is deleted.
-            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF")
-                archNombre = General.GetSubStr(archivo, "\", General.CountSubStr(archivo, "\") + 1)
+            For Each archivo In My.Computer.FileSystem.GetFiles(General.ruta6, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.PDF", "*.pdf")
+                archNombre = System.IO.Path.GetFileName(archivo)
                 i = 1
                 While General.matRespaldos(i, 1) <> ""
                     If General.matRespaldos(i, 1) = "PDF" Then
@@ -83,7 +84,7 @@ Partial Module OP_CFD
                     End If
                     i = i + 1
                 End While
-                My.Computer.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
+                Microsoft.VisualBasic.FileIO.FileSystem.DeleteFile(archivo, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.SendToRecycleBin)
             Next
 
             Return True
