@@ -39,6 +39,15 @@ Public Class Dialogos
         End Get
     End Property
 
+    ''' <summary>A user's click on a link or a control, through its own OnLinkClicked/OnClick.</summary>
+    Public Shared Sub Clic(c As Control)
+        If TypeOf c Is LinkLabel Then
+            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New LinkLabelLinkClickedEventArgs(CType(c, LinkLabel).Links(0))})
+        Else
+            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        End If
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         reloj.Stop()
         reloj.Dispose()

@@ -6,9 +6,6 @@ Imports MySql.Data.MySqlClient
 Public Class Empresas
     Private Shared ReadOnly Ajustes As JaldaRel.My.MySettings = JaldaRel.My.MySettings.Default
 
-    Private Shared Sub Clic(link As LinkLabel)
-        GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
-    End Sub
 
     Private Shared Function Escalar(sql As String) As Object
         Using cnn As New MySqlConnection("server=127.0.0.1;user id=jaldarel;password=jaldarel;port=3306")
@@ -33,7 +30,7 @@ Public Class Empresas
         Dim p = JaldaRel.My.MyProject.Forms.CFDi_Principal
         p.Show()
         Using d As New Dialogos With {.AlAbrir = Sub(f) Llenar(f, "jaldarel", "jr_i3_crear", "Empresa Norte")}
-            Clic(p.LinkLabel25)
+            Dialogos.Clic(p.LinkLabel25)
             Assert.Contains("La empresa se ha creado con éxito", d.Todo)
         End Using
         Assert.Equal(CLng(BaseDatos.Esquema().Split({"CREATE TABLE"}, StringSplitOptions.None).Length - 1), CLng(Escalar("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = 'jr_i3_crear'")))
@@ -66,14 +63,14 @@ Public Class Empresas
         AddHandler l.VisibleChanged, mostrar
         Try
             Using d As New Dialogos With {.Respuesta = DialogResult.Yes}
-                Assert.Throws(Of TargetInvocationException)(Sub() Clic(p.LinkLabel26))
+                Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(p.LinkLabel26))
                 Assert.Contains("Access denied", d.Todo)
                 Assert.EndsWith(";empresa=jr_i3_conexion|server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_i3_conexion;port=3306;rfc=;empresa=Sucursal Sur|", Ajustes.conexionDB)
                 detener = False
-                Clic(p.LinkLabel1)
+                Dialogos.Clic(p.LinkLabel1)
                 Assert.StartsWith("server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_i3_conexion;port=3306;rfc=AAA010101AAA;empresa=Empresa Editada|", Ajustes.conexionDB)
                 detener = True
-                Assert.Throws(Of TargetInvocationException)(Sub() Clic(p.LinkLabel28))
+                Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(p.LinkLabel28))
                 Assert.EndsWith(";empresa=Sucursal Sur|", Ajustes.conexionDB)
                 Assert.Equal(1, Ajustes.conexionDB.Count(Function(c) c = "|"c))
             End Using
@@ -94,11 +91,11 @@ Public Class Empresas
         Dim p = JaldaRel.My.MyProject.Forms.CFDi_Principal
         p.Show()
         Using d As New Dialogos
-            Clic(p.LinkLabel57)
+            Dialogos.Clic(p.LinkLabel57)
             Assert.Contains("Error de Inicio de sesión", d.Todo)
             Assert.False(p.Label92.Visible)
             General.licenciaActual = New General.DetalleArchivoLicencia With {.Estatus = General.EstatusLicencia.LicenciaValida, .Modo = "NORMAL", .SSPId = "CFDI", .RFC = "AAA010101AAA", .Licenciatario = "EMPRESA DEMO"}
-            Clic(p.LinkLabel57)
+            Dialogos.Clic(p.LinkLabel57)
             Assert.True(p.Label92.Visible)
             Assert.Contains("Administrador", p.Label4.Text)
         End Using

@@ -5,13 +5,6 @@ Imports HarmonyLib
 ''' <summary>The main window as the program starts it: login panel, company and station lists, login key; its session, licence, station, panel and link jobs.</summary>
 Public Class Principal
 
-    Private Shared Sub Clic(c As Control)
-        If TypeOf c Is LinkLabel Then
-            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New LinkLabelLinkClickedEventArgs(CType(c, LinkLabel).Links(0))})
-        Else
-            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        End If
-    End Sub
 
     ''' <summary>
     ''' While it lives, what the code hands to the system is recorded instead of done: Process.Start's
@@ -117,11 +110,11 @@ Public Class Principal
                 f.Button2.PerformClick()
                 Assert.True(f.PanelLogin.Visible)
                 Assert.False(f.panelPrincipal.Visible)
-                Clic(f.LinkLabel29)
+                Dialogos.Clic(f.LinkLabel29)
                 Assert.Equal(ConnectionState.Closed, General.ipcfdDB.State)
                 Assert.EndsWith("*** SIN INICAR OPERACION ***", f.Text)
                 Assert.Equal(3, d.Textos.Count)
-                Assert.Throws(Of TargetInvocationException)(Sub() Clic(f.LinkLabel23))
+                Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(f.LinkLabel23))
             End Using
         Finally
             f.Close()
@@ -160,7 +153,7 @@ Public Class Principal
                     f.Button1.PerformClick()
                     Assert.StartsWith("Ha ocurrido un error en la aplicación. Error de Inicio de sesión", d.Todo)
                     Assert.False(f.panelPrincipal.Visible)
-                    Clic(f.Button3)
+                    Dialogos.Clic(f.Button3)
                     Assert.Equal(If(licencia Is Nothing, "Licencia:" & vbCr & "No se encuentra el archivo de licencia.", "Licencia:" & vbCr & "La firma no es válida, el archivo de licencia ha sido alterado."), estado)
                 End Using
             Next
@@ -174,13 +167,13 @@ Public Class Principal
         Dim f = Abrir("jr_i9_estaciones")
         Try
             Using d As New Dialogos With {.Respuesta = DialogResult.Yes}, s As New Sistema
-                Clic(f.LinkLabel31)
+                Dialogos.Clic(f.LinkLabel31)
                 Assert.Contains("es la única registrada para la empresa", d.Todo)
                 f.TextBox8.Text = "caja2"
-                Clic(f.LinkLabel30)
+                Dialogos.Clic(f.LinkLabel30)
                 Assert.Contains("La estación de trabajo ha sido creada con los valores por defecto", d.Todo)
                 Assert.Equal("CAJA1,CAJA2", General.ejecutarSQLregresar("SELECT GROUP_CONCAT(DISTINCT estacion ORDER BY estacion) FROM valorsistemaestacion"))
-                Assert.Throws(Of TargetInvocationException)(Sub() Clic(f.LinkLabel31))
+                Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(f.LinkLabel31))
                 Assert.Equal("CAJA2", General.ejecutarSQLregresar("SELECT GROUP_CONCAT(DISTINCT estacion) FROM valorsistemaestacion"))
             End Using
         Finally
@@ -197,7 +190,7 @@ Public Class Principal
             f.Show()
             For Each menu As Tuple(Of LinkLabel, Panel) In {Tuple.Create(f.LinkLabel5, f.PanelVentas), Tuple.Create(f.LinkLabel4, f.PanelAyuda), Tuple.Create(f.LinkLabel6, f.PanelMantenimiento),
                                                              Tuple.Create(f.LinkLabel3, f.PanelOpManuales), Tuple.Create(f.LinkLabel16, f.PanelReportes), Tuple.Create(f.LinkLabel34, f.PanelProcesos)}
-                Clic(menu.Item1)
+                Dialogos.Clic(menu.Item1)
                 Assert.True(menu.Item2.Visible, menu.Item1.Text)
                 Assert.Equal(1, {f.PanelVentas, f.PanelAyuda, f.PanelMantenimiento, f.PanelOpManuales, f.PanelReportes, f.PanelProcesos, f.PanelLogin}.Count(Function(p) p.Visible))
             Next
@@ -215,17 +208,17 @@ Public Class Principal
         Try
             f.Show()
             Using d As New Dialogos, s As New Sistema
-                Clic(f.LinkLabel43)
+                Dialogos.Clic(f.LinkLabel43)
                 Assert.Equal({"http://distribuidor.example/", "mailto:ventas@distribuidor.example"}, Sistema.Abiertas)
                 For Each enlace As Control In {f.LinkLabel17, f.PictureBox5, f.LinkLabel18, f.PictureBox7, f.LinkLabel19, f.PictureBox8, f.LinkLabel38, f.PictureBox6,
                                                f.LinkLabel39, f.LinkLabel40, f.LinkLabel41, f.LinkLabel42, f.LinkLabel45, f.LinkLabel46}
                     Dim antes = Sistema.Abiertas.Count
-                    Clic(enlace)
+                    Dialogos.Clic(enlace)
                     Assert.Equal(antes + 1, Sistema.Abiertas.Count)
                 Next
                 Assert.Contains("http://get.adobe.com/es/reader/", Sistema.Abiertas)
                 Assert.Contains("www.sat.gob.mx", Sistema.Abiertas)
-                Clic(f.Label92)
+                Dialogos.Clic(f.Label92)
                 Assert.Equal("No es posible ejecutar la función de HOME, revise su conexión a Internet.", d.Todo)
             End Using
         Finally
