@@ -1166,6 +1166,7 @@ Partial Class CFDi_Principal
         Me.PanelMantenimiento.Controls.Add(Me.LinkLabel50)
         Me.PanelMantenimiento.Controls.Add(Me.LinkLabel49)
         Me.PanelMantenimiento.Controls.Add(Me.LinkLabel48)
+        Me.PanelMantenimiento.Controls.Add(Me.LinkLabel22)
         Me.PanelMantenimiento.Controls.Add(Me.Label49)
         Me.PanelMantenimiento.Controls.Add(Me.LinkLabel31)
         Me.PanelMantenimiento.Controls.Add(Me.LinkLabel30)
@@ -2717,7 +2718,7 @@ Partial Class CFDi_Principal
         Me.LinkLabel22.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel22.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel22.LinkColor = System.Drawing.SystemColors.HotTrack
-        Me.LinkLabel22.Location = New System.Drawing.Point(800, 124)
+        Me.LinkLabel22.Location = New System.Drawing.Point(262, 294)
         Me.LinkLabel22.Name = "LinkLabel22"
         Me.LinkLabel22.Size = New System.Drawing.Size(167, 16)
         Me.LinkLabel22.TabIndex = 8
@@ -2875,7 +2876,6 @@ Partial Class CFDi_Principal
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.LinkLabel37)
         Me.Controls.Add(Me.LinkLabel33)
-        Me.Controls.Add(Me.LinkLabel22)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle
         Me.MaximizeBox = False
         Me.Name = "CFDi_Principal"

@@ -108,13 +108,13 @@ Partial Class ajustes
         Me.LinkLabel1.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel1.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel1.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel1.Location = New System.Drawing.Point(0, 250)
+        Me.LinkLabel1.Location = New System.Drawing.Point(0, 262)
         Me.LinkLabel1.Name = "LinkLabel1"
-        Me.LinkLabel1.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel1.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel1.TabIndex = 22
         Me.LinkLabel1.TabStop = True
         Me.LinkLabel1.Text = "   Licencia de uso"
-        Me.LinkLabel1.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel1.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'Label1
         '
@@ -134,13 +134,13 @@ Partial Class ajustes
         Me.LinkLabel2.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel2.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel2.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel2.Location = New System.Drawing.Point(0, 210)
+        Me.LinkLabel2.Location = New System.Drawing.Point(0, 222)
         Me.LinkLabel2.Name = "LinkLabel2"
-        Me.LinkLabel2.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel2.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel2.TabIndex = 24
         Me.LinkLabel2.TabStop = True
         Me.LinkLabel2.Text = "   Estación de trabajo"
-        Me.LinkLabel2.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel2.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel3
         '
@@ -148,13 +148,13 @@ Partial Class ajustes
         Me.LinkLabel3.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel3.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel3.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel3.Location = New System.Drawing.Point(0, 90)
+        Me.LinkLabel3.Location = New System.Drawing.Point(0, 102)
         Me.LinkLabel3.Name = "LinkLabel3"
-        Me.LinkLabel3.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel3.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel3.TabIndex = 25
         Me.LinkLabel3.TabStop = True
         Me.LinkLabel3.Text = "   Datos de la empresa"
-        Me.LinkLabel3.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel3.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel4
         '
@@ -162,13 +162,13 @@ Partial Class ajustes
         Me.LinkLabel4.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel4.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel4.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel4.Location = New System.Drawing.Point(0, 130)
+        Me.LinkLabel4.Location = New System.Drawing.Point(0, 142)
         Me.LinkLabel4.Name = "LinkLabel4"
-        Me.LinkLabel4.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel4.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel4.TabIndex = 26
         Me.LinkLabel4.TabStop = True
         Me.LinkLabel4.Text = "   Certificado de Sello Digital"
-        Me.LinkLabel4.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel4.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel5
         '
@@ -176,13 +176,13 @@ Partial Class ajustes
         Me.LinkLabel5.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel5.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel5.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel5.Location = New System.Drawing.Point(0, 170)
+        Me.LinkLabel5.Location = New System.Drawing.Point(0, 182)
         Me.LinkLabel5.Name = "LinkLabel5"
-        Me.LinkLabel5.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel5.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel5.TabIndex = 27
         Me.LinkLabel5.TabStop = True
         Me.LinkLabel5.Text = "   Formato del PDF"
-        Me.LinkLabel5.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel5.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel6
         '
@@ -190,13 +190,13 @@ Partial Class ajustes
         Me.LinkLabel6.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel6.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel6.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel6.Location = New System.Drawing.Point(0, 290)
+        Me.LinkLabel6.Location = New System.Drawing.Point(0, 302)
         Me.LinkLabel6.Name = "LinkLabel6"
-        Me.LinkLabel6.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel6.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel6.TabIndex = 28
         Me.LinkLabel6.TabStop = True
         Me.LinkLabel6.Text = "   Correo electrónico"
-        Me.LinkLabel6.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel6.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel7
         '
@@ -204,13 +204,13 @@ Partial Class ajustes
         Me.LinkLabel7.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel7.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel7.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel7.Location = New System.Drawing.Point(0, 370)
+        Me.LinkLabel7.Location = New System.Drawing.Point(0, 382)
         Me.LinkLabel7.Name = "LinkLabel7"
-        Me.LinkLabel7.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel7.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel7.TabIndex = 29
         Me.LinkLabel7.TabStop = True
         Me.LinkLabel7.Text = "   Respaldos"
-        Me.LinkLabel7.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel7.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel8
         '
@@ -218,13 +218,13 @@ Partial Class ajustes
         Me.LinkLabel8.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel8.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel8.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel8.Location = New System.Drawing.Point(0, 410)
+        Me.LinkLabel8.Location = New System.Drawing.Point(0, 422)
         Me.LinkLabel8.Name = "LinkLabel8"
-        Me.LinkLabel8.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel8.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel8.TabIndex = 30
         Me.LinkLabel8.TabStop = True
         Me.LinkLabel8.Text = "   Dirección de Internet (FTP)"
-        Me.LinkLabel8.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel8.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'LinkLabel9
         '
@@ -232,13 +232,13 @@ Partial Class ajustes
         Me.LinkLabel9.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.LinkLabel9.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.LinkLabel9.LinkColor = System.Drawing.Color.WhiteSmoke
-        Me.LinkLabel9.Location = New System.Drawing.Point(0, 330)
+        Me.LinkLabel9.Location = New System.Drawing.Point(0, 342)
         Me.LinkLabel9.Name = "LinkLabel9"
-        Me.LinkLabel9.Size = New System.Drawing.Size(193, 40)
+        Me.LinkLabel9.Size = New System.Drawing.Size(193, 28)
         Me.LinkLabel9.TabIndex = 31
         Me.LinkLabel9.TabStop = True
         Me.LinkLabel9.Text = "   Preferencias e impresión"
-        Me.LinkLabel9.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.LinkLabel9.TextAlign = System.Drawing.ContentAlignment.TopLeft
         '
         'Button7
         '

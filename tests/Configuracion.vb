@@ -230,7 +230,22 @@ Public Class Configuracion
     Public Sub CertificadosAgregarEditarMostrar()
         Preparar("jr_i7_certs")
         General.dbRFC = "AAA010101AAA"
+        ' A user reaches the list from the main window: Administración, then its link in that panel.
+        Dim principal = Formas.CFDi_Principal
+        principal.Show()
+        Dialogos.Clic(principal.LinkLabel6)
+        Dim enlace = principal.LinkLabel22
+        Assert.True(enlace.Visible)
+        Assert.True(principal.ClientRectangle.Contains(principal.RectangleToClient(enlace.RectangleToScreen(enlace.ClientRectangle))))
+        Dim abierta As Form = Nothing
+        dialogos.AlAbrir = Sub(d)
+                               abierta = d
+                               d.DialogResult = DialogResult.Cancel
+                           End Sub
+        Dialogos.Clic(enlace)
         Dim f = Formas.CFDi_certificados
+        Assert.Same(f, abierta)
+        principal.Close()
         f.Show()
         dialogos.AlAbrir = Sub(d)
                                Dim m = CType(d, CFDi_modCertificados)
