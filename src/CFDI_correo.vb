@@ -31,7 +31,7 @@ Public Class CFDI_correo
                 TestMailMessage = Nothing
                 MsgBox("El correo electrónico de prueba ha sido enviado a la dirección electrónica: " & TextBox12.Text & ", revise la información del mensaje en la bandeja de entrada.", MsgBoxStyle.Information)
             Else
-                Dim smtpMail As New System.Net.Mail.SmtpClient()
+                Using smtpMail As New System.Net.Mail.SmtpClient()
                 smtpMail.Host = TextBox13.Text
                 ' TrackBar1 runs from 1 to 60 in steps of 10 seconds, and Timeout is in
                 ' milliseconds. For example, 10 gives 100000 ms, which is 1 minute 40 seconds, the
@@ -44,6 +44,7 @@ Public Class CFDI_correo
                 ' CheckBox6 sets EnableSsl here and is saved as mailAutenticacion.
                 smtpMail.EnableSsl = CheckBox6.Checked
                 Dim TestMailMessage As System.Net.Mail.MailMessage = New System.Net.Mail.MailMessage()
+                Try
                 ' The test message is sent to the sender's own address. MailAddress throws on an
                 ' empty or malformed one.
                 TestMailMessage.To.Add(TextBox12.Text)
@@ -51,10 +52,13 @@ Public Class CFDI_correo
                 TestMailMessage.Subject = TextBox17.Text
                 TestMailMessage.Body = TextBox18.Text
                 smtpMail.Send(TestMailMessage)
+                Finally
                 TestMailMessage.Dispose()
+                End Try
                 TestMailMessage = Nothing
 
                 MsgBox("El correo electrónico de prueba ha sido enviado a la dirección electrónica: " & TextBox12.Text & ", revise la información del mensaje en la bandeja de entrada.", MsgBoxStyle.Information)
+                End Using
             End If
         Catch ex As Exception
             General.errorLocal("Error al enviar el correo electrónico, revise la configuración.", ex)
