@@ -10,10 +10,10 @@ Public Class CFDI_datos_empresa
         Label24.Text = General.empresa.rfc
 
         ' Retenciones :
-        NumericUpDown2.Value = CInt(General.empresa.cfd_isr)
+        NumericUpDown2.Value = CDec(General.empresa.cfd_isr)
         ' NumericUpDown.Value must stay within Minimum and Maximum, 0 to 100 by default, or it
-        ' throws. CInt rounds to even, so 16.5 shows as 16.
-        NumericUpDown3.Value = CInt(General.empresa.cfd_iva)
+        ' throws. CDec keeps the fractional part of the rate.
+        NumericUpDown3.Value = CDec(General.empresa.cfd_iva)
 
         TextBox5.Text = General.empresa.regimen_fiscal
         ' A tipo that matches neither pair leaves the check box as it was.
