@@ -16,9 +16,9 @@ Public Class CFDi_Mantenimiento
     End Sub
 
     Private Function SaveFormData() As Boolean
-        ' Any failing step is skipped and the rest still runs, so this always returns True and the
-        ' dialog closes with OK.
-        On Error Resume Next
+        ' A failing step stops the save, reports the error and returns False, so the dialog
+        ' stays open.
+        On Error GoTo L0
 
         Me.Cursor = Cursors.WaitCursor
         Call establecervalorsistema("controlSeries", CheckBox2.Checked.ToString)
@@ -33,6 +33,11 @@ Public Class CFDi_Mantenimiento
 
         Call empresa.cargar(empresa.Sucursal.nombreEstacion)
         Return True
+
+L0:
+        Me.Cursor = Cursors.Default
+        errorLocal("Se generó un error al guardar la configuración.", Err.GetException)
+        Return False
     End Function
 
     Private Sub Mantenimiento_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
