@@ -372,9 +372,9 @@ Eliminar_Err:
             sw.Dispose()
 
         Catch ex As Exception
-            ' The Excel step still runs after this message and opens whatever .txt file exists
-            ' under that name.
+            ' The Excel step is skipped after this message.
             MsgBox("No es posible generar el archivo del reporte.", MsgBoxStyle.Exclamation, nombrePrograma)
+            Exit Sub
         End Try
 
         Try
