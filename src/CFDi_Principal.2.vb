@@ -15,12 +15,25 @@ Partial Public Class CFDi_Principal
 
             ' The NOT NULL columns carry defaults, so existing product rows get 0 here and '-' in
             ' codeBar when the column is added.
-            sql = "ALTER TABLE `producto` ADD COLUMN `datosExt` tinyint(3) NOT NULL DEFAULT 0 COMMENT '0 = sin valores Extra 1 = con valores extra de ancho y alto'; "
-            General.ejecutarSQL(sql)
-            sql = "ALTER TABLE `producto` ADD COLUMN `codeBar` varchar(50) NOT NULL DEFAULT '-' COMMENT 'Codigo de barras del producto'; "
-            General.ejecutarSQL(sql)
-            sql = "ALTER TABLE `producto` ADD COLUMN `descExt` text NULL COMMENT 'Texto extendido de las características del producto'; "
-            General.ejecutarSQL(sql)
+            ' Each column is added only when a probe on it fails, so a rerun skips columns already present.
+            Try
+                General.ejecutarSQL("SELECT datosExt FROM producto LIMIT 1")
+            Catch exCol As Exception
+                sql = "ALTER TABLE `producto` ADD COLUMN `datosExt` tinyint(3) NOT NULL DEFAULT 0 COMMENT '0 = sin valores Extra 1 = con valores extra de ancho y alto'; "
+                General.ejecutarSQL(sql)
+            End Try
+            Try
+                General.ejecutarSQL("SELECT codeBar FROM producto LIMIT 1")
+            Catch exCol As Exception
+                sql = "ALTER TABLE `producto` ADD COLUMN `codeBar` varchar(50) NOT NULL DEFAULT '-' COMMENT 'Codigo de barras del producto'; "
+                General.ejecutarSQL(sql)
+            End Try
+            Try
+                General.ejecutarSQL("SELECT descExt FROM producto LIMIT 1")
+            Catch exCol As Exception
+                sql = "ALTER TABLE `producto` ADD COLUMN `descExt` text NULL COMMENT 'Texto extendido de las características del producto'; "
+                General.ejecutarSQL(sql)
+            End Try
             ' The version row is written last, so it only moves to 3.3 after all three ALTER
             ' statements have run. UCASE lets the setting name match in any letter case.
             sql = "UPDATE valorsistema SET datosValor = '3.3' WHERE UCASE(nombreValor) = 'VERSIONBASEDATOS'"
@@ -482,6 +495,7 @@ Partial Public Class CFDi_Principal
     ''' </summary>
     Private Sub cargarEstaciones()
         Dim razon As String = ""
+        Dim cnnWeb As MySqlConnection = Nothing
 
         Try
 
@@ -495,7 +509,7 @@ Partial Public Class CFDi_Principal
             razon = razon.Substring(0, InStr(razon, ";rfc", CompareMethod.Text) - 1)
 
             'Creamos la conexión
-            Dim cnnWeb As New MySqlConnection(razon)
+            cnnWeb = New MySqlConnection(razon)
             cnnWeb.Open()
 
             'Buscamos si no tiene serie y no se actualizo nunca le asignamos una.
@@ -537,6 +551,8 @@ Partial Public Class CFDi_Principal
             ComboBox2.Items.Clear()
             ComboBox2.Items.Add(New ListItemData("No Configurada", 0))
             ComboBox2.SelectedIndex = 0
+        Finally
+            If cnnWeb IsNot Nothing Then cnnWeb.Dispose()
         End Try
 
     End Sub
