@@ -278,6 +278,7 @@ Partial Public Class CFDi_Principal
         Dim Id As Integer = -1
         Dim txt, folio, Serie As String
         Dim sSQL As String = ""
+        Dim timbrado As Boolean = False
         Serie = ""
         txt = ""
 
@@ -362,6 +363,7 @@ Partial Public Class CFDi_Principal
                 notas_previa = folio
                 GoTo error_exit
             End If
+            timbrado = True
 
             ' msg keeps whatever text stamping left in pasarela_error. It is added to the later
             ' error notes and shown in the success balloon.
@@ -398,6 +400,7 @@ Partial Public Class CFDi_Principal
                 End Try
             End If
 
+            txt = "El proceso de generación y timbrado del documento se completó con éxito, pero se generó un error al imprimir, enviar los correos electrónicos o copiar los archivos."
             Serie = ejecutarSQLregresar("SELECT serie FROM facturas WHERE Id = " & Id).ToString()
 
             If empresa.Sucursal.imprimirPDF Then
@@ -485,6 +488,9 @@ Partial Public Class CFDi_Principal
         Catch ex As Exception
             folio = txt
             notas_previa = folio
+            If timbrado Then
+                GoTo error_exit_xml
+            End If
             GoTo error_exit
         End Try
 
@@ -517,8 +523,8 @@ error_exit:
         End If
 
         Exit Sub
-' Reached when the invoice was stamped but its XML or PDF file could not be written. The invoice
-' keeps proceso = 3, and the notes explain why no mail or print was done.
+' Reached when the invoice was stamped but a later step (XML or PDF file, printing, mailing or
+' copying) failed. The invoice keeps proceso = 3, and the notes explain which stage failed.
 error_exit_xml:
         'envía un globo informativo con el resultado del proceso
         Dim tape2 As String
