@@ -143,7 +143,7 @@ Partial Public Class CFDi_Principal
                          "ENGINE=MyISAM AUTO_INCREMENT=12 DEFAULT CHARSET=latin1 COLLATE=latin1_spanish_ci COMMENT='Catálogo de Impuestos Locales';"
             ejecutarSQL(sqlcmd)
             ' factura holds the invoice ID, defaults to 0 and accepts NULL, and no key enforces
-            ' the link. importe is decimal(10,6), so it holds at most 9999.999999, and tasa keeps
+            ' the link. importe is decimal(15,6), like the invoice totals, and tasa keeps
             ' two decimals. The first Id is 37.
             sqlcmd = "CREATE TABLE `impuestoslocales` " & _
                         "(`Id` int(11) NOT NULL AUTO_INCREMENT," & _
@@ -151,7 +151,7 @@ Partial Public Class CFDi_Principal
                             "`tipo` varchar(10) COLLATE latin1_spanish_ci NOT NULL DEFAULT '' COMMENT 'Tipo de impuesto local RETENCION / TRASLADO'," & _
                             "`nombre` varchar(100) COLLATE latin1_spanish_ci NOT NULL DEFAULT '-' COMMENT 'Nombre del impuesto local'," & _
                             "`tasa` decimal(10,2) NOT NULL DEFAULT '0.00' COMMENT 'tasa del impuesto local'," & _
-                            "`importe` decimal(10,6) NOT NULL DEFAULT '0.000000' COMMENT 'importe del impuesto local'," & _
+                            "`importe` decimal(15,6) NOT NULL DEFAULT '0.000000' COMMENT 'importe del impuesto local'," & _
                         "PRIMARY KEY (`Id`)) " & _
                         "ENGINE=MyISAM AUTO_INCREMENT=37 DEFAULT CHARSET=latin1 COLLATE=latin1_spanish_ci;"
             ejecutarSQL(sqlcmd)
