@@ -238,7 +238,9 @@ Partial Public Class C_Mantenimiento
         TextBox14.Text = obtenervalorsistema(nom_estacion, "mailUsuario")
         TextBox15.Text = obtenervalorsistema(nom_estacion, "mailPassword")
         TextBox16.Text = obtenervalorsistema(nom_estacion, "mailPuerto")
-        TrackBar1.Value = obtenervalorsistema(nom_estacion, "mailEspera")
+        If obtenervalorsistema(nom_estacion, "mailEspera") <> "" Then
+            TrackBar1.Value = obtenervalorsistema(nom_estacion, "mailEspera")
+        End If
         ' Each TrackBar step stands for 10 seconds. For example, a value of 9 shows "1 minutos 30
         ' segundos". TrackBar1_Scroll uses the same formula.
         Label41.Text = (TrackBar1.Value \ 6).ToString & " minutos " & ((TrackBar1.Value Mod 6) * 10).ToString & " segundos"
@@ -301,7 +303,7 @@ Partial Public Class C_Mantenimiento
             MsgBox("La conexión a la base de datos se requiere.", _
                    MsgBoxStyle.Exclamation, _
                    nombrePrograma)
-
+            Return False
         End If
 
         Return True
@@ -343,6 +345,7 @@ Partial Public Class C_Mantenimiento
     End Sub
 
     Private Sub TextBox7_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox7.TextChanged
+        Dim anterior As Image = PictureBox1.Image
         Try
             ' The preview reloads on every keystroke, and a path that cannot be read clears it.
             ' Image.FromFile keeps the file open while the image is in use.
@@ -350,6 +353,9 @@ Partial Public Class C_Mantenimiento
         Catch ex As Exception
             PictureBox1.Image = Nothing
         End Try
+        If anterior IsNot Nothing Then
+            anterior.Dispose()
+        End If
 
     End Sub
 
