@@ -49,7 +49,7 @@ Partial Public Class Factura
             ' becomes 12.
             Me.folio = Convert.ToInt32(Me.NumericUpDown1.Value)
             ' Any non-Nothing result means the series and number are already used.
-            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie LIKE '" & Me.serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & Me.folio.ToString) IsNot Nothing Then
+            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie = '" & Me.serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & Me.folio.ToString) IsNot Nothing Then
                 MsgBox("Ya existe una factura con la serie y el folio de la factura que está intentando generar, cambie la serie o el folio a uno disponible para generar la factura.", MsgBoxStyle.Exclamation, nombrePrograma)
                 Return False
             End If
@@ -103,7 +103,7 @@ Partial Public Class Factura
             End If
             Me.serie = Me.TextBox1.Text
             Me.folio = Convert.ToInt32(Me.NumericUpDown1.Value)
-            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie LIKE '" & Me.serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & Me.folio.ToString) IsNot Nothing Then
+            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie = '" & Me.serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & Me.folio.ToString) IsNot Nothing Then
                 MsgBox("Ya existe un documento con la serie y el folio de la factura que está intentando generar, cambie la serie o el folio a uno disponible para generar el documento.", MsgBoxStyle.Exclamation, nombrePrograma)
                 Return False
             End If
