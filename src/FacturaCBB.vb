@@ -544,6 +544,7 @@ L0:
         If Not Generar_PDF(id_factura, serie) Then
 
             MsgBox("Se generó un error al crear el archivo PDF, el CFD y el XML se generó con éxito, no se envió ningún correo electrónico, trate de re-imprimir el archivo PDF, necesitará enviar los correos electrónicos de forma manual.", MsgBoxStyle.Exclamation, nombrePrograma)
+            Exit Sub
 
         Else
 
