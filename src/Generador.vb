@@ -149,8 +149,8 @@ Public Class Generador
         ' label, with a tighter 8-point leading.
         columna.setSimpleColumn(66, 600, 329, 646.5, 8.0F, Element.ALIGN_LEFT)
         strLinea = ": " & Trim(registro.Item("R_DM_calle").ToString & " " & _
-                        registro.Item("R_DM_noInterior").ToString & " " & _
-                        registro.Item("R_DM_noExterior").ToString & ", " & registro.Item("R_DM_colonia").ToString) & vbLf
+                        registro.Item("R_DM_noExterior").ToString & " " & _
+                        registro.Item("R_DM_noInterior").ToString & ", " & registro.Item("R_DM_colonia").ToString) & vbLf
 
         strLinea = strLinea & ": " & Trim(registro.Item("R_DM_localidad").ToString & " " & registro.Item("R_DM_municipio").ToString) & vbLf
         strLinea = strLinea & ": " & Trim(registro.Item("R_DM_estado").ToString & " " & _
@@ -748,12 +748,6 @@ Public Class Generador
                 datos_parte.Dispose()
                 datos_parte = Nothing
 
-                If Not IsDBNull(registro_tc.Item("CP_numero")) Then
-                    aduana = xmlDoc.CreateElement("CuentaPredial")
-                    aduana.SetAttribute("numero", registro_tc.Item("CP_numero").ToString)
-                    Concepto.AppendChild(aduana)
-                End If
-
                 Conceptos.AppendChild(Concepto)
             Next
 
@@ -803,8 +797,8 @@ Public Class Generador
 
             'Agrega los encabezados al documento XML
             xmlDoc.AppendChild(declaracionXml)
-            subRootNode_Emisor.AppendChild(ExpedidoEn)
             subRootNode_Emisor.AppendChild(DomicilioFiscal)
+            subRootNode_Emisor.AppendChild(ExpedidoEn)
 
             rootNode.AppendChild(subRootNode_Emisor)
             subRootNode_Receptor.AppendChild(Domicilio)
