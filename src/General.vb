@@ -641,7 +641,7 @@ L0:
 		Dim cmd As MySqlCommand
 
 		cmd = New MySqlCommand(textoSQL, ipcfdWEB)
-		If Not sostenerTransac Is Nothing Then cmd.Transaction = sostenerTransac
+		If Not sostenerTransac Is Nothing AndAlso sostenerTransac.Connection Is ipcfdWEB Then cmd.Transaction = sostenerTransac
 		cmd.ExecuteNonQuery()
 	End Sub
 
@@ -654,17 +654,18 @@ L0:
 	End Function
 
 	Public Sub empezarTransac()
-		On Error Resume Next
+		On Error GoTo 0
 
 		sostenerTransac = ipcfdDB.BeginTransaction
 	End Sub
 
 	Public Sub confirmarTransac()
-		On Error Resume Next
-
 		If sostenerTransac Is Nothing Then Exit Sub
-		sostenerTransac.Commit()
-		sostenerTransac = Nothing
+		Try
+			sostenerTransac.Commit()
+		Finally
+			sostenerTransac = Nothing
+		End Try
 	End Sub
 
 	Public Sub revertirTransac()
@@ -795,7 +796,7 @@ L0:
 	Public Function obtenervalorimagen(ByVal estacion As String, ByVal nombreValor As String) As System.Drawing.Image
 		Dim cmd As MySqlCommand
 		Dim textoSQL As String
-		Dim dr As MySqlDataReader
+		Dim dr As MySqlDataReader = Nothing
 
 		textoSQL = "SELECT archivo FROM archivos WHERE UCASE(estacion) = " & textoDB(UCase(estacion)) & " and UCASE(nombre) = " & textoDB(UCase(nombreValor))
 
@@ -809,6 +810,7 @@ L0:
 			End While
 			dr.Close()
 		Catch ex As Exception
+			If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
 			errorGeneral("Error al tratar de obtener un valor de configuración de archivo de la estación de trabajo. Revise la configuración de la estación de trabajo.", ex)
 			Return Nothing
 		End Try
@@ -833,7 +835,7 @@ L0:
 				textoSQL = "INSERT INTO archivos SET estacion = " & textoDB(estacion) & ", nombre = " & textoDB(nombreValor) & ", archivo = ?archivo"
 			End If
 			datosValor.Save(mstream, System.Drawing.Imaging.ImageFormat.Jpeg)
-			imagenSQL = mstream.GetBuffer
+			imagenSQL = mstream.ToArray
 			cmd = New MySqlCommand(textoSQL, ipcfdDB)
 			cmd.Parameters.AddWithValue("?archivo", imagenSQL)
 			If Not sostenerTransac Is Nothing Then cmd.Transaction = sostenerTransac
@@ -987,6 +989,7 @@ L0:
 			Case 13 : Num2TextUsd = "THIRTEEN"
 			Case 14 : Num2TextUsd = "FOURTEEN"
 			Case 15 : Num2TextUsd = "FIFTEEN"
+			Case 18 : Num2TextUsd = "EIGHTEEN"
 			Case Is < 20 : Num2TextUsd = Num2TextUsd(value - 10) & "TEEN"
 			Case 20 : Num2TextUsd = "TWENTY"
 			Case Is < 30 : Num2TextUsd = "TWENTY " & Num2TextUsd(value - 20)
@@ -1010,15 +1013,22 @@ L0:
 				If value Mod 1000 Then Num2TextUsd = Num2TextUsd & " AND " & Num2TextUsd(value Mod 1000)
 			Case 1000000 : Num2TextUsd = "ONE MILLION"
 			Case Is < 2000000 : Num2TextUsd = "ONE MILLION AND " & Num2TextUsd(value Mod 1000000)
-			Case Is < 1000000000000
+			Case Is < 1000000000
 				Num2TextUsd = Num2TextUsd(value \ 1000000) & " MILLION "
 				If (value - (value \ 1000000) * 1000000) <> 0 Then
 					Num2TextUsd = Num2TextUsd & " AND " & Num2TextUsd(value - (value \ 1000000) * 1000000)
 				End If
-			Case 1000000000000 : Num2TextUsd = "ONE BILLION"
-			Case Is < 2000000000000 : Num2TextUsd = "ONE BILLION AND " & Num2TextUsd(value - (value \ 1000000000000) * 1000000000000)
+			Case 1000000000 : Num2TextUsd = "ONE BILLION"
+			Case Is < 2000000000 : Num2TextUsd = "ONE BILLION AND " & Num2TextUsd(value Mod 1000000000)
+			Case Is < 1000000000000
+				Num2TextUsd = Num2TextUsd(value \ 1000000000) & " BILLION "
+				If (value Mod 1000000000) <> 0 Then
+					Num2TextUsd = Num2TextUsd & " AND " & Num2TextUsd(value Mod 1000000000)
+				End If
+			Case 1000000000000 : Num2TextUsd = "ONE TRILLION"
+			Case Is < 2000000000000 : Num2TextUsd = "ONE TRILLION AND " & Num2TextUsd(value - (value \ 1000000000000) * 1000000000000)
 			Case Else
-				Num2TextUsd = Num2TextUsd(value \ 1000000000000) & " BILLION "
+				Num2TextUsd = Num2TextUsd(value \ 1000000000000) & " TRILLION "
 				If (value - (value \ 1000000000000) * 1000000000000) <> 0 Then
 					Num2TextUsd = Num2TextUsd & " AND " & Num2TextUsd(value - (value \ 1000000000000) * 1000000000000)
 				End If
@@ -1137,6 +1147,7 @@ L0:
 			rstTemp = Nothing
 		Catch ex As Exception
 			maxMat = 0
+			errorGeneral("Error al tratar de cargar las reglas de impresión de la estación de trabajo.", ex)
 		End Try
 	End Sub
 
@@ -1197,7 +1208,7 @@ L0:
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'recordarModo','False');"
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'upload','False');"
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'replica','False');"
-			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'rutaAcrobat','C:\Program Files\Adobe\Reader 9.0\Reader\AcroRd32.exe');"
+			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'rutaAcrobat','C:\\Program Files\\Adobe\\Reader 9.0\\Reader\\AcroRd32.exe');"
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'mailAutenticacion','False');"
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'rutaLicencia','c:\\\\');"
 			textoSQL = textoSQL & " INSERT INTO valorsistemaestacion (estacion, nombreValor, datosValor) VALUES ('" & nombre & "', 'activarRespaldos','False');"
