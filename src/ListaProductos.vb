@@ -158,7 +158,7 @@ errplt:
             Exit Sub
         End If
 
-        If MsgBox("¿Realmente quiere eliminar el registro del producto " + ListView1.SelectedItems(0).Text + " | " + ListView1.SelectedItems(0).SubItems(0).Text + " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, General.nombrePrograma) <> MsgBoxResult.Yes Then
+        If MsgBox("¿Realmente quiere eliminar el registro del producto " + ListView1.SelectedItems(0).Text + " | " + ListView1.SelectedItems(0).SubItems(1).Text + " ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, General.nombrePrograma) <> MsgBoxResult.Yes Then
             Exit Sub
         End If
 
