@@ -263,7 +263,7 @@ Partial Module OP_CFD
         End If
         ' Trim runs on the whole joined line, so blank leading fields leave no stray space. With
         ' an empty street and number and colonia "Centro", the line is "Centro.".
-        phrase += Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noInterior").ToString & coma & registro("R_DM_colonia").ToString) & "." & vbLf
+        phrase += Trim(Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noExterior").ToString & " " & registro("R_DM_noInterior").ToString) & coma & registro("R_DM_colonia").ToString) & "." & vbLf
         ' Likewise, no comma goes between the town part and the state when localidad and municipio
         ' are both blank.
         If Trim(registro("R_DM_localidad").ToString) = "" And Trim(registro("R_DM_municipio").ToString) = "" Then
