@@ -39,9 +39,7 @@ Partial Module OP_CFD
             doc_var.add(img)
         Catch ex As System.Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.logoEmpresa, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            ' This leaves before anything else is drawn, so empiezaPartidas keeps whatever value
-            ' it had before.
-            Exit Sub
+            ' The rest of the header is still drawn without the logo.
         End Try
 
         ' ************************************
@@ -329,7 +327,7 @@ Partial Module OP_CFD
             coma = ", "
         End If
         ' Each address line ends in "." even when its fields are empty.
-        texto = Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noInterior").ToString & coma & registro("R_DM_colonia").ToString) & "." & vbLf
+        texto = Trim(Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noExterior").ToString & " " & registro("R_DM_noInterior").ToString) & coma & registro("R_DM_colonia").ToString) & "." & vbLf
         If Trim(registro("R_DM_localidad").ToString) = "" And Trim(registro("R_DM_municipio").ToString) = "" Then
             coma = ""
         Else
