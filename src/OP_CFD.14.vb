@@ -21,7 +21,6 @@ Partial Module OP_CFD
             doc_var.add(img)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         cb.closePathStroke()
