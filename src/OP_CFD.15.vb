@@ -193,6 +193,8 @@ Module OP_CFD
                             texto_partida = Format(CDec(drConcepto("cantidad").ToString), "#,##0.00#")
                         Case "VELSADEX"
                             texto_partida = Format(CDec(drConcepto("cantidad").ToString), "#,##0.0##")
+                        Case Else
+                            texto_partida = Format(CDec(drConcepto("cantidad").ToString), "#,##0.##")
                     End Select
                     Text.addText(New Phrase(0, texto_partida, Font))
                     Text.go()
@@ -277,10 +279,12 @@ Module OP_CFD
 
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
+                documento.close()
+                Continue For
             End Try
 
-            ' Runs even after an error in the Try block, and stores only the file name, without
-            ' the folder.
+            ' Runs only when the Try block finished without error, and stores only the file name,
+            ' without the folder.
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nom_arch_pdf & ".pdf") & " WHERE Id = " & par_Id
             General.ejecutarSQL(SQLtext)
 
