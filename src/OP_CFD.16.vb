@@ -214,9 +214,9 @@ Partial Module OP_CFD
 
         'Domicilio fiscal
         ct.setSimpleColumn(113, 500, 395, 730, 10, iTextSharp.text.Element.ALIGN_CENTER)
-        ' CInt throws if the exterior number is empty or not numeric, such as "12-A". The whole
-        ' header then fails after the boxes are drawn.
-        nota_2 = registro.Item("E_UF_calle").ToString & " " & CInt((registro.Item("E_UF_noExterior").ToString)).ToString & ", " & registro.Item("E_UF_colonia").ToString & vbLf & registro.Item("E_UF_municipio").ToString & ", " & registro.Item("E_UF_estado").ToString & ". C.P. " & registro.Item("E_UF_codigoPostal").ToString & "."
+        ' A whole-number exterior number is printed as an integer; any other text, such as "12-A",
+        ' is printed as it is.
+        nota_2 = registro.Item("E_UF_calle").ToString & " " & textoNoExterior(registro.Item("E_UF_noExterior").ToString) & ", " & registro.Item("E_UF_colonia").ToString & vbLf & registro.Item("E_UF_municipio").ToString & ", " & registro.Item("E_UF_estado").ToString & ". C.P. " & registro.Item("E_UF_codigoPostal").ToString & "."
         ct.addText(New iTextSharp.text.Phrase(0, nota_2, fuente_8B))
         ct.go()
 
@@ -282,4 +282,10 @@ Partial Module OP_CFD
         ' Without notes the final start is 618 - 50 - 2 - 50 = 516.
         empiezaPartidas -= ajusPagina
     End Sub
+
+    Private Function textoNoExterior(ByVal valor As String) As String
+        Dim numero As Integer
+        If Integer.TryParse(valor, numero) Then Return numero.ToString
+        Return valor
+    End Function
 End Module
