@@ -17,8 +17,7 @@ Partial Module OP_CFD
             doc_var.add(logo2)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' Returning here skips the boxes, totals, address footer, seal and amount in words.
-            Return
+            ' The rest of the page is still drawn without the extra image.
         End Try
         '''''''''''''''''''''''''''''''''
         cb.closePathStroke()
@@ -308,6 +307,7 @@ Partial Module OP_CFD
         For Each drw_c In REG_C.Rows
             serie = ""
             Dim div_doc As Document = New Document(PageSize.LETTER)
+            Dim generado As Boolean = False
             Try
                 ' A blank serie or "VACIO" gives "RFC_folio". Otherwise the name is
                 ' "RFC_serie_folio", e.g. "ABC_A_15.pdf".
@@ -416,7 +416,7 @@ Partial Module OP_CFD
                 If (columntext.getYLine - 2) < maxy + 40 Then
                     encabezado_mst(div_doc, cb, drw_c)
                     cuadro_mst(cb, 26, 31, 580, partidas)
-                    pie_pagina_bal(div_doc, cb, drw_c, writer)
+                    pie_pagina_mst(div_doc, cb, drw_c, writer)
                     div_doc.newPage()
                     encabezado_mst(div_doc, cb, drw_c)
                     cuadro_mst(cb, 26, maxy + 36, 580, partidas)
@@ -434,16 +434,19 @@ Partial Module OP_CFD
                 template_n.setFontAndSize(of1Bold, 6)
                 template_n.showText(writer.getPageNumber().ToString)
                 template_n.endText()
+                generado = True
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
             End Try
-            SQLtext = "UPDATE facturas SET pdf = " & textoDB(PDF & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If generado Then
+                SQLtext = "UPDATE facturas SET pdf = " & textoDB(PDF & ".pdf") & " WHERE Id = " & par_Id
+                ejecutarSQL(SQLtext)
+            End If
             div_doc.close()
             archivo_pdf = empresa.Sucursal.salida_PDF & PDF & ".pdf"
             ' The PDF opens in the default viewer only when this station's "mostrarPDF" setting is
             ' "TRUE", case-insensitive.
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
+            If generado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
                 System.Diagnostics.Process.Start(archivo_pdf)
             End If
         Next
