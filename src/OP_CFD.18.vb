@@ -35,9 +35,7 @@ Partial Module OP_CFD
             doc_var.Add(logotipo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' If the logo cannot be loaded, nothing else of the header is drawn and
-            ' empiezaPartidas keeps its previous value.
-            Exit Sub
+            ' If the logo cannot be loaded, the rest of the header is still drawn without it.
         End Try
         '**************************************************************
 
@@ -301,7 +299,7 @@ Partial Module OP_CFD
         End If
         ' The comma before colonia appears only when the street or a number field has text. An
         ' empty address still prints a lone ".".
-        texto = Trim(registro.Item("R_DM_calle").ToString & " " & registro.Item("R_DM_noInterior").ToString & direccion_V_A & registro.Item("R_DM_colonia").ToString) & (".") & ControlChars.Lf
+        texto = Trim(Trim(registro.Item("R_DM_calle").ToString & " " & registro.Item("R_DM_noExterior").ToString & " " & registro.Item("R_DM_noInterior").ToString) & direccion_V_A & registro.Item("R_DM_colonia").ToString) & (".") & ControlChars.Lf
         If Trim(registro.Item("R_DM_localidad").ToString) = "" And Trim(registro.Item("R_DM_municipio").ToString) = "" Then
             direccion_V_A = ""
         Else
@@ -385,14 +383,13 @@ Partial Module OP_CFD
         '**************************************************************
         Dim milogo As iTextSharp.text.Image
         Try
-            ' If the image fails, the footer stops here, so totals, chain and seal are not drawn.
+            ' If the image fails, the rest of the footer is still drawn without it.
             milogo = iTextSharp.text.Image.GetInstance(logoExtra)
             milogo.SetAbsolutePosition(26, 33.5)
             milogo.ScaleAbsolute(129.35, 71.86)
             doc_var.Add(milogo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         ' Colours are reset so the chain and seal boxes are stroked in the default colour.
