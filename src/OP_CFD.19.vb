@@ -214,6 +214,7 @@ Partial Module OP_CFD
 
             Dim doc_var As Document
             doc_var = New Document(PageSize.LETTER)
+            Dim pdf_generado As Boolean = False
 
             Try
                 Dim writer As PdfWriter
@@ -366,6 +367,7 @@ Partial Module OP_CFD
                 template_n.setFontAndSize(bf_fb, 6)
                 template_n.showText(writer.getPageNumber().ToString)
                 template_n.endText()
+                pdf_generado = True
 
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
@@ -374,14 +376,14 @@ Partial Module OP_CFD
             ' Only the file name is stored, without the output folder. The full path is kept in
             ' archivo_pdf.
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombre_archivo & ".pdf") & " WHERE Id = " & par_Id
-            Call ejecutarSQL(SQLtext)
+            If pdf_generado Then Call ejecutarSQL(SQLtext)
             ' The file is complete only after close, so it must come before Process.Start.
             doc_var.close()
 
             archivo_pdf = empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf"
 
             ' The setting is compared case-insensitively with "TRUE".
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
+            If pdf_generado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
                 Process.Start(archivo_pdf)
             End If
 
