@@ -109,7 +109,7 @@ Partial Module OP_CFD
                         SQLfacturas = SQLfacturas & construirSQL2("Pedido", "Tcanfac", "addTcanfac", XMLaddndea3.@Tcanfac, True, 2)
                         SQLfacturas = SQLfacturas & construirSQL2("Pedido", "Mail", "addMail", XMLaddndea3.@Mail, True, 2)
 
-                        monedaXML = XMLaddndea3.@currency.ToString()
+                        monedaXML = If(XMLaddndea3.@currency, monedaXML)
 
                         destinatariosAddenda = Trim(XMLaddndea3.@Mail)
 
