@@ -9,15 +9,15 @@ Partial Module OP_CFD
 #Region "wellemex"
     Public Sub terminacion_wellemex(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Try
-            ' If the image is missing, the message is shown and the sub returns. None of the
-            ' boxes, totals, seal or chain on this page is drawn then.
+            ' If the image is missing, the message is shown and the rest of the page is still
+            ' drawn without the image.
             Dim imagenExtra As Image = Image.getInstance(logoExtra)
             imagenExtra.setAbsolutePosition(24, 33.5)
             imagenExtra.scaleAbsolute(129.35, 71.86)
             doc_var.Add(imagenExtra)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Return 'si no puede encontrar la imágen
+            'si no puede encontrar la imágen se continúa sin ella
         End Try
 
         cb.setLineWidth(1.6)
@@ -198,6 +198,7 @@ Partial Module OP_CFD
             Dim re As Document
             Dim writer As PdfWriter
             Dim cb As PdfContentByte
+            Dim pdfGenerado As Boolean = False
             ' serie is ByRef. It is blanked for each record and then set to the record's serie, so
             ' the caller receives the serie of the last record processed.
             serie = ""
@@ -357,13 +358,16 @@ Partial Module OP_CFD
                 template_n.setFontAndSize(helb, 6)
                 template_n.showText(writer.getPageNumber.ToString)
                 template_n.endText()
+                pdfGenerado = True
 
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
             End Try
 
-            SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombreArchivoPDF & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If pdfGenerado Then
+                SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombreArchivoPDF & ".pdf") & " WHERE Id = " & par_Id
+                ejecutarSQL(SQLtext)
+            End If
 
             ' Closing the document finishes the file before it is opened below.
             re.close()
@@ -372,7 +376,7 @@ Partial Module OP_CFD
 
             ' The comparison ignores case. The file is opened with the viewer associated with .pdf
             ' on this station.
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper() = "TRUE" Then
+            If pdfGenerado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper() = "TRUE" Then
                 Process.Start(archivo_pdf)
             End If
         Next
@@ -383,15 +387,15 @@ Partial Module OP_CFD
 
     Public Sub encabezado_belvonia(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Try
-            ' If the logo is missing, the sub returns after the message. None of the header text
-            ' is drawn then.
+            ' If the logo is missing, the message is shown and the header text is still drawn
+            ' without the logo.
             Dim logotipo As Image = Image.getInstance(logoEmpresa)
             logotipo.setAbsolutePosition(17, 681)
             logotipo.scaleAbsolute(374.32, 99.211)
             doc_var.Add(logotipo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            Return 'si no puede encontrar la imágen
+            'si no puede encontrar la imágen se continúa sin ella
         End Try
 
         cb.setLineWidth(2)
