@@ -9,15 +9,14 @@ Partial Module OP_CFD
 
         'pasamos la imagen a la posicion solicitada
         Try
-            ' If the extra image cannot be loaded, the message is shown and nothing else on this
-            ' page (boxes, totals, seal, amount in words) is drawn.
+            ' If the extra image cannot be loaded, the message is shown and the rest of this
+            ' page (boxes, totals, seal, amount in words) is still drawn.
             Dim imagen As Image = Image.getInstance(logoExtra) 'se carga la imagen
             imagen.setAbsolutePosition(24, 33.5)
             imagen.scaleAbsolute(129.35, 71.86)
             doc_var.add(imagen)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         ' Strokes any pending path at 1.6 before the width drops to 0.6 for the seal and original
@@ -221,7 +220,7 @@ Partial Module OP_CFD
             ' receive the same file; column 2 is the number of copies and column 3 the printer.
             For i = 1 To maxMat
                 If matImpresoras(i, 1) = serie Then
-                    Dim oarchImiAcrobat As New Process
+                    Using oarchImiAcrobat As New Process
                     oarchImiAcrobat.StartInfo.FileName = rutaAcrobat
                     ' /t tells Acrobat to print the file to the given printer.
                     sArchvals = "/t " & Chr(34) & nomArchivo & Chr(34) & " " & Chr(34) & matImpresoras(i, 3) & Chr(34)
@@ -232,6 +231,7 @@ Partial Module OP_CFD
                     For j = 1 To CInt(matImpresoras(i, 2))
                         oarchImiAcrobat.Start()
                     Next
+                    End Using
                 End If
             Next
 
