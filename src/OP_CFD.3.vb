@@ -42,7 +42,11 @@ Partial Module OP_CFD
                 sql = textoDB(valor)
 
             Case 3 'Fecha-Tiempo
-                sql = fechaTiempoDB(valor.Substring(8, 2) + "-" + valor.Substring(5, 2) + "-" + valor.Substring(0, 4) + " " + valor.Substring(11, 8))
+                If String.IsNullOrEmpty(valor) And opcional = True Then
+                    sql = "NULL"
+                Else
+                    sql = fechaTiempoDB(valor.Substring(8, 2) + "-" + valor.Substring(5, 2) + "-" + valor.Substring(0, 4) + " " + valor.Substring(11, 8))
+                End If
                 If String.IsNullOrEmpty(sql) And opcional = False Then
                     cadenaError = "Error en la validación de tipos del dato: " + campo
                     Throw New ArgumentException("Dato inválido o fuera de rango")
