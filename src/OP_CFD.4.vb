@@ -532,14 +532,6 @@ Partial Module OP_CFD
                     TConceptoParte.Dispose()
                     TConceptoParte = Nothing
 
-
-                    If Not IsDBNull(dr("CP_numero")) Then
-                        E_InfoAduanera = doc.CreateElement("CuentaPredial")
-
-                        E_InfoAduanera.SetAttribute("numero", dr("CP_numero").ToString)
-                        E_Concepto.AppendChild(E_InfoAduanera)
-                    End If
-
                     E_Conceptos.AppendChild(E_Concepto)
 
 
@@ -690,6 +682,7 @@ Partial Module OP_CFD
 
 
             Else
+                dbInfo.Close()
                 Return False
             End If
 
@@ -701,6 +694,7 @@ Partial Module OP_CFD
         Catch ex As Exception
             ' Any exception is reported and turned into False. Database updates that already ran,
             ' such as the chain at 576, are not undone.
+            If dbInfo IsNot Nothing AndAlso Not dbInfo.IsClosed Then dbInfo.Close()
             General.errorLocal("Error en la aplicación.", ex)
 
             Return False
