@@ -511,12 +511,6 @@ Partial Module OP_CFD
                     tablaPartes.Dispose()
                     tablaPartes = Nothing
 
-                    If Not IsDBNull(rowConceptos("CP_numero")) Then
-                        xinfoAduanera = xDoc.CreateElement("CuentaPredial")
-                        xinfoAduanera.SetAttribute("numero", rowConceptos("CP_numero").ToString)
-                        xConcepto.AppendChild(xinfoAduanera)
-                    End If
-
                     xConceptos.AppendChild(xConcepto)
                 Next
                 tablaConceptos.Dispose()
@@ -687,12 +681,14 @@ Partial Module OP_CFD
             Else
                 ' No invoice row with this Id means no XML, no chain and no database update.
                 pasarela_error = "No es posible encontrar el registro del documento en la base de datos."
+                dbInfo.Close()
                 Return False
             End If
             dbInfo.Close()
             Return True
         Catch ex As Exception
             pasarela_error = "Error desconocido en el módulo de generación de PRE-XML."
+            If dbInfo IsNot Nothing AndAlso Not dbInfo.IsClosed Then dbInfo.Close()
             Return False
         End Try
     End Function
