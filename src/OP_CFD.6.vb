@@ -137,6 +137,7 @@ Partial Module OP_CFD
         Dim listado_certificados(num_a, 5)
         Dim num_certificados As Integer = 0
 
+        Try
         While cer.EndOfStream = False
             a = cer.ReadLine
             ' Contains finds the RFC anywhere in the line, not only in its own field.
@@ -151,8 +152,10 @@ Partial Module OP_CFD
                 listado_certificados(num_certificados, 5) = GetSubStr(a, "|", 5)
             End If
         End While
+        Finally
         cer.Close()
         cer.Dispose()
+        End Try
 
         Dim sel_cer As Integer = 3
         For i As Integer = 1 To num_certificados
@@ -179,9 +182,6 @@ Partial Module OP_CFD
             'no existe el certificado
             Return False
         End If
-
-        On Error Resume Next
-        Return False
     End Function
 
     ''' <summary>
@@ -240,6 +240,7 @@ Partial Module OP_CFD
 
 hubo_error:
         On Error Resume Next
+        If fols IsNot Nothing Then fols.Dispose()
         Return False
     End Function
 
@@ -292,6 +293,7 @@ hubo_error:
 
 hubo_error:
         On Error Resume Next
+        If fols IsNot Nothing Then fols.Dispose()
         Return False
     End Function
 
@@ -381,6 +383,7 @@ hubo_error:
             correo.Body = General.empresa.Sucursal.mailBody
             ' SendAsync only queues the message. True means it was handed to the client, not that
             ' it was delivered, and delivery errors never reach this Catch.
+            AddHandler smtp.SendCompleted, AddressOf correo_enviado
             smtp.SendAsync(correo, correo)
             Return True
         Catch ex As Exception
@@ -422,12 +425,18 @@ hubo_error:
             correo.From = New MailAddress(mailFrom, mailFromDisplay)
             correo.Subject = "Aviso de cancelación de CFD " & subjectExtra
             correo.Body = " Estimado cliente, se le informa que en nuestro sistema, se ha cancelado un comprobante fiscal digital a su nombre, se adjunta el archivo correspondiente a la cacelación."
+            AddHandler smtp.SendCompleted, AddressOf correo_enviado
             smtp.SendAsync(correo, correo)
             Return True
         Catch ex As Exception
             Return False
         End Try
     End Function
+
+    Private Sub correo_enviado(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
+        CType(e.UserState, MailMessage).Dispose()
+        CType(sender, SmtpClient).Dispose()
+    End Sub
 
     Public Function obtenerDestinatarios(ByVal Id As Long, ByVal modo As Integer) As String
         Try
