@@ -251,8 +251,8 @@ Partial Module OP_CFD
             renglon = Nothing
 
             ' Copies overwrite any staged file with the same name in dir_entrada\Upload.
-            My.Computer.FileSystem.CopyFile(archivo_xml, General.dir_entrada & "Upload\" & nombre & ".xml", True)
-            My.Computer.FileSystem.CopyFile(archivo_pdf, General.dir_entrada & "Upload\" & nombre & ".pdf", True)
+            My.Computer.FileSystem.CopyFile(arch_xml, General.dir_entrada & "Upload\" & nombre & ".xml", True)
+            My.Computer.FileSystem.CopyFile(arch_pdf, General.dir_entrada & "Upload\" & nombre & ".pdf", True)
 
         Catch ex As Exception
             Return False
@@ -274,13 +274,17 @@ Partial Module OP_CFD
 
         'guarda archivos xml y pdf en el portal web
         Try
-            ' Contenido is filled from arch_pdf before the lookup, and it is the only file this
-            ' method reads.
+            ' Contenido is filled from arch_pdf and ContenidoXml from arch_xml before the lookup.
             Dim archivo As New System.IO.FileStream(arch_pdf, IO.FileMode.Open, IO.FileAccess.Read)
             Dim Longitud As Long = archivo.Length
             Dim Contenido(Longitud - 1) As Byte
             archivo.Read(Contenido, 0, Longitud)
             archivo.Close()
+            Dim archivoXml As New System.IO.FileStream(arch_xml, IO.FileMode.Open, IO.FileAccess.Read)
+            Dim LongitudXml As Long = archivoXml.Length
+            Dim ContenidoXml(LongitudXml - 1) As Byte
+            archivoXml.Read(ContenidoXml, 0, LongitudXml)
+            archivoXml.Close()
 
             qry = "SELECT * FROM facturas" & " WHERE facturas.Id = " & Id
             Dim tabla As DataTable
@@ -326,7 +330,7 @@ Partial Module OP_CFD
             comando.Parameters.AddWithValue("@sl_refe", refe1)
             ' fecha goes in as a typed parameter rather than through fechaDB.
             comando.Parameters.AddWithValue("@fecha", fecha)
-            comando.Parameters.AddWithValue("@contenido", Contenido)
+            comando.Parameters.AddWithValue("@contenido", ContenidoXml)
             comando.Parameters.AddWithValue("@tipo", "application/octect-stream")
             comando.Parameters.AddWithValue("@enviado", 1)
             comando.ExecuteNonQuery()
@@ -365,7 +369,7 @@ Partial Module OP_CFD
         Dim numcli As String = ""
         Dim refe1 As String = ""
         Dim folio, tipomov, referencia As String
-        Dim comando2 As MySql.Data.MySqlClient.MySqlCommand
+        Dim comando2 As MySql.Data.MySqlClient.MySqlCommand = Nothing
 
         ' The file is read before the Try, so a missing or locked PDF throws to the caller instead
         ' of returning False.
@@ -413,6 +417,11 @@ Partial Module OP_CFD
             comando2.ExecuteNonQuery()
         Catch ex As Exception
             Return False
+        Finally
+            If comando2 IsNot Nothing Then
+                comando2.Dispose()
+            End If
+            General.ipcfdWEB.Close()
         End Try
         Return True
     End Function
