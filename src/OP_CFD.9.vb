@@ -286,10 +286,15 @@ Partial Module OP_CFD
 
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
+                Try
+                    document.close()
+                Catch
+                End Try
+                Continue For
             End Try
 
-            ' Only the file name is stored, without the output folder. This runs after the
-            ' Try/Catch, whatever the outcome.
+            ' Only the file name is stored, without the output folder. This runs only when the
+            ' Try block above completed.
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(archivo_nom & ".pdf") & " WHERE Id = " & par_Id
             ejecutarSQL(SQLtext)
 
