@@ -37,6 +37,7 @@ Partial Module OP_CFDI
         For Each facturarow In tabla_factura.Rows
 
             Dim docGeneraPDF As New Document(PageSize.LETTER)
+            Dim pdfCorrecto As Boolean = True
             Try
                 ' A blank serie or the literal "VACIO" leaves the serie out of the file name,
                 ' giving RFC_folio instead of RFC_serie_folio.
@@ -271,12 +272,15 @@ Partial Module OP_CFDI
 
             Catch ex As Exception
                 pasarela_error = "Error al generar el archivo PDF"
+                pdfCorrecto = False
             End Try
 
-            ' The file name is stored after the Try block, so it is written whether or not
-            ' generation raised an error.
-            SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombre_archivo & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            ' The file name is stored after the Try block, and only when generation raised no
+            ' error.
+            If pdfCorrecto Then
+                SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombre_archivo & ".pdf") & " WHERE Id = " & par_Id
+                ejecutarSQL(SQLtext)
+            End If
 
             ' The PDF is complete only after close. The path and the optional viewer launch come
             ' after it.
@@ -284,7 +288,7 @@ Partial Module OP_CFDI
 
             OP_CFD.archivo_pdf = destino_PDF + nombre_archivo + ".pdf"
 
-            If empresa.Sucursal.pdf_mostrarPDF Then System.Diagnostics.Process.Start(OP_CFD.archivo_pdf)
+            If pdfCorrecto AndAlso empresa.Sucursal.pdf_mostrarPDF Then System.Diagnostics.Process.Start(OP_CFD.archivo_pdf)
         Next
 
         tabla_factura.Dispose()
