@@ -184,6 +184,7 @@ Partial Module OP_CFDI
 
             ' Creamos el documento.
             Dim doc_var As Document = New Document(PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
 
             Try
                 ' A blank serie or "VACIO" yields RFC_folio. Otherwise the name is
@@ -501,18 +502,21 @@ Partial Module OP_CFDI
                 template_n.setFontAndSize(bf, 6)
                 template_n.showText(writer.getPageNumber.ToString)
                 template_n.endText()
+                pdfGenerado = True
 
             Catch ex As Exception
-                ' Any failure, including CDec on a null total, only sets pasarela_error. The
-                ' UPDATE, close and open below still run.
+                ' Any failure, including CDec on a null total, sets pasarela_error. The close below
+                ' still runs; the UPDATE and the opening are skipped.
                 pasarela_error = "Error al generar el archivo PDF"
             End Try
 
             '****************************************************************
             ' Actualizamos el registro para indicar donde esta almacenado el PDF
             '****************************************************************
-            SQLtext = "UPDATE facturas SET pdf = " & textoDB(archivo_salida & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If pdfGenerado Then
+                SQLtext = "UPDATE facturas SET pdf = " & textoDB(archivo_salida & ".pdf") & " WHERE Id = " & par_Id
+                ejecutarSQL(SQLtext)
+            End If
 
             ' Closing writes and closes the file, so this must happen before Process.Start hands
             ' it to the viewer.
@@ -521,7 +525,7 @@ Partial Module OP_CFDI
             ' Mostar en IExploere la factura en formato PDF
             '****************************************************************
             archivo_pdf = empresa.Sucursal.salida_PDF + archivo_salida & ".pdf"
-            If empresa.Sucursal.pdf_mostrarPDF Then System.Diagnostics.Process.Start(archivo_pdf)
+            If pdfGenerado AndAlso empresa.Sucursal.pdf_mostrarPDF Then System.Diagnostics.Process.Start(archivo_pdf)
 
         Next
 
