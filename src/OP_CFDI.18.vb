@@ -58,6 +58,7 @@ Partial Module OP_CFDI
         'Iniciamos la informacion de la factura
         For Each Dr_Factura In Dt_Factura.Rows
             documento = New Document(PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
             Try
                 ' Inicializamos los datos de la factura
                 If Trim(Dr_Factura.Item("serie").ToString) = "" Or Dr_Factura.Item("serie").ToString = "VACIO" Then
@@ -291,21 +292,24 @@ Partial Module OP_CFDI
                 template_n.setFontAndSize(base_Helvetica_Bold, 6)
                 template_n.showText(writer.getPageNumber.ToString)
                 template_n.endText()
+                pdfGenerado = True
             Catch ex As Exception
-                ' Any failure while building, including CDec on a null total, only sets this
-                ' message. The name update, close and optional opening below still run.
+                ' Any failure while building, including CDec on a null total, sets this message.
+                ' The close below still runs; the name update and the opening are skipped.
                 General.pasarela_error = "Error al generar el archivo PDF"
             End Try
 
             ' Terminado el pdf. Inserta el archivo en la base de datos
-            SQLtext = "UPDATE facturas SET pdf = " + General.textoDB(archivo_pdf + ".pdf") + " WHERE Id = " & par_Id
-            General.ejecutarSQL(SQLtext)
+            If pdfGenerado Then
+                SQLtext = "UPDATE facturas SET pdf = " + General.textoDB(archivo_pdf + ".pdf") + " WHERE Id = " & par_Id
+                General.ejecutarSQL(SQLtext)
+            End If
 
             ' The document must be closed before Process.Start, or the file is not complete.
             documento.close()
             OP_CFD.archivo_pdf = General.empresa.Sucursal.salida_PDF + archivo_pdf + ".pdf"
 
-            If General.empresa.Sucursal.pdf_mostrarPDF Then
+            If pdfGenerado AndAlso General.empresa.Sucursal.pdf_mostrarPDF Then
                 Process.Start(OP_CFD.archivo_pdf)
             End If
         Next
