@@ -595,6 +595,7 @@ Partial Module OP_CFDI
                 seriefol = nom_rfc & "_" & ser_fol & True_folio
 
             Else
+                dbInfo.Close()
                 pasarela_error = "No es posible encontrar el registro del documento en la base de datos."
                 Return False
             End If
@@ -603,7 +604,7 @@ Partial Module OP_CFDI
             Return True
 
         Catch ex As Exception
-            pasarela_error = "Error desconocido en el módulo de generación de PRE-XML."
+            If dbInfo IsNot Nothing AndAlso Not dbInfo.IsClosed Then dbInfo.Close()
             Return False
         End Try
 
