@@ -173,26 +173,37 @@ Partial Module OP_CFDI
             Return True
 
         Catch ex As Exception
+            mysqlconx.Close()
             Return False
         End Try
     End Function
 
     Public Function generaPDFcfdi(ByVal folio As Long, ByRef serie As String) As Boolean
+        pasarela_error = ""
         Select Case empresa.Sucursal.pdf_formato
             Case "Estándar"
                 Genera_PDF_base_CFDi(folio, serie)
             Case "Estado de Cuenta"
                 Genera_PDF_altefen_CFDi(folio, serie)
         End Select
+        If pasarela_error <> "" Then
+            Return False
+        End If
+        Return True
     End Function
 
     Public Function generaPDFcfdi_cotiza(ByVal folio As Long, ByRef serie As String) As Boolean
+        pasarela_error = ""
         Select Case empresa.Sucursal.pdf_formato
             Case "Estándar"
                 Genera_PDF_base_CFDi_cotiza(folio, serie)
             Case "Estado de Cuenta"
                 Genera_PDF_base_CFDi_cotiza(folio, serie)
         End Select
+        If pasarela_error <> "" Then
+            Return False
+        End If
+        Return True
     End Function
 
     ''' <summary>
