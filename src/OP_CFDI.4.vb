@@ -59,6 +59,7 @@ Partial Module OP_CFDI
 
         For Each fila_encab In encabezados.Rows
             Dim documento As New Document(PageSize.LETTER)
+            Dim pdf_generado As Boolean = False
             Try
 
                 ' A blank serie or the word VACIO drops the serie from the name. For example,
@@ -316,6 +317,7 @@ Partial Module OP_CFDI
                 template_n.showText(writer.getPageNumber.ToString())
                 template_n.endText()
                 ' Vaciamos el Template 1
+                pdf_generado = True
 
             Catch ex As Exception
                 ' Errors only set General.pasarela_error, and the loop goes on to the next
@@ -323,16 +325,18 @@ Partial Module OP_CFDI
                 General.pasarela_error = "Error al generar el archivo PDF"
             End Try
 
-            ' This is outside the Try, so the file name is saved and the document closed whether
-            ' or not drawing succeeded.
-            SQLtext = "UPDATE facturas SET pdf = " & General.textoDB(nombreArchivoPDF & ".pdf") & " WHERE Id = " & par_Id
-            General.ejecutarSQL(SQLtext)
+            ' This is outside the Try, so the document is closed whether or not drawing
+            ' succeeded. The file name is saved only when drawing succeeded.
+            If pdf_generado Then
+                SQLtext = "UPDATE facturas SET pdf = " & General.textoDB(nombreArchivoPDF & ".pdf") & " WHERE Id = " & par_Id
+                General.ejecutarSQL(SQLtext)
+            End If
 
             documento.close()
 
             OP_CFD.archivo_pdf = General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf"
 
-            If General.empresa.Sucursal.pdf_mostrarPDF = True Then
+            If pdf_generado AndAlso General.empresa.Sucursal.pdf_mostrarPDF = True Then
                 ' Opens the file with the program Windows associates with PDF.
                 Process.Start(OP_CFD.archivo_pdf)
             End If
