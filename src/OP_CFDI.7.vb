@@ -50,6 +50,7 @@ Partial Module OP_CFDI
 
             'StartDocument 
             Dim doc As New Document(PageSize.LETTER)
+            Dim generado As Boolean = False
 
             Try
 
@@ -293,20 +294,24 @@ Partial Module OP_CFDI
                 template_n.showText(w.getPageNumber.ToString)
                 template_n.endText()
 
+                generado = True
+
             Catch ex As Exception
-                ' An exception only sets pasarela_error. The record is still updated, the document
-                ' closed and the file optionally opened below.
+                ' An exception only sets pasarela_error. The document is still closed below, but
+                ' the record is not updated and the file is not opened.
                 pasarela_error = "Error al generar el archivo PDF"
             End Try
 
             ' The stored name includes ".pdf" but not the output folder.
-            SQLtext = "UPDATE facturas SET pdf = " & textoDB(NomArchPDF & ".pdf") & " WHERE Id = " & par_Id
-            General.ejecutarSQL(SQLtext)
+            If generado Then
+                SQLtext = "UPDATE facturas SET pdf = " & textoDB(NomArchPDF & ".pdf") & " WHERE Id = " & par_Id
+                General.ejecutarSQL(SQLtext)
+            End If
 
             doc.close()
 
             OP_CFD.archivo_pdf = empresa.Sucursal.salida_PDF & NomArchPDF & ".pdf"
-            If empresa.Sucursal.pdf_mostrarPDF = True Then
+            If generado And empresa.Sucursal.pdf_mostrarPDF = True Then
                 System.Diagnostics.Process.Start(OP_CFD.archivo_pdf)
             End If
         Next
