@@ -22,12 +22,12 @@ Public Class Preferencias
     End Sub
 
     ''' <summary>
-    ''' With On Error Resume Next, a failing assignment is skipped and the rest still run, so every
-    ''' path reaches Return True.
+    ''' A failing assignment stops the save, restores the cursor and returns False, so the dialog
+    ''' stays open.
     ''' </summary>
     Private Function SaveFormData() As Boolean
 
-        On Error Resume Next
+        On Error GoTo L0
 
         Me.Cursor = Windows.Forms.Cursors.WaitCursor
 
@@ -77,6 +77,10 @@ Public Class Preferencias
         Me.Cursor = Windows.Forms.Cursors.Default
 
         Return True
+L0:
+        Me.Cursor = Windows.Forms.Cursors.Default
+        errorLocal("Error al guardar las preferencias.", Err.GetException)
+        Return False
 
     End Function
 
@@ -116,6 +120,7 @@ Public Class Preferencias
             CheckBox4.Checked = CType(obtenervalorsistema(nom_estacion, "adjuntarFolio"), Boolean)
             CheckBox3.Checked = CType(obtenervalorsistema(nom_estacion, "imprimirPDF"), Boolean)
             CheckBox6.Checked = CType(obtenervalorsistema(nom_estacion, "recordarModo"), Boolean)
+            CheckBox7.Checked = CType(obtenervalorsistema(nom_estacion, "preciosConIva"), Boolean)
         End If
 
         ' Setting CheckBox3.Checked raises CheckedChanged only when the value changes, so the
@@ -174,7 +179,7 @@ Public Class Preferencias
         If ListView1.Items.Count = 0 Then
             LinkLabel2.Enabled = False
         Else
-            LinkLabel2.Enabled = True
+            LinkLabel2.Enabled = CheckBox3.Checked
         End If
 
         Exit Sub
