@@ -89,6 +89,8 @@ Public Class ReporteMensual
         ' A trailing backslash is added because file names are appended to this folder text
         ' directly.
         TextBox4.Text = FolderBrowserDialog1.SelectedPath & "\"
+        FileSystemWatcher1.Path = TextBox4.Text
+        refreshArchivos()
 
     End Sub
 
@@ -101,6 +103,8 @@ Public Class ReporteMensual
         If FolderBrowserDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then Return
 
         TextBox1.Text = FolderBrowserDialog1.SelectedPath & "\"
+        FileSystemWatcher2.Path = TextBox1.Text
+        refreshArchivos()
     End Sub 
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -236,6 +240,11 @@ Public Class ReporteMensual
         ' File name is "1" + upper-case RFC + two-digit month + year. For example, RFC
         ' AAA010101AAA and March 2010 give 1AAA010101AAA032010.txt. An existing file with that
         ' name is overwritten.
+        If TextBox4.Text = "" OrElse Not System.IO.Directory.Exists(TextBox4.Text) Then
+            MsgBox("Seleccione una carpeta para los archivos de formato TXT antes de continuar.", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, nombrePrograma)
+            Exit Sub
+        End If
+
         stream = New System.IO.StreamWriter(TextBox4.Text & "1" & dbRFC.ToUpper & Format(ComboBox1.SelectedIndex + 1, "00") & Convert.ToInt32(NumericUpDown1.Value).ToString & ".txt")
 
         Try
@@ -355,7 +364,9 @@ Public Class ReporteMensual
                 RegistroTxt = RegistroTxt & fact("R_rfc").ToString & "|"
 
                 If Not IsDBNull(fact("serie")) Then
-                    RegistroTxt = RegistroTxt & fact("serie").ToString
+                    If fact("serie").ToString <> "VACIO" Then
+                        RegistroTxt = RegistroTxt & fact("serie").ToString
+                    End If
                 End If
 
                 RegistroTxt = RegistroTxt & "|" & fact("folio").ToString & "|"
