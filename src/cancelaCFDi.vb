@@ -15,14 +15,14 @@ Public Class cancelaCFDi
 
     Dim E_user As String
     Dim E_password As String
-    Dim UUIDLista(10) As String
+    Dim UUIDLista(0) As String
     Public cadError As String
 
     Public Sub New(ByVal emisor As String, ByVal contraseña As String)
 
         Me.E_user = emisor
         Me.E_password = contraseña
-        Me.UUIDLista(1) = ""
+        Me.UUIDLista(0) = ""
 
     End Sub
 
