@@ -65,6 +65,15 @@ Public Class cargarXML
         'leer documento en XElement
         Dim factura As XElement = XElement.Load(rutaArchivo.Text)
 
+        'dimensionar las matrices según el número de elementos del documento
+        Dim maxElementos As Integer = factura.DescendantsAndSelf().Count() + 1
+        ReDim mat_conceptos(maxElementos)
+        ReDim mat_informacionaduanera(maxElementos, 2)
+        ReDim mat_parte(maxElementos, 2)
+        ReDim mat_informacionaduaneraparte(maxElementos, 2)
+        ReDim mat_retencion(maxElementos)
+        ReDim mat_traslados(maxElementos)
+
         Try
 
             General.cadenaError = "Error en la extración de datos del archivo XML. Posible error en sintaxis"
@@ -83,7 +92,7 @@ Public Class cargarXML
             SQLfacturas &= construirSQL("Comprobante", "condicionesDePago", "condicionesDePago", factura.@condicionesDePago, True, 2, 0, 0)
             SQLfacturas &= construirSQL("Comprobante", "subTotal", "subTotal", factura.@subTotal, False, 6, 0, 0)
             SQLfacturas &= construirSQL("Comprobante", "descuento", "descuento", factura.@descuento, True, 6, 0, 0)
-            SQLfacturas &= construirSQL("Comprobante", "motivoDescuento", "motivoDescuento", factura.@motivoDescuento, True, 6, 0, 0)
+            SQLfacturas &= construirSQL("Comprobante", "motivoDescuento", "motivoDescuento", factura.@motivoDescuento, True, 2, 0, 0)
             SQLfacturas &= construirSQL("Comprobante", "total", "total", factura.@total, False, 6, 0, 0)
             SQLfacturas &= construirSQL("Comprobante", "metodoDePago", "metodoDePago", factura.@metodoDePago, True, 2, 0, 0)
             SQLfacturas &= construirSQL("Comprobante", "tipoDeComprobante", "tipoDeComprobante", factura.@tipoDeComprobante, False, 2, 0, 0)
@@ -256,6 +265,7 @@ Public Class cargarXML
 
         TextBox1.Text &= Environment.NewLine & Environment.NewLine & SQLfacturas
         TextBox1.Text &= Environment.NewLine & Environment.NewLine
+        guardar.Enabled = True
     End Sub
 
     Private Function construirSQL(ByVal nodo As String, ByVal atributo As String, ByVal campo As String, ByVal valor As String, ByVal opcional As Boolean, ByVal tipo As Integer, ByVal min As Integer, ByVal max As Integer) As String
@@ -305,6 +315,7 @@ Public Class cargarXML
 
                 retorno = General.textoDB(valor)
             Case 3
+                General.cadenaError = "Error en la validación de tipos del dato: " & campo
                 retorno = General.fechaTiempoDB(valor.Substring(8, 2) & "-" & valor.Substring(5, 2) & "-" & valor.Substring(0, 4) & " " & valor.Substring(11, 8))
                 If String.IsNullOrEmpty(retorno) And Not opcional Then
                     General.cadenaError = "Error en la validación de tipos del dato: " & campo
@@ -349,10 +360,11 @@ Public Class cargarXML
 
     Private Sub guardar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles guardar.Click
         Dim i, idFactura As Integer
+        Dim sentencia As String
         'matriz para almacenar los id creados para los conceptos
-        Dim iConceptos(100) As Integer
+        Dim iConceptos(max_conceptos) As Integer
         'matriz para almacenar los id creados para las partes
-        Dim iParte(100) As Integer
+        Dim iParte(max_parte) As Integer
 
         'mensaje de error a mostrar si falla la grabación
         General.cadenaError = "Error al tratar de grabar datos en la base de datos"
@@ -369,9 +381,9 @@ Public Class cargarXML
             'capturar los conceptos
             For i = 1 To max_conceptos
                 'limpiar supresor de valores nulos de la información capturada
-                mat_conceptos(i) = mat_conceptos(i).Substring(0, mat_conceptos(i).Length - 2)
-                mat_conceptos(i) = "INSERT INTO conceptos SET idfactura = " & CStr(idFactura) & ", " & mat_conceptos(i)
-                General.ejecutarSQL(mat_conceptos(i))
+                sentencia = mat_conceptos(i).Substring(0, mat_conceptos(i).Length - 2)
+                sentencia = "INSERT INTO conceptos SET idfactura = " & CStr(idFactura) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
                 'obtengo el identificador del concepto generado
                 iConceptos(i) = CInt(General.ejecutarSQLregresar("SELECT last_insert_id()"))
             Next
@@ -379,17 +391,17 @@ Public Class cargarXML
             'capturar la información aduanera de los conceptos
             For i = 1 To max_informacionaduanera
                 'limpiar supresor de valores nulos de la información capturada
-                mat_informacionaduanera(i, 2) = mat_informacionaduanera(i, 2).Substring(0, mat_informacionaduanera(i, 2).Length - 2)
-                mat_informacionaduanera(i, 2) = "INSERT INTO informacionaduanera SET idConceptos = " & CStr(iConceptos(CInt(mat_informacionaduanera(i, 1)))) & ", " & mat_informacionaduanera(i, 2)
-                General.ejecutarSQL(mat_informacionaduanera(i, 2))
+                sentencia = mat_informacionaduanera(i, 2).Substring(0, mat_informacionaduanera(i, 2).Length - 2)
+                sentencia = "INSERT INTO informacionaduanera SET idConceptos = " & CStr(iConceptos(CInt(mat_informacionaduanera(i, 1)))) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
             Next
 
             'capturar las diferentes partes
             For i = 1 To max_parte
                 'limpiar supresor de valores nulos de la información capturada
-                mat_parte(i, 2) = mat_parte(i, 2).Substring(0, mat_parte(i, 2).Length - 2)
-                mat_parte(i, 2) = "INSERT INTO parte SET idconceptos = " & CStr(iConceptos(CInt(mat_parte(i, 1)))) & ", " & mat_parte(i, 2)
-                General.ejecutarSQL(mat_parte(i, 2))
+                sentencia = mat_parte(i, 2).Substring(0, mat_parte(i, 2).Length - 2)
+                sentencia = "INSERT INTO parte SET idconceptos = " & CStr(iConceptos(CInt(mat_parte(i, 1)))) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
                 'obtengo el identificador de la parte generado
                 iParte(i) = CInt(General.ejecutarSQLregresar("SELECT last_insert_id()"))
             Next
@@ -397,29 +409,30 @@ Public Class cargarXML
             'capturar la información aduanera de las partes
             For i = 1 To max_informacionaduaneraparte
                 'limpiar supresor de valores nulos de la información capturada
-                mat_informacionaduaneraparte(i, 2) = mat_informacionaduaneraparte(i, 2).Substring(0, mat_informacionaduaneraparte(i, 2).Length - 2)
-                mat_informacionaduaneraparte(i, 2) = "INSERT INTO informacionaduaneraparte SET idParte = " & CStr(iParte(CInt(mat_informacionaduaneraparte(i, 1)))) & ", " & mat_informacionaduaneraparte(i, 2)
-                General.ejecutarSQL(mat_informacionaduaneraparte(i, 2))
+                sentencia = mat_informacionaduaneraparte(i, 2).Substring(0, mat_informacionaduaneraparte(i, 2).Length - 2)
+                sentencia = "INSERT INTO informacionaduaneraparte SET idParte = " & CStr(iParte(CInt(mat_informacionaduaneraparte(i, 1)))) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
             Next
 
             'capturar las retenciones
             For i = 1 To max_retencion
                 'limpiar supresor de valores nulos de la información capturada
-                mat_retencion(i) = mat_retencion(i).Substring(0, mat_retencion(i).Length - 2)
-                mat_retencion(i) = "INSERT INTO retencion SET idFactura = " & CStr(idFactura) & ", " & mat_retencion(i)
-                General.ejecutarSQL(mat_retencion(i))
+                sentencia = mat_retencion(i).Substring(0, mat_retencion(i).Length - 2)
+                sentencia = "INSERT INTO retencion SET idFactura = " & CStr(idFactura) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
             Next
 
             'capturar los traslados
             For i = 1 To max_traslados
                 'limpiar supresor de valores nulos de la información capturada
-                mat_traslados(i) = mat_traslados(i).Substring(0, mat_traslados(i).Length - 2)
-                mat_traslados(i) = "INSERT INTO traslados SET idFactura = " & CStr(idFactura) & ", " & mat_traslados(i)
-                General.ejecutarSQL(mat_traslados(i))
+                sentencia = mat_traslados(i).Substring(0, mat_traslados(i).Length - 2)
+                sentencia = "INSERT INTO traslados SET idFactura = " & CStr(idFactura) & ", " & sentencia
+                General.ejecutarSQL(sentencia)
             Next
 
             'confimo la transacción de captura
             General.confirmarTransac()
+            guardar.Enabled = False
 
             'mensaje de que todos los datos si se guardaron correctamente
             MsgBox("Datos guardados", MsgBoxStyle.Information, General.nombrePrograma)
