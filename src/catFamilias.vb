@@ -4,7 +4,8 @@ Option Explicit On
 ''' <summary>
 ''' Catalogue form with three tabs: families, level-1 sub-families filtered by ComboBox1, and
 ''' level-2 sub-families filtered by ComboBox2 and ComboBox3. Sub-family rows point to their parents
-''' by CLAVE text, not by Id, so each update or delete here changes only the row in its own table.
+''' by CLAVE text, not by Id, so renaming a parent also updates the child rows that carry its text,
+''' while a delete changes only the row in its own table.
 ''' </summary>
 Public Class catFamilias
     ''' <summary>
@@ -326,6 +327,8 @@ errorproc:
         consulta = "UPDATE familia SET "
         consulta = consulta + "CLAVE = " + textoDB(Trim(TextBox2.Text)) + " WHERE Id = " & elemento.ItemData & ";"
         ejecutarSQL(consulta)
+        ejecutarSQL("UPDATE subfamilia1 SET CLAVE_FAMILIA = " + textoDB(Trim(TextBox2.Text)) + " WHERE CLAVE_FAMILIA = " + textoDB(elemento.ToString) + ";")
+        ejecutarSQL("UPDATE subfamilia2 SET CLAVE_FAMILIA = " + textoDB(Trim(TextBox2.Text)) + " WHERE CLAVE_FAMILIA = " + textoDB(elemento.ToString) + ";")
         MsgBox("Hecho.", MsgBoxStyle.Information, nombrePrograma)
         TextBox2.Text = ""
         refreshitems()
@@ -463,6 +466,7 @@ errorproc:
         consulta = "UPDATE subfamilia1 SET "
         consulta = consulta + "CLAVE = " + textoDB(Trim(TextBox3.Text)) + " WHERE Id = " & elemento.ItemData & ";"
         ejecutarSQL(consulta)
+        ejecutarSQL("UPDATE subfamilia2 SET CLAVE_SUBFAMILIA1 = " + textoDB(Trim(TextBox3.Text)) + " WHERE CLAVE_FAMILIA = " + textoDB(ComboBox1.SelectedItem.ToString) + " AND CLAVE_SUBFAMILIA1 = " + textoDB(elemento.ToString) + ";")
         MsgBox("Hecho.", MsgBoxStyle.Information, nombrePrograma)
         TextBox3.Text = ""
 
