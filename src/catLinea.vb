@@ -350,6 +350,8 @@ ErrorHandler:
 
         'Edita la base de datos
         ejecutarSQL(textoSQL)
+        ejecutarSQL("UPDATE sublinea1 SET CLAVE_LINEA = " & textoDB(Trim(Me.TextBox2.Text)) & " WHERE CLAVE_LINEA = " & textoDB(item.ToString) & ";")
+        ejecutarSQL("UPDATE sublinea2 SET CLAVE_LINEA = " & textoDB(Trim(Me.TextBox2.Text)) & " WHERE CLAVE_LINEA = " & textoDB(item.ToString) & ";")
         'Reporta edición exitosa.
         MsgBox("Hecho.", MsgBoxStyle.Information, nombrePrograma)
         Me.TextBox2.Text = ""
@@ -521,12 +523,13 @@ ErrorHandler:
         'Prepara consulta para editar el registro
         textoSQL = "UPDATE sublinea1 SET "
 
-        ' Only sublinea1 is updated. sublinea2 rows still hold the old name in CLAVE_SUBLINEA1.
+        ' sublinea2 rows that hold the old name in CLAVE_SUBLINEA1 are updated to the new name too.
         textoSQL = textoSQL & "CLAVE = " & textoDB(Trim(Me.TextBox3.Text)) & " WHERE Id = " & item.ItemData & ";"
 
 
         'Edita la base de datos
         ejecutarSQL(textoSQL)
+        ejecutarSQL("UPDATE sublinea2 SET CLAVE_SUBLINEA1 = " & textoDB(Trim(Me.TextBox3.Text)) & " WHERE CLAVE_LINEA = " & textoDB(ComboBox1.SelectedItem.ToString) & " AND CLAVE_SUBLINEA1 = " & textoDB(item.ToString) & ";")
         'Reporta edición exitosa.
         MsgBox("Hecho.", MsgBoxStyle.Information, nombrePrograma)
         Me.TextBox3.Text = ""
