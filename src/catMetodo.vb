@@ -153,10 +153,10 @@ errores:
         End If
 
         Dim sql As String
-        sql = "SELECT * FROM metododepago WHERE UCASE(CLAVE) = " & General.textoDB(Trim(TextBox2.Text)).ToUpper
+        sql = "SELECT * FROM metododepago WHERE UCASE(CLAVE) = " & General.textoDB(Trim(TextBox2.Text)).ToUpper & " AND Id <> " & dato.ItemData
 
-        ' The check does not exclude the selected record, so renaming it to its current name, in
-        ' any letter case, is reported as a duplicate.
+        ' The check excludes the selected record, so renaming it to its current name, in
+        ' any letter case, is allowed.
         If General.ejecutarSQLregresar(sql) IsNot Nothing Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", MsgBoxStyle.Exclamation, General.nombrePrograma)
             TextBox2.Focus()
