@@ -135,8 +135,8 @@ errorh:
                 Exit Sub
             End If
 
-            ' Every row is checked, the selected one included.
-            Dim textoSQL As String = "SELECT * FROM moneda WHERE UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox2.Text)).ToUpper
+            ' Every row is checked except the selected one.
+            Dim textoSQL As String = "SELECT * FROM moneda WHERE UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox2.Text)).ToUpper & " AND Id <> " & item.ItemData.ToString
             If Not ejecutarSQLregresar(textoSQL) Is Nothing Then
                 MsgBox("Ya existe un registro con el mismo nombre de la moneda, no es posible registrar uno nuevo", vbExclamation + vbOKOnly, nombrePrograma)
                 Me.TextBox2.Focus()
