@@ -167,6 +167,8 @@ Public Class ssucursal
             tabla.Dispose()
             tabla = Nothing
         Catch ex As Exception
+            Id = 0
+            numero = 0
             If tabla IsNot Nothing Then
                 tabla.Dispose()
                 tabla = Nothing
