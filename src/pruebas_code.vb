@@ -61,9 +61,11 @@ Public Class pruebas_code
         End Try
 
 
-        ' Runs even after an error, then opens the file and ends the application.
+        ' Runs even after an error, then opens the file if it was created and ends the application.
         doc.close()
-        System.Diagnostics.Process.Start(empresa.Sucursal.salida_PDF & "prueba.pdf")
+        If File.Exists(empresa.Sucursal.salida_PDF & "prueba.pdf") Then
+            System.Diagnostics.Process.Start(empresa.Sucursal.salida_PDF & "prueba.pdf")
+        End If
         End
 
 
