@@ -54,10 +54,7 @@ Public Class Generador
             'Agregamos la imagen
             doc_var.add(imagen)
         Catch excepcion As Exception
-            ' If the logo is missing, the rest of the header is skipped for this page, and the
-            ' message repeats for every page that calls encabezado.
             MsgBox("No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.salida_PDF, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            Exit Sub
         End Try
 
         cb.setLineWidth(2.0F)
@@ -191,10 +188,7 @@ Public Class Generador
             'Agregamos la imagen
             doc_var.add(imagen)
         Catch excepcion As Exception
-            ' If rfc.png is missing, the boxes, totals, amount in words, seal and certificate are
-            ' all skipped.
             MsgBox("No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.salida_PDF, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            Exit Sub
         End Try
 
         cb.setLineWidth(1.6F)

@@ -10,15 +10,12 @@ Partial Module OP_CFD
     Public Sub encabezado_covi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim logo As Image
         Try
-            ' If the logo cannot be loaded, the user is warned and nothing else of the header is
-            ' drawn.
             logo = Image.getInstance(logoEmpresa)
             logo.setAbsolutePosition(28, 681)
             logo.scaleAbsolute(530.24, 99.211)
             doc_var.add(logo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         'caja de folio
@@ -325,15 +322,12 @@ Partial Module OP_CFD
     Public Sub terminacion_covi(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow)
         Dim logo As Image
         Try
-            ' If this image cannot be loaded, the user is warned and nothing else of the closing
-            ' section is drawn.
             logo = Image.getInstance(logoExtra)
             logo.setAbsolutePosition(26, 33.5)
             logo.scaleAbsolute(129.35, 71.86)
             doc_var.add(logo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estaciónd e trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         cb.closePathStroke()

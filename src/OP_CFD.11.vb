@@ -75,9 +75,6 @@ Partial Module OP_CFD
             doc_var.add(logo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " + logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' When the logo file cannot be loaded, the rest of the header is skipped for this page
-            ' and generation continues.
-            Exit Sub
         End Try
 
         ' Recuadro Fiscal
@@ -210,9 +207,6 @@ Partial Module OP_CFD
             doc_var.add(xtra)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " + logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' If the extra image cannot be loaded, nothing else in this block is drawn, including
-            ' totals, seal and chain.
-            Exit Sub
         End Try
 
         'Atentamente

@@ -23,8 +23,6 @@ Partial Module OP_CFD
 
         Dim ajusPagina As Integer = 50
 
-        ' If the logo cannot be loaded, the sub exits before drawing anything, and empiezaPartidas
-        ' keeps its earlier value.
         Try
             'Logo----------------------------------
             Dim logo As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(General.logoEmpresa)
@@ -33,7 +31,6 @@ Partial Module OP_CFD
             doc_var.add(logo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.logoEmpresa, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            Exit Sub
         End Try
         '--------------------------------------
         cb.setLineWidth(2)

@@ -415,12 +415,9 @@ Partial Module OP_CFD
         Catch ex As Exception
 
             ' Aqui se termina el proceso de impresion del logotipo de la empresa emisora. Si es que hay un
-            ' proceso de errores, se escribe un mensaje de error y se sale del proceso.
+            ' proceso de errores, se escribe un mensaje de error y se continúa sin el logotipo.
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " _
                 & logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' If the logo cannot be loaded, the whole header (boxes, issuer and customer data) is
-            ' skipped for this page, and generation continues.
-            Exit Sub
 
         End Try
 

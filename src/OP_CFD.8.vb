@@ -190,15 +190,12 @@ Partial Module OP_CFD
 
     Public Sub encabezado_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
         Try
-            ' A missing logo ends the sub before the series, folio and customer are drawn. Because
-            ' this runs once per page, the message appears once for each page.
             Dim logo As Image = Image.getInstance(logoEmpresa)
             logo.SetAbsolutePosition(17, 681)
             logo.ScaleAbsolute(141.73, 99.211)
             doc_var.Add(logo)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & logoEmpresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
         cb.SetLineWidth(2)
         cb.Rectangle(400, 705, 180, 73.7)
@@ -304,15 +301,12 @@ Partial Module OP_CFD
 
     Public Sub terminacion_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
         Try
-            ' A missing image ends the sub before the totals, amount in words, seal and original
-            ' string are drawn.
             Dim imagenExtra As Image = Image.getInstance(logoExtra)
             imagenExtra.SetAbsolutePosition(24, 33.5)
             imagenExtra.ScaleAbsolute(129.35, 71.86)
             doc_var.Add(imagenExtra)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & logoExtra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
         cb.SetLineWidth(1.6)
         cb.Rectangle(198, 33.5, 156, 71.86)

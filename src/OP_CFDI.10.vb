@@ -396,8 +396,6 @@ Partial Module OP_CFDI
 
         'Logotipo de la empresa
         Try
-            ' If the logo fails to load, a message is shown and the sub exits. The folio box, the
-            ' frames and the side legends are then missing on this page.
             pagina = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
             ' The logo occupies y 692 to 784, which is 92 points high from 782 - 90.
             pagina.setAbsolutePosition(27, 782 - 90)
@@ -405,7 +403,6 @@ Partial Module OP_CFDI
             doc_var.add(pagina)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         '************************************************

@@ -47,10 +47,7 @@ Partial Module OP_CFDI
             jpg1.ScaleAbsolute(129.35, 71.86)
             doc_var.Add(jpg1)
         Catch ex As Exception
-            ' Any failed image load stops the routine here, so the QR, boxes and totals are not
-            ' drawn for this page.
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " + empresa.Sucursal.logo_Extra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         Try
@@ -60,7 +57,6 @@ Partial Module OP_CFDI
             doc_var.Add(jpg1)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " + empresa.Sucursal.logo_Publicidad, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         ''''''''''''''''''''''''''''''''

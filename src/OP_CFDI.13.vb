@@ -158,9 +158,6 @@ Partial Module OP_CFDI
 
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            ' A missing or unreadable logo ends the header here, so the invoice number, stamp data
-            ' and frames are not drawn either.
-            Exit Sub
         End Try
 
         cb.setLineWidth(2)

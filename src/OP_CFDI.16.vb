@@ -152,9 +152,6 @@ Partial Module OP_CFDI
             Try
                 Dim png As Image
 
-                ' If the logo can't be loaded, the message is shown and the sub exits before the
-                ' frames, series, date and certificate text are drawn. The header is then
-                ' incomplete.
                 png = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_logotipo)))
 
                 png.setAbsolutePosition(27, 692)
@@ -164,7 +161,6 @@ Partial Module OP_CFDI
                 doc_var.add(png)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, nombrePrograma)
-                Exit Sub
             End Try
 
             'Linea de color Vino

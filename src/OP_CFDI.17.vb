@@ -51,9 +51,6 @@ Partial Module OP_CFDI
             doc_var.add(img_publicidad)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
-            ' A missing image stops the routine here, so boxes, totals, seals and payment text are
-            ' not drawn on this page.
-            Exit Sub
         End Try
 
         Try
@@ -65,7 +62,6 @@ Partial Module OP_CFDI
             doc_var.add(img_publicidad)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         cb.closePathStroke()
@@ -241,7 +237,7 @@ Partial Module OP_CFDI
 
     Public Sub pie_pagina_base_CFD(ByRef doc_var As Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
         Dim img_pie_pagina As Image
-        ' Unlike the ad images, a missing footer image is ignored and the footer text is still
+        ' A missing footer image is ignored and the footer text is still
         ' drawn.
         Try
             img_pie_pagina = Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))

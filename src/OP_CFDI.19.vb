@@ -114,8 +114,6 @@ Partial Module OP_CFDI
                 doc_var.add(logotipo)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, nombrePrograma)
-                ' If the logo cannot be loaded, nothing else of the header is drawn.
-                Exit Sub
             End Try
         End If
         '------------------------------------------------------------

@@ -48,15 +48,12 @@ Partial Module OP_CFDI
 
         'IMAGEN INFERIOR IZQUIERDA
         Try
-            ' A missing or unreadable image shows a message and leaves the method, so the totals,
-            ' branch text and amount in words are not drawn.
             Dim png_inferiorizq As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             png_inferiorizq.setAbsolutePosition(26, Tpiedepagina + 6.57)
             png_inferiorizq.scaleAbsolute(129.35, 71.86)
             doc_var.add(png_inferiorizq)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.logo_Extra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         'IMAGEN INFERIOR DERECHA
@@ -69,7 +66,6 @@ Partial Module OP_CFDI
             doc_var.add(png_inferiorder)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.logo_Publicidad, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         cb.closePathStroke()

@@ -335,15 +335,12 @@ Partial Module OP_CFDI
             Tencabezado = yEncabezado - 8
         Else
             Try
-                ' If the logo cannot be loaded, the sub exits here. The folio box, approval text,
-                ' title bars and side legends are then not drawn on this page.
                 img = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(General.empresa.Sucursal.pdf_logotipo)))
                 img.setAbsolutePosition(27, 692)
                 img.scaleAbsolute(348.82, 92)
                 doc_var.add(img)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, nombrePrograma)
-                Exit Sub
             End Try
 
             cb.setLineWidth(2)

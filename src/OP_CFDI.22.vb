@@ -44,9 +44,6 @@ Partial Module OP_CFDI
                 doc_var.Add(imagen_qr)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & General.empresa.Sucursal.logo_Extra, MsgBoxStyle.Exclamation, General.nombrePrograma)
-                ' A missing image ends the method, so totals, legends and the amount in words are
-                ' not drawn either.
-                Exit Sub
             End Try
             Try
                 ' Agrega la imagen del logotipo
@@ -56,7 +53,6 @@ Partial Module OP_CFDI
                 doc_var.Add(imagen_logotipo)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & General.empresa.Sucursal.logo_Publicidad, MsgBoxStyle.Exclamation, General.nombrePrograma)
-                Exit Sub
             End Try
             cb.closePathStroke()
             cb.resetRGBColorFill()

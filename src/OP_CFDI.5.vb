@@ -136,8 +136,6 @@ Partial Friend Module OP_CFDI
         Dim imagen As iTextSharp.text.Image
 
 
-        ' If the logo cannot be loaded, the message is shown and nothing else of the header is
-        ' drawn.
         Try
             imagen = iTextSharp.text.Image.getInstance(imagenPNG(New Bitmap(General.empresa.Sucursal.pdf_logotipo)))
             ' 27 + 348.82 ends near x 376 and 692 + 92 reaches y 784, just left of the title box
@@ -147,7 +145,6 @@ Partial Friend Module OP_CFDI
             doc_var.add(imagen)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, General.nombrePrograma)
-            Exit Sub
         End Try
 
         cb.setLineWidth(2)

@@ -45,15 +45,12 @@ Partial Module OP_CFDI
         'LOGOS 
 
         Try
-            ' A missing image ends the whole sub, so no QR, boxes, totals, seals or original
-            ' string are drawn on that page.
             Dim imaextra As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_inferiorizq)))
             imaextra.setAbsolutePosition(113, Tpiedepagina + 6.57)
             imaextra.scaleAbsolute(129.35, 71.86)
             doc_var.add(imaextra)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.logo_Extra, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
         Try
@@ -63,7 +60,6 @@ Partial Module OP_CFDI
             doc_var.add(imapubli)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & empresa.Sucursal.logo_Publicidad, MsgBoxStyle.Exclamation, nombrePrograma)
-            Exit Sub
         End Try
 
 
@@ -265,7 +261,7 @@ Partial Module OP_CFDI
     Public Sub pie_pagina_base_CFDi(ByRef doc_var As iTextSharp.text.Document, ByRef cb As PdfContentByte, ByVal registro As DataRow, ByVal writer As PdfWriter)
 
         Try
-            ' Unlike the lower images, a missing footer image is ignored and the page continues.
+            ' A missing footer image is ignored and the page continues.
             Dim piex As iTextSharp.text.Image = iTextSharp.text.Image.getInstance(imagenPNG(New System.Drawing.Bitmap(empresa.Sucursal.pdf_piedepagina)))
             piex.setAbsolutePosition(27, 23)
             piex.scaleAbsolute(554, 30)

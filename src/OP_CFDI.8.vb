@@ -151,8 +151,6 @@ Partial Module OP_CFDI
         Else
             ' LOGOTIPO DE LA EMPRESA
             Try
-                ' If the logo cannot be loaded, the sub exits after the message. The title box,
-                ' series, folio, date, frame and band labels are then not drawn.
                 unImage = iTextSharp.text.Image.getInstance(imagenPNG(New Bitmap(General.empresa.Sucursal.pdf_logotipo))) 'pdf_logotipo
                 ' The logo is fixed at (27, 692) and scaled to 348.82 by 92, so its top reaches
                 ' 784. The title box at 380 to 580 ends about 784.33.
@@ -161,7 +159,6 @@ Partial Module OP_CFDI
                 doc_var.add(unImage)
             Catch ex As Exception
                 MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen del logotipo de la empresa en la ruta: " & General.empresa.Sucursal.logo_Empresa, MsgBoxStyle.Exclamation, General.nombrePrograma)
-                Exit Sub
             End Try
 
 

@@ -47,9 +47,6 @@ Partial Module OP_CFDI
             doc_var.add(im)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
-            ' A missing lower-left image ends the whole routine, so no totals, branch text or
-            ' currency line are printed.
-            Exit Sub
         End Try
 
 
@@ -60,9 +57,6 @@ Partial Module OP_CFDI
             doc_var.add(im)
         Catch ex As Exception
             MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
-            ' The same applies to the lower-right image. This differs from the page footer, where
-            ' a missing image is ignored.
-            Exit Sub
         End Try
         cb.closePathStroke()
 
