@@ -417,6 +417,7 @@ Partial Module OP_CFD
             Dim doc As New Document(PageSize.LETTER)
             Dim writer As PdfWriter
 
+            Dim pdfGenerado As Boolean = False
             Try
                 If Trim(reg1.Item("serie").ToString) = "" Then
                     archivo = reg1.Item("E_rfc").ToString.ToUpper & "_" & reg1.Item("folio").ToString
@@ -560,21 +561,21 @@ Partial Module OP_CFD
                 template_n.setFontAndSize(bf_bold, 6)
                 template_n.showText(writer.getPageNumber().ToString)
                 template_n.endText()
+                pdfGenerado = True
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
             End Try
 
-            ' These steps run even when generation raised an error and it was reported, so the
-            ' file name is stored either way.
+            ' The file name is stored, and the file opened, only when generation raised no error.
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(archivo & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If pdfGenerado Then ejecutarSQL(SQLtext)
 
             ' Closing writes out the file, so it must come before the file is opened in a viewer.
             doc.close()
             archivo_pdf = empresa.Sucursal.salida_PDF & archivo & ".pdf"
 
             ' The comparison ignores case, so "true" or "True" also opens the file.
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
+            If pdfGenerado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
                 System.Diagnostics.Process.Start(archivo_pdf)
             End If
 

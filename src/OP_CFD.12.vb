@@ -37,6 +37,7 @@ Partial Module OP_CFD
             serie = ""
 
             Dim oDoc As New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
             Try
                 ' The file name is the uppercased RFC and folio, with the serie between them when
                 ' present; for example serie A and folio 15 give RFC_A_15.pdf.
@@ -224,17 +225,18 @@ Partial Module OP_CFD
                 template_n.setFontAndSize(face_sans_bold, 6)
                 template_n.showText(oWriter.getPageNumber().ToString)
                 template_n.endText()
+                pdfGenerado = True
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
             End Try
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nomarch & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If pdfGenerado Then ejecutarSQL(SQLtext)
 
             ' Closing writes the file, and it must come before the PDF is opened.
             oDoc.close()
 
             archivo_pdf = General.empresa.Sucursal.salida_PDF & nomarch & ".pdf"
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
+            If pdfGenerado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
                 System.Diagnostics.Process.Start(archivo_pdf)
 
             End If

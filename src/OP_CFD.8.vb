@@ -25,6 +25,7 @@ Partial Module OP_CFD
         For Each registro In registros.Rows
             serie = ""
             Dim doc_var As New Document(PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
             Try
                 ' A blank or "VACIO" series is left out of the file name. E_rfc "abc" with folio
                 ' 15 gives "ABC_15", and series "A" gives "ABC_A_15". An existing file with that
@@ -162,15 +163,15 @@ Partial Module OP_CFD
                 template_n.SetFontAndSize(BaseRelleno, 6)
                 template_n.ShowText(wri_var.GetPageNumber.ToString)
                 template_n.EndText()
+                pdfGenerado = True
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
             End Try
             'actualizamos el campo de la base de datos con la direccion del pdf, asi sabemos cual fue el pdf usado para este comprobante
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombreDeArchivo & ".pdf") & " WHERE Id = " & par_Id
-            ' This line and those below are outside the Try, so they run whether or not generation
-            ' succeeded. Only the bare file name is stored; the output folder is prepended only in
-            ' archivo_pdf.
-            ejecutarSQL(SQLtext)
+            ' The name is stored only when generation succeeded. Only the bare file name is stored;
+            ' the output folder is prepended only in archivo_pdf.
+            If pdfGenerado Then ejecutarSQL(SQLtext)
 
             doc_var.Close()
             doc_var.isOpen()
@@ -178,7 +179,7 @@ Partial Module OP_CFD
             archivo_pdf = empresa.Sucursal.salida_PDF & nombreDeArchivo & ".pdf"
             ' The file opens in this station's default PDF viewer when the mostrarPDF setting is
             ' TRUE, in any letter case.
-            If obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
+            If pdfGenerado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then
                 Process.Start(archivo_pdf)
             End If
         Next

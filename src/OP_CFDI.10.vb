@@ -49,6 +49,7 @@ Partial Module OP_CFDI
             Dim ytexto As Single
 
             documento = New Document(PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
             Try
                 'Creando el nombre del archivo PDF
                 If Trim(rw("serie").ToString) = "" Or rw("serie").ToString = "VACIO" Then
@@ -271,18 +272,19 @@ Partial Module OP_CFDI
                 template_n.setFontAndSize(fuenteBD_B, 6)
                 template_n.showText(writer.getPageNumber.ToString())
                 template_n.endText()
+                pdfGenerado = True
             Catch ex As Exception
                 pasarela_error = "Error al generar el archivo PDF"
             End Try
 
             'actualiza nombre de archivo pdf en la BD
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(doc_nombre & ".pdf") & " WHERE Id = " & par_Id
-            ejecutarSQL(SQLtext)
+            If pdfGenerado Then ejecutarSQL(SQLtext)
 
             documento.close()
 
             archivo_pdf = destino_PDF & doc_nombre & ".pdf"
-            If empresa.Sucursal.pdf_mostrarPDF = True Then
+            If pdfGenerado AndAlso empresa.Sucursal.pdf_mostrarPDF = True Then
                 Process.Start(archivo_pdf)
             End If
         Next rw

@@ -46,6 +46,7 @@ Partial Module OP_CFDI
             'nombre del archivo que se creará con la información del pdf
             'nomemclatura del archivo R.F.C._S(erie)_F(folio)
             Dim doc As New iTextSharp.text.Document(iTextSharp.text.PageSize.LETTER)
+            Dim pdfGenerado As Boolean = False
             Try
                 ' An empty serie or "VACIO" drops the serie part. For example, serie "A" and folio
                 ' 125 give "<RFC>_A_125", while no serie gives "<RFC>_125".
@@ -212,6 +213,7 @@ Partial Module OP_CFDI
                 template_n.setFontAndSize(bf_fb, 6)
                 template_n.showText(writer.getPageNumber.ToString)
                 template_n.endText()
+                pdfGenerado = True
 
             Catch ex As Exception
                 pasarela_error = "Error al generar el archivo PDF"
@@ -219,14 +221,14 @@ Partial Module OP_CFDI
 
             ' Only the file name is stored; the full path is rebuilt from salida_PDF below.
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombre_archivo & ".pdf") & " WHERE Id = " & par_Id
-            General.ejecutarSQL(SQLtext)
+            If pdfGenerado Then General.ejecutarSQL(SQLtext)
 
             ' The PDF is complete only after close, so this must precede opening the file.
             doc.close()
 
             archivo_pdf = General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf"
 
-            If General.empresa.Sucursal.pdf_mostrarPDF Then
+            If pdfGenerado AndAlso General.empresa.Sucursal.pdf_mostrarPDF Then
                 System.Diagnostics.Process.Start(archivo_pdf)
             End If
         Next
