@@ -52,7 +52,7 @@ Partial Public Class CFDi_Principal
 
             'Revisa si el folio está libre o no
             vs = ejecutarSQLregresar("SELECT folio FROM facturas WHERE proceso <> 10 " & _
-                                        "AND serie LIKE '" & Replace(Replace(serieSQL, "\", "\\"), "'", "''") & "' AND folio = " & _
+                                        "AND serie = '" & Replace(Replace(serieSQL, "\", "\\"), "'", "''") & "' AND folio = " & _
                                         folio_fiscal.ToString)
             ' The query above only counts rows that have left proceso 10, so the record being
             ' processed never matches itself. Backslashes and single quotes in the serie are

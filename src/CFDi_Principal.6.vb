@@ -306,7 +306,7 @@ Partial Public Class CFDi_Principal
             folio_elegido = ejecutarSQLregresar("SELECT folio FROM facturas WHERE Id = " & Id)
             Serie = ejecutarSQLregresar("SELECT serie FROM facturas WHERE Id = " & Id)
             'consulta que el folio esté disponible
-            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE proceso <> 10 AND serie LIKE '" & MySqlHelper.EscapeString(If(Serie, "")) & "' AND folio = " & folio_elegido.ToString()) Is Nothing = False Then
+            If ejecutarSQLregresar("SELECT folio FROM facturas WHERE proceso <> 10 AND serie = '" & MySqlHelper.EscapeString(If(Serie, "")) & "' AND folio = " & folio_elegido.ToString()) Is Nothing = False Then
                 folio = "Ya existe una factura con la serie y el folio de la factura que está intentando generar, cambie la serie o el folio a uno disponible para generar la factura."
                 notas_previa = folio
                 GoTo error_exit

@@ -728,7 +728,7 @@ L0:
         folio = NumericUpDown1.Value
 
         ' A result other than Nothing means a saved invoice already has this series and folio.
-        If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie LIKE '" & serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & folio.ToString) IsNot Nothing Then
+        If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie = '" & serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & folio.ToString) IsNot Nothing Then
             MsgBox("Ya existe una factura con la serie y el folio de la factura que está intentando generar, cambie la serie o el folio a uno disponible para generar la factura.", MsgBoxStyle.Exclamation, nombrePrograma)
             Return False
         End If
@@ -772,7 +772,7 @@ L0:
         serie = TextBox1.Text
         folio = NumericUpDown1.Value
 
-        If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie LIKE '" & serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & folio.ToString) IsNot Nothing Then
+        If ejecutarSQLregresar("SELECT folio FROM facturas WHERE serie = '" & serie.Replace("\", "\\").Replace("'", "''") & "' AND folio = " & folio.ToString) IsNot Nothing Then
             MsgBox("Ya existe una factura con la serie y el folio de la factura que está intentando generar, cambie la serie o el folio a uno disponible para generar la factura.", MsgBoxStyle.Exclamation, nombrePrograma)
             Return False
         End If
