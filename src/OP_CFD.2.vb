@@ -70,7 +70,7 @@ Partial Module OP_CFD
                     SQLfacturas = SQLfacturas & construirSQL2("NotaDeCredito", "FechNota", "fechaNC", XMLaddndea3.@FechNota, True, 3)
                     SQLfacturas = SQLfacturas & construirSQL2("NotaDeCredito", "currency", "addcurrency", XMLaddndea3.@currency, True, 2)
                     SQLfacturas = SQLfacturas & construirSQL2("NotaDeCredito", "currencyFunction", "addcurrencyFunction", XMLaddndea3.@currencyFunction, True, 6)
-                    monedaXML = XMLaddndea3.@currency.ToString()
+                    monedaXML = If(XMLaddndea3.@currency, monedaXML)
 
                     s = XMLaddndea3.@Folio.ToString().Substring(2, 6)
                     serie = General.obtenervalorsistema("SSN" & XMLaddndea3.@Folio.ToString().Substring(0, 2))
@@ -227,7 +227,7 @@ Partial Module OP_CFD
             SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "condicionesDePago", "condicionesDePago", XMLdoc.@condicionesDePago, True, 2)
             SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "subTotal", "subTotal", XMLdoc.@subTotal, False, 6)
             SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "descuento", "descuento", XMLdoc.@descuento, True, 6)
-            SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "motivoDescuento", "motivoDescuento", XMLdoc.@motivoDescuento, True, 6)
+            SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "motivoDescuento", "motivoDescuento", XMLdoc.@motivoDescuento, True, 2)
             SQLfacturas = SQLfacturas & construirSQL2("Comprobante", "total", "total", XMLdoc.@total, False, 6)
 
             If Trim(XMLdoc.@metodoDePago) = "" Then
