@@ -132,7 +132,7 @@ Partial Module OP_CFD
         ct.setSimpleColumn(181, 587, 393, 760, 10.5, Element.ALIGN_LEFT)
         frase = "R.F.C.: " & registro.Item("E_rfc").ToString & vbLf
         frase = frase & "Domicilio Fiscal: " & vbLf
-        frase = frase & registro.Item("E_UF_calle").ToString & " " & registro.Item("E_UF_noInterior").ToString & ", " & registro.Item("E_UF_colonia").ToString & vbLf
+        frase = frase & registro.Item("E_UF_calle").ToString & " " & registro.Item("E_UF_noExterior").ToString & " " & registro.Item("E_UF_noInterior").ToString & ", " & registro.Item("E_UF_colonia").ToString & vbLf
         frase = frase & registro.Item("E_UF_localidad").ToString & ", " & registro.Item("E_UF_municipio").ToString & "." & vbLf
         frase = frase & registro.Item("E_UF_estado").ToString & ", " & registro.Item("E_UF_pais").ToString & ", C.P.: " & registro.Item("E_UF_codigoPostal").ToString
         ct.addText(New Phrase(0, frase, H9B))
@@ -160,7 +160,7 @@ Partial Module OP_CFD
         ' Leading 8 from a top of 646.5 puts the first address line at about 638.5. That is level
         ' with the fourth label, DIRECCIÓN, which is set at leading 10.5 from 680.
         ct.setSimpleColumn(66, 600, 329, 646.5, 8, Element.ALIGN_LEFT)
-        frase = ": " & Trim(registro.Item("R_DM_calle").ToString & " " & registro.Item("R_DM_noInterior").ToString & ", " & registro.Item("R_DM_colonia").ToString) & vbLf
+        frase = ": " & Trim(registro.Item("R_DM_calle").ToString & " " & registro.Item("R_DM_noExterior").ToString & " " & registro.Item("R_DM_noInterior").ToString & ", " & registro.Item("R_DM_colonia").ToString) & vbLf
         frase = frase & ": " & Trim(registro.Item("R_DM_localidad").ToString & " " & registro.Item("R_DM_municipio").ToString) & vbLf
         frase = frase & ": " & Trim(registro.Item("R_DM_estado").ToString & " " & registro.Item("R_DM_pais").ToString & " " & registro.Item("R_DM_codigoPostal").ToString) & vbLf
         ct.addText(New Phrase(0, frase, H8))

@@ -285,7 +285,7 @@ Partial Module OP_CFD
         ' Tabla de la Dirección y RFC del Emisor:
         columnas.setSimpleColumn(173, 650, 396, columnas.getYLine(), 9, Element.ALIGN_CENTER)
         ' Cuerpo del texto a imprimir:
-        texto = registro("E_UF_calle").ToString + " " + registro("E_UF_noInterior").ToString + vbLf
+        texto = registro("E_UF_calle").ToString + " " + registro("E_UF_noExterior").ToString + " " + registro("E_UF_noInterior").ToString + vbLf
         texto = texto + "COL. " + registro("E_UF_colonia").ToString + vbLf
         texto = texto + registro("E_UF_municipio").ToString + ", " + registro("E_UF_estado").ToString + ", C.P. " + registro("E_UF_codigoPostal").ToString + vbLf
         ' Phone lines exist only for these RFCs; any other RFC prints the address alone.

@@ -488,7 +488,7 @@ Partial Module OP_CFD
 
         renglon = "R.F.C.: " & registro("E_rfc").ToString & Chr(10)
         renglon = renglon & "Domicilio Fiscal: " & Chr(10)
-        renglon = renglon & registro("E_UF_calle").ToString & " " & registro("E_UF_noInterior").ToString & ", " & registro("E_UF_colonia").ToString & Chr(10)
+        renglon = renglon & registro("E_UF_calle").ToString & " " & registro("E_UF_noExterior").ToString & " " & registro("E_UF_noInterior").ToString & ", " & registro("E_UF_colonia").ToString & Chr(10)
         renglon = renglon & registro("E_UF_localidad").ToString & ", " & registro("E_UF_municipio").ToString & "." & Chr(10)
         renglon = renglon & registro("E_UF_estado").ToString & ", " & registro("E_UF_pais").ToString & ", C.P.: " & registro("E_UF_codigoPostal").ToString
 
@@ -521,7 +521,7 @@ Partial Module OP_CFD
         ct.go()
 
         ct.setSimpleColumn(66, 600, 329, 646.5, 8, Element.ALIGN_LEFT)
-        renglon = ": " & Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noInterior").ToString & ", " & registro("R_DM_colonia").ToString) & Chr(10)
+        renglon = ": " & Trim(registro("R_DM_calle").ToString & " " & registro("R_DM_noExterior").ToString & " " & registro("R_DM_noInterior").ToString & ", " & registro("R_DM_colonia").ToString) & Chr(10)
         renglon = renglon & ": " & Trim(registro("R_DM_localidad").ToString & " " & registro("R_DM_municipio").ToString) & Chr(10)
 
         renglon = renglon & ": " & Trim(registro("R_DM_estado").ToString & " " & registro("R_DM_pais").ToString & " " & _
