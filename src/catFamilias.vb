@@ -316,8 +316,8 @@ errorproc:
             Exit Sub
         End If
 
-        ' Any family whose upper-cased name matches the new text blocks the edit.
-        Dim consulta As String = "SELECT * FROM familia WHERE UCASE(CLAVE) = " + textoDB(Trim(TextBox2.Text)).ToUpper
+        ' Any other family whose upper-cased name matches the new text blocks the edit.
+        Dim consulta As String = "SELECT * FROM familia WHERE UCASE(CLAVE) = " + textoDB(Trim(TextBox2.Text)).ToUpper + " AND Id <> " & elemento.ItemData
         If ejecutarSQLregresar(consulta) IsNot Nothing Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", MsgBoxStyle.Exclamation, nombrePrograma)
             TextBox2.Focus()
@@ -456,7 +456,7 @@ errorproc:
             Exit Sub
         End If
 
-        Dim consulta As String = "SELECT * FROM subfamilia1 WHERE CLAVE_FAMILIA = " + textoDB(ComboBox1.SelectedItem.ToString) + " AND UCASE(CLAVE) = " + textoDB(Trim(TextBox3.Text.ToUpper))
+        Dim consulta As String = "SELECT * FROM subfamilia1 WHERE CLAVE_FAMILIA = " + textoDB(ComboBox1.SelectedItem.ToString) + " AND UCASE(CLAVE) = " + textoDB(Trim(TextBox3.Text.ToUpper)) + " AND Id <> " & elemento.ItemData
         If ejecutarSQLregresar(consulta) IsNot Nothing Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", MsgBoxStyle.Exclamation, nombrePrograma)
             TextBox3.Focus()
@@ -546,7 +546,7 @@ errorproc:
             Exit Sub
         End If
 
-        Dim consulta As String = "SELECT * FROM subfamilia2 WHERE CLAVE_FAMILIA = " + textoDB(ComboBox2.SelectedItem.ToString) + " AND CLAVE_SUBFAMILIA1 = " + textoDB(ComboBox3.SelectedItem.ToString) + " AND UCASE(CLAVE) = " + textoDB(Trim(TextBox5.Text.ToUpper))
+        Dim consulta As String = "SELECT * FROM subfamilia2 WHERE CLAVE_FAMILIA = " + textoDB(ComboBox2.SelectedItem.ToString) + " AND CLAVE_SUBFAMILIA1 = " + textoDB(ComboBox3.SelectedItem.ToString) + " AND UCASE(CLAVE) = " + textoDB(Trim(TextBox5.Text.ToUpper)) + " AND Id <> " & elemento.ItemData
         If ejecutarSQLregresar(consulta) IsNot Nothing Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", MsgBoxStyle.Exclamation, nombrePrograma)
             TextBox5.Focus()

@@ -327,10 +327,10 @@ ErrorHandler:
         End If
         'Verificamos que no exista otro con el mismo nombre
         textoSQL = "SELECT * FROM linea WHERE " & _
-            "UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox2.Text)).ToUpper
+            "UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox2.Text)).ToUpper & " AND Id <> " & item.ItemData
 
-        ' The selected record is not excluded from this check. Saving its current name, or a
-        ' change in case only, is refused as a duplicate.
+        ' The selected record is excluded from this check. Saving its current name, or a
+        ' change in case only, is allowed.
         Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
@@ -508,9 +508,9 @@ ErrorHandler:
 
         'Verificamos que no exista otro con el mismo nombre
         textoSQL = "SELECT * FROM sublinea1 WHERE CLAVE_LINEA = " & textoDB(ComboBox1.SelectedItem.ToString) & " AND " &
-            "UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox3.Text.ToUpper))
+            "UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox3.Text.ToUpper)) & " AND Id <> " & item.ItemData
 
-        ' As with lines, the record being edited is not excluded, so an unchanged name is refused.
+        ' As with lines, the record being edited is excluded, so an unchanged name is allowed.
         Dim row As Object
         row = ejecutarSQLregresar(textoSQL)
 
@@ -625,7 +625,7 @@ ErrorHandler:
         'Verificamos que no exista otro con el mismo nombre
         textoSQL = "SELECT * FROM sublinea2 WHERE CLAVE_LINEA = " & textoDB(ComboBox2.SelectedItem.ToString) &
             " AND CLAVE_SUBLINEA1 = " & textoDB(ComboBox3.SelectedItem.ToString) &
-            " AND UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox5.Text.ToUpper))
+            " AND UCASE(CLAVE) = " & textoDB(Trim(Me.TextBox5.Text.ToUpper)) & " AND Id <> " & item.ItemData
 
         Dim row As Object
         row = ejecutarSQLregresar(textoSQL)

@@ -167,10 +167,10 @@ error1:
 
         'Buscar que no exista el nombre.
         Dim busca As String
-        busca = "SELECT * FROM marca WHERE UCASE(CLAVE) = " & textoDB(Trim(TextBox2.Text)).ToUpper
+        busca = "SELECT * FROM marca WHERE UCASE(CLAVE) = " & textoDB(Trim(TextBox2.Text)).ToUpper & " AND Id <> " & datosL.ItemData
 
-        ' The check also finds the record being edited, so saving the same name, or one differing
-        ' only in case, is refused.
+        ' The check excludes the record being edited, so saving the same name, or one differing
+        ' only in case, is allowed.
         If ejecutarSQLregresar(busca) IsNot Nothing Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", vbExclamation, nombrePrograma)
             TextBox2.Focus()

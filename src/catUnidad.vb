@@ -43,8 +43,8 @@ error1:
     ''' <summary>
     ''' True when another unit has the same name, whatever its case.
     ''' </summary>
-    Private Function existe(ByVal nombre As String) As Boolean
-        Return MySqlHelper.ExecuteScalar(ipcfdDB, "SELECT Id FROM unidad WHERE UCASE(CLAVE) = UCASE(@c)", New MySqlParameter("@c", nombre)) IsNot Nothing
+    Private Function existe(ByVal nombre As String, Optional ByVal id As Integer = 0) As Boolean
+        Return MySqlHelper.ExecuteScalar(ipcfdDB, "SELECT Id FROM unidad WHERE UCASE(CLAVE) = UCASE(@c) AND Id <> @id", New MySqlParameter("@c", nombre), New MySqlParameter("@id", id)) IsNot Nothing
     End Function
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
@@ -136,7 +136,7 @@ error1:
             Exit Sub
         End If
 
-        If existe(Trim(TextBox2.Text)) Then
+        If existe(Trim(TextBox2.Text), datosL.ItemData) Then
             MsgBox("Ya existe un registro con el mismo nombre, no es posible registrar uno nuevo", vbExclamation, nombrePrograma)
             TextBox2.Focus()
             Exit Sub
