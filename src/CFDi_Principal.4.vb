@@ -19,6 +19,7 @@ Partial Public Class CFDi_Principal
         Dim correos_cc As String = "", correo As String, corr As String = ""
         Dim cadenaOriginal As String = ""
         Dim razonCancelacion As String = ""
+        Dim timbrado As Boolean = False
         Dim vs As Object
 
         Try
@@ -130,6 +131,7 @@ Partial Public Class CFDi_Principal
                 mensaje = notas_sql
                 GoTo errorfinal
             End If
+            timbrado = True
 
             'Obtiene el conentido del pasarela_error
             sello_txt = pasarela_error
@@ -170,6 +172,7 @@ Partial Public Class CFDi_Principal
                 GoTo finalerror
             End Try
 
+            razonCancelacion = "El proceso de generación y timbrado del documento se completó con éxito, pero se generó un error al imprimir, enviar los correos electrónicos o copiar los archivos."
             'Recupera el número de factura y serie
             serieSQL = ejecutarSQLregresar("SELECT serie FROM facturas WHERE Id = " & id_sql).ToString
 
@@ -278,22 +281,24 @@ Partial Public Class CFDi_Principal
             'Actualiza el estatus del registro 
             sqlUpdate = "UPDATE facturas SET proceso = 3 WHERE Id = " & id_sql
             ' The record is marked done only after printing, mail and copies. An exception in
-            ' those steps goes to the outer Catch, which sets proceso 11 instead.
+            ' those steps goes to the outer Catch, which keeps proceso 3 with a note instead.
             ejecutarSQL(sqlUpdate)
 
         Catch ex As Exception
-            ' razonCancelacion keeps the text of the last stage that set it. It is not changed
-            ' after the XML generation step, so an exception during stamping, mail or file copies
-            ' is reported with the XML generation text.
+            ' razonCancelacion keeps the text of the last stage that set it. Once the document is
+            ' stamped, the record keeps proceso 3 and the note names the stage that failed.
             notas_sql = razonCancelacion
             mensaje = notas_sql
+            If timbrado Then
+                GoTo finalerror
+            End If
             GoTo errorfinal
         End Try
 
         Return True
 
-' Reached when a check fails before stamping, or when the outer Try catches an exception. The
-' record is set to proceso 11 and notas_sql is stored in notas.
+' Reached when a check fails before stamping, or when the outer Try catches an exception before
+' stamping. The record is set to proceso 11 and notas_sql is stored in notas.
 errorfinal:
         Original = NotifyIcon1.BalloonTipText
         NotifyIcon1.BalloonTipText = mensaje
@@ -307,8 +312,8 @@ errorfinal:
         Return False
 
 ' Only reached after aTimbrar succeeded, so the record goes to proceso 3 rather than 11 and True
-' is returned. The caller then moves the source file to Hecho, and the note asks the user to
-' create the missing XML or PDF by hand.
+' is returned. The caller then moves the source file to Hecho, and the note names the later step
+' that failed.
 finalerror:
         Original = NotifyIcon1.BalloonTipText
         NotifyIcon1.BalloonTipText = mensaje
