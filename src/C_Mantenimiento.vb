@@ -390,11 +390,15 @@ Partial Public Class C_Mantenimiento
     End Sub
 
     Private Sub TextBox10_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox10.TextChanged
+        Dim anterior As Image = PictureBox2.Image
         Try
             PictureBox2.Image = Image.FromFile(TextBox10.Text)
         Catch ex As Exception
             PictureBox2.Image = Nothing
         End Try
+        If anterior IsNot Nothing Then
+            anterior.Dispose()
+        End If
 
     End Sub
 
