@@ -51,6 +51,14 @@ Partial Module OP_CFD
             demo = obtenervalorsistema(nom_estacion, "modoPrueba")
 
             XMLdoc = XElement.Load(rutaArchivo)
+            'dimensionar las matrices según el número de elementos del documento
+            Dim maxElementos As Integer = XMLdoc.DescendantsAndSelf().Count() + 1
+            ReDim mat_conceptos(maxElementos)
+            ReDim mat_informacionaduanera(maxElementos, 2)
+            ReDim mat_parte(maxElementos, 2)
+            ReDim mat_informacionaduaneraparte(maxElementos, 2)
+            ReDim mat_retencion(maxElementos)
+            ReDim mat_traslados(maxElementos)
 
             SQLfacturas = ""
 

@@ -91,8 +91,8 @@ Partial Module OP_CFD
     Public Function guardar_XML(ByRef id_back As Integer) As Boolean
 
         Dim id_factura As Integer
-        Dim id_conceptos(100) As Integer
-        Dim id_parte(100) As Integer
+        Dim id_conceptos(max_conceptos) As Integer
+        Dim id_parte(max_parte) As Integer
         Dim i As Integer
 
         cadenaError = "Error al tratar de grabar datos en la base de datos"
