@@ -54,14 +54,14 @@ Public Class Automatizacion
         Llamar(temporizador & "_Tick", Nothing, EventArgs.Empty)
     End Sub
 
-    ''' <summary>An ERP sale in the CFD v2 layout the file engine reads: branch 01, sale number venta.</summary>
-    Private Function ArchivoERP(nombre As String, venta As Integer) As String
+    ''' <summary>An ERP sale in the CFD v2 layout the file engine reads: branch 01, sale number venta, conceptos equal lines.</summary>
+    Private Function ArchivoERP(nombre As String, venta As Integer, Optional conceptos As Integer = 1) As String
         Dim archivo = ruta1 & nombre
         File.WriteAllText(archivo, "<Comprobante xmlns=""http://www.sat.gob.mx/cfd/2"" folio=""01" & venta.ToString("000000") & """ fecha=""" & Now.ToString("yyyy-MM-ddTHH:mm:ss") & """ " &
             "formaDePago=""PAGO EN UNA SOLA EXHIBICION"" metodoDePago=""EFECTIVO"" subTotal=""100"" total=""116"" tipoDeComprobante=""ingreso"">" &
             "<Emisor><DomicilioFiscal calle=""JUAREZ"" municipio=""MONTERREY"" estado=""NUEVO LEON"" pais=""MEXICO"" codigoPostal=""64000""/><ExpedidoEn pais=""MEXICO""/></Emisor>" &
             "<Receptor rfc=""XAXX010101000"" nombre=""PUBLICO EN GENERAL""><Domicilio pais=""MEXICO""/></Receptor>" &
-            "<Conceptos><Concepto cantidad=""2"" unidad=""PZ"" descripcion=""TORNILLO"" valorUnitario=""50"" importe=""100""/></Conceptos>" &
+            "<Conceptos>" & String.Concat(Enumerable.Repeat("<Concepto cantidad=""2"" unidad=""PZ"" descripcion=""TORNILLO"" valorUnitario=""50"" importe=""100""/>", conceptos)) & "</Conceptos>" &
             "<Impuestos totalImpuestosTrasladados=""16""><Traslados><Traslado impuesto=""IVA"" tasa=""16"" importe=""16""/></Traslados></Impuestos></Comprobante>")
         Return archivo
     End Function
@@ -74,7 +74,7 @@ Public Class Automatizacion
     Public Sub MotorDeArchivosAutomaticoYTradicional()
         Llamar("modos", 1) ' automatic, as the connection chooses it for an XML licence
         Assert.True(principal.RadioButton1.Checked)
-        ArchivoERP("venta1.xml", 1)
+        ArchivoERP("venta1.xml", 1, 100)
         ArchivoERP("venta2.XML", 2)
         File.WriteAllText(ruta1 & "roto.XML", "<Comprobante")
         Using dialogos As New Dialogos
@@ -92,6 +92,7 @@ Public Class Automatizacion
             Assert.True(File.Exists(raiz & "EPR120101KJ3_A_" & fila("folio").ToString & ".xml"))
         Next
         Assert.Equal(1, CInt(ejecutarSQLregresar("SELECT COUNT(*) FROM conceptos c JOIN facturas f ON c.idfactura = f.Id WHERE f.folio = 2")))
+        Assert.Equal(100, CInt(ejecutarSQLregresar("SELECT COUNT(*) FROM conceptos c JOIN facturas f ON c.idfactura = f.Id WHERE f.folio = 1")))
 
         ' Traditional: the file is moved untouched, nothing is stamped.
         Llamar("modos", 3)

@@ -227,6 +227,9 @@ Public Class Catalogos
         Escribir(f, edicion, nombre & "2")
         Clic(f, botonEdicion)
         Elegir(f, lista, nombre & "2")
+        Escribir(f, edicion, nombre & "2") ' its own name again: no "Ya existe"
+        Clic(f, botonEdicion)
+        Elegir(f, lista, nombre & "2")
         Return CLng(Valor("SELECT COUNT(*) FROM " & tabla & " WHERE CLAVE = '" & nombre & "2'"))
     End Function
 
@@ -244,7 +247,7 @@ Public Class Catalogos
                                             Clic(f, "Button3")
                                         End Sub)
             Assert.Equal(1L, editados)
-            Assert.Contains("Ya existe un registro", textos)
+            Assert.Equal(1, textos.Split(vbLf).Count(Function(t) t.StartsWith("Ya existe un registro")))
             Assert.Equal(0L, Valor("SELECT COUNT(*) FROM " & c.Item2 & " WHERE CLAVE LIKE 'NUEVO%'"))
         Next
 

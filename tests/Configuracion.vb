@@ -38,6 +38,7 @@ Public Class Configuracion
     Public Sub EmpresaYSucursalAgregarEditarMostrar()
         Preparar("jr_i7_empresa")
         Sql("DELETE FROM sucursales")
+        General.empresa.cfd_iva = 66.6667D ' a two-thirds VAT withholding
         Dim f = Formas.CFDI_datos_empresa
         f.Show()
         dialogos.AlAbrir = Sub(d)
@@ -66,6 +67,7 @@ Public Class Configuracion
         f.TextBox5.Text = "601"
         f.Button7.PerformClick()
         Assert.Equal("601", General.obtenervalorsistema("regimen_fiscal"))
+        Assert.Equal(66.6667D, CDec(General.obtenervalorsistema("cfd_iva")))
     End Sub
 
     <Fact>
@@ -282,6 +284,7 @@ Public Class Configuracion
         Sql("INSERT INTO facturas SET serie = 'A', folio = 1, fecha = '2011-03-05 10:20:30', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 116, tipoDeComprobante = 'ingreso', Estado = 1")
         Sql("INSERT INTO traslados SET idFactura = LAST_INSERT_ID(), impuesto = 'IVA', importe = 16")
         Sql("INSERT INTO facturas SET serie = 'A', folio = 2, fecha = '2011-02-20 09:00:00', fechaCancelacion = '2011-03-07 12:00:00', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 58, tipoDeComprobante = 'egreso', Estado = 0")
+        Sql("INSERT INTO facturas SET serie = 'VACIO', folio = 3, fecha = '2011-02-21 09:00:00', fechaCancelacion = '2011-03-08 12:00:00', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 58, tipoDeComprobante = 'egreso', Estado = 0")
         Dim f = Formas.ReporteMensual
         f.Show()
         f.TextBox4.Text = carpeta
@@ -291,7 +294,8 @@ Public Class Configuracion
         Assert.Contains("generado", dialogos.Todo)
         Dim lineas = File.ReadAllLines(carpeta & "1AAA010101AAA032011.txt")
         Assert.Equal({"|XAXX010101000|A|1|2011123|05/03/2011 10:20:30|116.00|16.00|1|I||||",
-                      "|XAXX010101000|A|2|2011123|20/02/2011 09:00:00|58.00|0.00|0|E||||"}, lineas)
+                      "|XAXX010101000|A|2|2011123|20/02/2011 09:00:00|58.00|0.00|0|E||||",
+                      "|XAXX010101000||3|2011123|21/02/2011 09:00:00|58.00|0.00|0|E||||"}, lineas)
     End Sub
 
     <Fact>

@@ -122,5 +122,10 @@ Public Class Empresas
         Migrar("jr_i3_v32", "3.2", "ALTER TABLE producto DROP COLUMN datosExt, DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
         Assert.Equal("3.3", General.obtenervalorsistema("versionBaseDatos"))
         Assert.Equal(0L, CLng(General.ejecutarSQLregresar("SELECT COUNT(datosExt) + COUNT(codeBar) + COUNT(descExt) FROM producto")))
+        ' A first run that stopped after adding datosExt: the next start adds the other two.
+        Using New Dialogos
+            Migrar("jr_i3_v32", "3.2", "ALTER TABLE producto DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
+        End Using
+        Assert.Equal("3.3", General.obtenervalorsistema("versionBaseDatos"))
     End Sub
 End Class

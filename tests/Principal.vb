@@ -172,6 +172,7 @@ Public Class Principal
                 f.TextBox8.Text = "caja2"
                 Dialogos.Clic(f.LinkLabel30)
                 Assert.Contains("La estación de trabajo ha sido creada con los valores por defecto", d.Todo)
+                Assert.Equal("C:\Program Files\Adobe\Reader 9.0\Reader\AcroRd32.exe", General.obtenervalorsistema("CAJA2", "rutaAcrobat"))
                 Assert.Equal("CAJA1,CAJA2", General.ejecutarSQLregresar("SELECT GROUP_CONCAT(DISTINCT estacion ORDER BY estacion) FROM valorsistemaestacion"))
                 Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(f.LinkLabel31))
                 Assert.Equal("CAJA2", General.ejecutarSQLregresar("SELECT GROUP_CONCAT(DISTINCT estacion) FROM valorsistemaestacion"))
