@@ -46,7 +46,7 @@ Partial Module OP_CFDI
             im.scaleAbsolute(129.35, 71.86)
             doc_var.add(im)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
         End Try
 
 
@@ -56,7 +56,7 @@ Partial Module OP_CFDI
             im.scaleAbsolute(157, 85)
             doc_var.add(im)
         Catch ex As Exception
-            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, 48, nombrePrograma)
+            MsgBox("Revise la configuración de la estación de trabajo. No es posible encontrar el archivo de la imágen extra en la ruta: " & ex.Message, MsgBoxStyle.Exclamation, nombrePrograma)
         End Try
         cb.closePathStroke()
 
