@@ -12,14 +12,14 @@ Imports MySql.Data.MySqlClient
 Public Class Automatizacion
     Implements IDisposable
 
-    Private ReadOnly raiz As String = BaseDatos.Carpeta("jr_i10_auto")
+    Private ReadOnly raiz As String = BaseDatos.Carpeta("jr_auto")
     Private ReadOnly principal As CFDi_Principal = Global.JaldaRel.My.MyProject.Forms.CFDi_Principal
     Private ReadOnly cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
 
     Public Sub New()
         ' The ERP's dates are read day first, as on the Mexican Windows the program is made for.
         Thread.CurrentThread.CurrentCulture = New CultureInfo("es-MX")
-        BaseDatos.Crear("jr_i10_auto")
+        BaseDatos.Crear("jr_auto")
         If Directory.Exists(raiz) Then Directory.Delete(raiz, True)
         Directory.CreateDirectory(raiz)
         nom_estacion = BaseDatos.Estacion

@@ -52,7 +52,7 @@ Public Class Catalogos
 
     <Fact>
     Public Sub UsuariosYCambioDeClave()
-        BaseDatos.Crear("jr_i6_usuarios")
+        BaseDatos.Crear("jr_cat_usuarios")
         Dim lista As New usuariosLista
         lista.Show()
         Abrir(Sub() lista.ActAdd.PerformClick(), Sub(f)
@@ -92,7 +92,7 @@ Public Class Catalogos
 
     <Fact>
     Public Sub ClientesConSusContactosYContactosInternos()
-        BaseDatos.Crear("jr_i6_clientes")
+        BaseDatos.Crear("jr_cat_clientes")
         Dim lista As New ListaClientes
         Abrir(Sub() lista.mostrar())
         For Each razon In {"ACME SA", "OTRA SA"}
@@ -165,7 +165,7 @@ Public Class Catalogos
 
     <Fact>
     Public Sub ProductosConSusCatalogos()
-        BaseDatos.Crear("jr_i6_productos")
+        BaseDatos.Crear("jr_cat_productos")
         General.ejecutarSQL("INSERT INTO sublinea1 SET CLAVE = 'TORNILLOS', CLAVE_LINEA = 'SIS'")
         Dim lista As New ListaProductos
         Abrir(Sub() lista.mostrar())
@@ -235,7 +235,7 @@ Public Class Catalogos
 
     <Fact>
     Public Sub CatalogosAltaDuplicadoEdicionYBaja()
-        BaseDatos.Crear("jr_i6_catalogos")
+        BaseDatos.Crear("jr_cat_catalogos")
         For Each c In {Tuple.Create(Of Action, String)(Sub() Call New catMoneda().cargar(), "moneda"),
                        Tuple.Create(Of Action, String)(Sub() Call New catUnidad().cargar(), "unidad"),
                        Tuple.Create(Of Action, String)(Sub() Call New catMetodo().cargar(), "metododepago"),
@@ -299,7 +299,7 @@ Public Class Catalogos
 
     <Fact>
     Public Sub ValoresEspecialesSerieDeUnaSucursal()
-        BaseDatos.Crear("jr_i6_valores")
+        BaseDatos.Crear("jr_cat_valores")
         Dim lista = ""
         Abrir(Sub() Call New CFDi_Mantenimiento().ShowDialog(), Sub(f)
                                                          Dim m = DirectCast(f, CFDi_Mantenimiento)
@@ -317,10 +317,10 @@ Public Class Catalogos
 
     <Fact>
     Public Sub MantenimientoDeDocumentos()
-        BaseDatos.Crear("jr_i6_documentos")
+        BaseDatos.Crear("jr_cat_documentos")
         General.ejecutarSQL("INSERT INTO facturas SET serie = 'A', folio = 1, fecha = NOW(), proceso = 2, UUID = '', R_nombre = 'SIN TIMBRE', R_rfc = 'AAA010101AAA', total = 116, subTotal = 100, I_totalImpuestosTrasladados = 16; " &
                             "INSERT INTO facturas SET serie = 'A', folio = 2, fecha = NOW(), proceso = 3, UUID = 'AD2C0C3A-1B2C-4D5E-8F90-0123456789AB', R_nombre = 'TIMBRADA', R_rfc = 'AAA010101AAA', total = 232, subTotal = 200, I_totalImpuestosTrasladados = 32")
-        Dim archivo = Path.Combine(Path.GetTempPath(), "jr_i6_reporte.xls")
+        Dim archivo = Path.Combine(Path.GetTempPath(), "jr_cat_reporte.xls")
         File.Delete(archivo)
         Dim cuentas As New List(Of Integer)
         Dim textos = Abrir(Sub() Call New CFDi_Mtto().mostrar(), Sub(f)

@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Issue 7: the settings hub's dialogs, each through its own handlers, on a company database of
-''' its own (jr_i7_*, BaseDatos) whose station folders are under the temporary folder.
+''' The settings hub's dialogs, each through its own handlers, on a company database of
+''' its own (jr_conf_*, BaseDatos) whose station folders are under the temporary folder.
 ''' </summary>
 Public Class Configuracion
     Implements IDisposable
@@ -36,7 +36,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub EmpresaYSucursalAgregarEditarMostrar()
-        Preparar("jr_i7_empresa")
+        Preparar("jr_conf_empresa")
         Sql("DELETE FROM sucursales")
         General.empresa.cfd_iva = 66.6667D ' a two-thirds VAT withholding
         Dim f = Formas.CFDI_datos_empresa
@@ -72,7 +72,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub EstacionSeGuardaYSeLeeAlConectar()
-        Preparar("jr_i7_estacion")
+        Preparar("jr_conf_estacion")
         Dim f = Formas.CFDI_estacion
         f.Show()
         f.TextBox4.Text = carpeta & "raiz/"
@@ -91,7 +91,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub CorreoDePruebaLlegaAlServidorSmtp()
-        Preparar("jr_i7_correo")
+        Preparar("jr_conf_correo")
         Using servidor = ServidorLocal.Smtp()
             Dim f = Formas.CFDI_correo
             f.Show()
@@ -99,7 +99,7 @@ Public Class Configuracion
             f.TextBox12.Text = "facturas@prueba.example"
             f.TextBox13.Text = "127.0.0.1"
             f.TextBox16.Text = CStr(servidor.Puerto)
-            f.TextBox17.Text = "Asunto de prueba i7"
+            f.TextBox17.Text = "Asunto de prueba"
             f.CheckBox6.Checked = False
             f.Button12.PerformClick()
             Assert.Contains("ha sido enviado", dialogos.Todo)
@@ -107,16 +107,16 @@ Public Class Configuracion
             Assert.Equal("127.0.0.1", General.obtenervalorsistema(BaseDatos.Estacion, "mailServer"))
             Assert.Equal(CStr(servidor.Puerto), General.obtenervalorsistema(BaseDatos.Estacion, "mailPuerto"))
             Dim limite = Now.AddSeconds(10)
-            Do Until servidor.Texto.Contains("Asunto de prueba i7") OrElse Now > limite
+            Do Until servidor.Texto.Contains("Asunto de prueba") OrElse Now > limite
                 Threading.Thread.Sleep(100)
             Loop
-            Assert.Contains("Asunto de prueba i7", servidor.Texto)
+            Assert.Contains("Asunto de prueba", servidor.Texto)
         End Using
     End Sub
 
     <Fact>
     Public Sub SubirAhoraAlFtpYContrasenaErronea()
-        Preparar("jr_i7_ftp")
+        Preparar("jr_conf_ftp")
         Dim sitio As String = carpeta & "ftp/"
         Using servidor = ServidorLocal.Ftp(sitio)
             Dim f = Formas.CFDI_FTP
@@ -143,7 +143,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub ReglaDeImpresionConImpresora()
-        Preparar("jr_i7_pref")
+        Preparar("jr_conf_pref")
         Dim impresoras = Drawing.Printing.PrinterSettings.InstalledPrinters
         Assert.True(impresoras.Count > 0, "no hay impresoras instaladas (CUPS)")
         Dim f = Formas.Preferencias
@@ -161,7 +161,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub CargarCsdYRechazarContrasenaErronea()
-        Preparar("jr_i7_csd")
+        Preparar("jr_conf_csd")
         Dim csd As String = Path.GetFullPath("csd/")
         Dim f = Formas.CFDI_cargar_certificado
         f.Show()
@@ -184,7 +184,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub RespaldoEnCarpetaCopiaElArchivo()
-        Preparar("jr_i7_respaldo")
+        Preparar("jr_conf_respaldo")
         Dim destino As String = carpeta & "respaldo/"
         Directory.CreateDirectory(destino)
         Dim f = Formas.Respaldos
@@ -205,7 +205,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub FormatoPdfYDatosCbbSeLeenDeNuevo()
-        Preparar("jr_i7_pdf")
+        Preparar("jr_conf_pdf")
         dialogos.AlAbrir = Sub(d)
                                Dim p = CType(d, CFDi_FormatoPDF)
                                p.ComboBox1.SelectedItem = "Estado de Cuenta"
@@ -230,7 +230,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub CertificadosAgregarEditarMostrar()
-        Preparar("jr_i7_certs")
+        Preparar("jr_conf_certs")
         General.dbRFC = "AAA010101AAA"
         ' A user reaches the list from the main window: Administración, then its link in that panel.
         Dim principal = Formas.CFDi_Principal
@@ -279,7 +279,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub ReporteMensualConEmitidaYCancelada()
-        Preparar("jr_i7_reporte")
+        Preparar("jr_conf_reporte")
         General.dbRFC = "aaa010101aaa"
         Sql("INSERT INTO facturas SET serie = 'A', folio = 1, fecha = '2011-03-05 10:20:30', R_rfc = 'XAXX010101000', anoAprobacion = 2011, noAprobacion = 123, total = 116, tipoDeComprobante = 'ingreso', Estado = 1")
         Sql("INSERT INTO traslados SET idFactura = LAST_INSERT_ID(), impuesto = 'IVA', importe = 16")
@@ -300,7 +300,7 @@ Public Class Configuracion
 
     <Fact>
     Public Sub LicenciaConFirmaQueNoVerifica()
-        Preparar("jr_i7_licencia")
+        Preparar("jr_conf_licencia")
         Dim firma As String = Convert.ToBase64String(New Byte(255) {})
         General.empresa.licencia_archivo = Text.Encoding.UTF8.GetBytes(
             "<Licencia><LicenciaPara>OTRA EMPRESA</LicenciaPara><Signature xmlns=""http://www.w3.org/2000/09/xmldsig#""><SignedInfo>" &

@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports MySql.Data.MySqlClient
 
-''' <summary>Company databases (issue 3): create one, its connection entries, log in to it, upgrade it.</summary>
+''' <summary>Company databases: create one, its connection entries, log in to it, upgrade it.</summary>
 Public Class Empresas
     Private Shared ReadOnly Ajustes As JaldaRel.My.MySettings = JaldaRel.My.MySettings.Default
 
@@ -25,16 +25,16 @@ Public Class Empresas
 
     <Fact>
     Public Sub CrearEmpresaDesdeLaVentanaPrincipal()
-        Escalar("DROP DATABASE IF EXISTS jr_i3_crear")
+        Escalar("DROP DATABASE IF EXISTS jr_empresa_crear")
         Ajustes.conexionDB = ""
         Dim p = JaldaRel.My.MyProject.Forms.CFDi_Principal
         p.Show()
-        Using d As New Dialogos With {.AlAbrir = Sub(f) Llenar(f, "jaldarel", "jr_i3_crear", "Empresa Norte")}
+        Using d As New Dialogos With {.AlAbrir = Sub(f) Llenar(f, "jaldarel", "jr_empresa_crear", "Empresa Norte")}
             Dialogos.Clic(p.LinkLabel25)
             Assert.Contains("La empresa se ha creado con éxito", d.Todo)
         End Using
-        Assert.Equal(CLng(BaseDatos.Esquema().Split({"CREATE TABLE"}, StringSplitOptions.None).Length - 1), CLng(Escalar("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = 'jr_i3_crear'")))
-        Assert.Equal("server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_i3_crear;port=3306;rfc=;empresa=Empresa Norte|", Ajustes.conexionDB)
+        Assert.Equal(CLng(BaseDatos.Esquema().Split({"CREATE TABLE"}, StringSplitOptions.None).Length - 1), CLng(Escalar("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = 'jr_empresa_crear'")))
+        Assert.Equal("server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_empresa_crear;port=3306;rfc=;empresa=Empresa Norte|", Ajustes.conexionDB)
         Assert.Equal("Empresa Norte", p.ComboBox1.Text)
         Assert.Equal(BaseDatos.Estacion, p.ComboBox2.Text)
         p.Close()
@@ -47,7 +47,7 @@ Public Class Empresas
     ''' </summary>
     <Fact>
     Public Sub AgregarEditarYQuitarConexion()
-        BaseDatos.Crear("jr_i3_conexion")
+        BaseDatos.Crear("jr_empresa_conexion")
         Dim p = JaldaRel.My.MyProject.Forms.CFDi_Principal
         p.Show()
         Dim detener As Boolean = True
@@ -57,7 +57,7 @@ Public Class Empresas
         Dim entradas As New Queue(Of String())({({"mala", "Sucursal Sur"}), ({"jaldarel", "Sucursal Sur"}), ({"jaldarel", "Empresa Editada"})})
         Dim l = JaldaRel.My.MyProject.Forms.LocalizaDB
         Dim mostrar As EventHandler = Sub(s, e)
-                                          If l.Visible Then Llenar(l, entradas.Peek()(0), "jr_i3_conexion", entradas.Dequeue()(1))
+                                          If l.Visible Then Llenar(l, entradas.Peek()(0), "jr_empresa_conexion", entradas.Dequeue()(1))
                                       End Sub
         AddHandler Ajustes.SettingsSaving, guardar
         AddHandler l.VisibleChanged, mostrar
@@ -65,10 +65,10 @@ Public Class Empresas
             Using d As New Dialogos With {.Respuesta = DialogResult.Yes}
                 Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(p.LinkLabel26))
                 Assert.Contains("Access denied", d.Todo)
-                Assert.EndsWith(";empresa=jr_i3_conexion|server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_i3_conexion;port=3306;rfc=;empresa=Sucursal Sur|", Ajustes.conexionDB)
+                Assert.EndsWith(";empresa=jr_empresa_conexion|server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_empresa_conexion;port=3306;rfc=;empresa=Sucursal Sur|", Ajustes.conexionDB)
                 detener = False
                 Dialogos.Clic(p.LinkLabel1)
-                Assert.StartsWith("server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_i3_conexion;port=3306;rfc=AAA010101AAA;empresa=Empresa Editada|", Ajustes.conexionDB)
+                Assert.StartsWith("server=127.0.0.1;user id=jaldarel;password=jaldarel;persist security info=false;database=jr_empresa_conexion;port=3306;rfc=AAA010101AAA;empresa=Empresa Editada|", Ajustes.conexionDB)
                 detener = True
                 Assert.Throws(Of TargetInvocationException)(Sub() Dialogos.Clic(p.LinkLabel28))
                 Assert.EndsWith(";empresa=Sucursal Sur|", Ajustes.conexionDB)
@@ -87,7 +87,7 @@ Public Class Empresas
     ''' </summary>
     <Fact>
     Public Sub IniciarSesionComoAdministrador()
-        BaseDatos.Crear("jr_i3_sesion")
+        BaseDatos.Crear("jr_empresa_sesion")
         Dim p = JaldaRel.My.MyProject.Forms.CFDi_Principal
         p.Show()
         Using d As New Dialogos
@@ -112,19 +112,19 @@ Public Class Empresas
 
     <Fact>
     Public Sub MigrarDe31a32()
-        Migrar("jr_i3_v31", "3.1", "DROP TABLE saldo, extras; ALTER TABLE facturas DROP COLUMN email, DROP COLUMN email_pdf, DROP COLUMN email_xml, DROP COLUMN email_ambos, DROP COLUMN email_ocultos", "migrarv3_1")
+        Migrar("jr_empresa_v31", "3.1", "DROP TABLE saldo, extras; ALTER TABLE facturas DROP COLUMN email, DROP COLUMN email_pdf, DROP COLUMN email_xml, DROP COLUMN email_ambos, DROP COLUMN email_ocultos", "migrarv3_1")
         Assert.Equal("3.2", General.obtenervalorsistema("versionBaseDatos"))
         Assert.Equal(0L, CLng(General.ejecutarSQLregresar("SELECT COUNT(email) + COUNT(email_pdf) + COUNT(email_xml) + COUNT(email_ambos) + COUNT(email_ocultos) + (SELECT COUNT(*) FROM saldo, extras) FROM facturas")))
     End Sub
 
     <Fact>
     Public Sub MigrarDe32a33()
-        Migrar("jr_i3_v32", "3.2", "ALTER TABLE producto DROP COLUMN datosExt, DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
+        Migrar("jr_empresa_v32", "3.2", "ALTER TABLE producto DROP COLUMN datosExt, DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
         Assert.Equal("3.3", General.obtenervalorsistema("versionBaseDatos"))
         Assert.Equal(0L, CLng(General.ejecutarSQLregresar("SELECT COUNT(datosExt) + COUNT(codeBar) + COUNT(descExt) FROM producto")))
         ' A first run that stopped after adding datosExt: the next start adds the other two.
         Using New Dialogos
-            Migrar("jr_i3_v32", "3.2", "ALTER TABLE producto DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
+            Migrar("jr_empresa_v32", "3.2", "ALTER TABLE producto DROP COLUMN codeBar, DROP COLUMN descExt", "migrarv3_2")
         End Using
         Assert.Equal("3.3", General.obtenervalorsistema("versionBaseDatos"))
     End Sub

@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 Public Class Facturacion
     Implements IDisposable
     Private ReadOnly cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-    Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "jr_i8") & "/"
+    Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "jr_factura_salida") & "/"
     Private ReadOnly lineas As New Queue(Of String())       ' clave, cantidad, descuento (and descripcion, precio of a free line)
     Private temporal As String()                            ' razonSocial, rfc of the one-off customer
     Private guion As Action(Of Form)                        ' what the user does in Factura / FacturaCBB
@@ -17,7 +17,7 @@ Public Class Facturacion
         ' The program's dates and amounts are written and read back in its country's culture.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-MX")
         ServicioLocal.Iniciar()
-        BaseDatos.Crear("jr_i8_factura")
+        BaseDatos.Crear("jr_factura")
         If Directory.Exists(salida) Then Directory.Delete(salida, True)
         Directory.CreateDirectory(salida)
         For Each nombre In {"salida_XML", "salida_PDF", "dir_entrada"}

@@ -7,12 +7,12 @@ Imports iTextSharp.text.pdf
 Public Class FacturaGuardada
     Implements IDisposable
 
-    Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "jr_i4_pdf") & Path.DirectorySeparatorChar
+    Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "jr_pdfs") & Path.DirectorySeparatorChar
     Public ReadOnly Id As Long
 
     Public Sub New()
         Directory.CreateDirectory(Carpeta)
-        BaseDatos.Crear("jr_i4_pdf")
+        BaseDatos.Crear("jr_pdfs")
         General.nom_estacion = BaseDatos.Estacion
         Assert.True(General.empresa.cargar(BaseDatos.Estacion))
         With General.empresa.Sucursal

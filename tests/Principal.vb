@@ -93,7 +93,7 @@ Public Class Principal
 
     <Fact>
     Public Sub SesionEntrarSalirCerrarEmpresaYTerminar()
-        Dim f = Abrir("jr_i9_sesion")
+        Dim f = Abrir("jr_principal_sesion")
         Try
             Using d As New Dialogos, s As New Sistema
                 f.Button1.PerformClick()
@@ -127,7 +127,7 @@ Public Class Principal
     ''' </summary>
     <Fact>
     Public Sub LicenciaDetieneLaConexionYAcercaDeMuestraSuEstado()
-        Dim f = Abrir("jr_i9_licencia")
+        Dim f = Abrir("jr_principal_licencia")
         Dim doc As New Xml.XmlDocument
         doc.LoadXml("<Licencia><LicenciaPara>Empresa Norte</LicenciaPara><VersionCubierta>3.3</VersionCubierta></Licencia>")
         Dim firma As New Security.Cryptography.Xml.SignedXml(doc) With {.SigningKey = Security.Cryptography.RSA.Create()}
@@ -164,7 +164,7 @@ Public Class Principal
 
     <Fact>
     Public Sub CrearYEliminarEstacion()
-        Dim f = Abrir("jr_i9_estaciones")
+        Dim f = Abrir("jr_principal_estaciones")
         Try
             Using d As New Dialogos With {.Respuesta = DialogResult.Yes}, s As New Sistema
                 Dialogos.Clic(f.LinkLabel31)

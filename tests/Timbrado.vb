@@ -8,12 +8,12 @@ Imports MySql.Data.MySqlClient
 ''' with the test CSD (csd/: certificate and password-protected key made with openssl).
 ''' </summary>
 Public Class Timbrado
-    Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "jr_i5") & "/"
+    Private ReadOnly salida As String = Path.Combine(Path.GetTempPath(), "jr_timbrado_salida") & "/"
     Private ReadOnly principal As CFDi_Principal
 
     Public Sub New()
         ServicioLocal.Iniciar()
-        BaseDatos.Crear("jr_i5_timbrado")
+        BaseDatos.Crear("jr_timbrado")
         If Directory.Exists(salida) Then Directory.Delete(salida, True)
         Directory.CreateDirectory(salida)
         For Each nombre In {"salida_XML", "salida_PDF", "ruta_raiz"}
