@@ -545,7 +545,7 @@ Public Class Generador
 
             ' Outside the Try so the file is closed even after an error; it has to be closed
             ' before Process.Start opens it.
-            documento.close()
+            cerrarPDF(documento)
             Process.Start(General.empresa.Sucursal.salida_PDF & nombreArchivo & ".pdf")
 
         Next

@@ -571,7 +571,7 @@ Partial Module OP_CFD
             If pdfGenerado Then ejecutarSQL(SQLtext)
 
             ' Closing writes out the file, so it must come before the file is opened in a viewer.
-            doc.close()
+            cerrarPDF(doc)
             archivo_pdf = empresa.Sucursal.salida_PDF & archivo & ".pdf"
 
             ' The comparison ignores case, so "true" or "True" also opens the file.

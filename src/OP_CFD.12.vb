@@ -233,7 +233,7 @@ Partial Module OP_CFD
             If pdfGenerado Then ejecutarSQL(SQLtext)
 
             ' Closing writes the file, and it must come before the PDF is opened.
-            oDoc.close()
+            cerrarPDF(oDoc)
 
             archivo_pdf = General.empresa.Sucursal.salida_PDF & nomarch & ".pdf"
             If pdfGenerado AndAlso obtenervalorsistema(nom_estacion, "mostrarPDF").ToUpper = "TRUE" Then

@@ -279,7 +279,7 @@ Module OP_CFD
 
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
-                documento.close()
+                cerrarPDF(documento)
                 Continue For
             End Try
 

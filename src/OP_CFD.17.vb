@@ -442,7 +442,7 @@ Partial Module OP_CFD
                 SQLtext = "UPDATE facturas SET pdf = " & textoDB(PDF & ".pdf") & " WHERE Id = " & par_Id
                 ejecutarSQL(SQLtext)
             End If
-            div_doc.close()
+            cerrarPDF(div_doc)
             archivo_pdf = empresa.Sucursal.salida_PDF & PDF & ".pdf"
             ' The PDF opens in the default viewer only when this station's "mostrarPDF" setting is
             ' "TRUE", case-insensitive.

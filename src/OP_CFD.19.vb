@@ -378,7 +378,7 @@ Partial Module OP_CFD
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(nombre_archivo & ".pdf") & " WHERE Id = " & par_Id
             If pdf_generado Then Call ejecutarSQL(SQLtext)
             ' The file is complete only after close, so it must come before Process.Start.
-            doc_var.close()
+            cerrarPDF(doc_var)
 
             archivo_pdf = empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf"
 

@@ -173,7 +173,7 @@ Partial Module OP_CFD
             ' the output folder is prepended only in archivo_pdf.
             If pdfGenerado Then ejecutarSQL(SQLtext)
 
-            doc_var.Close()
+            cerrarPDF(doc_var)
             doc_var.isOpen()
 
             archivo_pdf = empresa.Sucursal.salida_PDF & nombreDeArchivo & ".pdf"

@@ -287,7 +287,7 @@ Partial Module OP_CFD
             Catch ex As Exception
                 errorGeneral("Error al generar el archivo PDF", ex)
                 Try
-                    document.close()
+                    cerrarPDF(document)
                 Catch
                 End Try
                 Continue For

@@ -281,7 +281,7 @@ Partial Module OP_CFDI
             SQLtext = "UPDATE facturas SET pdf = " & textoDB(doc_nombre & ".pdf") & " WHERE Id = " & par_Id
             If pdfGenerado Then ejecutarSQL(SQLtext)
 
-            documento.close()
+            cerrarPDF(documento)
 
             archivo_pdf = destino_PDF & doc_nombre & ".pdf"
             If pdfGenerado AndAlso empresa.Sucursal.pdf_mostrarPDF = True Then

@@ -284,7 +284,7 @@ Partial Module OP_CFDI
 
             ' The PDF is complete only after close. The path and the optional viewer launch come
             ' after it.
-            docGeneraPDF.close()
+            cerrarPDF(docGeneraPDF)
 
             OP_CFD.archivo_pdf = destino_PDF + nombre_archivo + ".pdf"
 

@@ -520,7 +520,7 @@ Partial Module OP_CFDI
 
             ' Closing writes and closes the file, so this must happen before Process.Start hands
             ' it to the viewer.
-            doc_var.close()
+            cerrarPDF(doc_var)
             '****************************************************************
             ' Mostar en IExploere la factura en formato PDF
             '****************************************************************

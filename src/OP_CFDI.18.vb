@@ -306,7 +306,7 @@ Partial Module OP_CFDI
             End If
 
             ' The document must be closed before Process.Start, or the file is not complete.
-            documento.close()
+            cerrarPDF(documento)
             OP_CFD.archivo_pdf = General.empresa.Sucursal.salida_PDF + archivo_pdf + ".pdf"
 
             If pdfGenerado AndAlso General.empresa.Sucursal.pdf_mostrarPDF Then

@@ -224,7 +224,7 @@ Partial Module OP_CFDI
             If pdfGenerado Then General.ejecutarSQL(SQLtext)
 
             ' The PDF is complete only after close, so this must precede opening the file.
-            doc.close()
+            cerrarPDF(doc)
 
             archivo_pdf = General.empresa.Sucursal.salida_PDF & nombre_archivo & ".pdf"
 

@@ -332,7 +332,7 @@ Partial Module OP_CFDI
                 General.ejecutarSQL(SQLtext)
             End If
 
-            documento.close()
+            cerrarPDF(documento)
 
             OP_CFD.archivo_pdf = General.empresa.Sucursal.salida_PDF & nombreArchivoPDF & ".pdf"
 

@@ -308,7 +308,7 @@ Partial Module OP_CFDI
                 General.ejecutarSQL(SQLtext)
             End If
 
-            doc.close()
+            cerrarPDF(doc)
 
             OP_CFD.archivo_pdf = empresa.Sucursal.salida_PDF & NomArchPDF & ".pdf"
             If generado And empresa.Sucursal.pdf_mostrarPDF = True Then

@@ -29,7 +29,24 @@ Module itext_java
     Public Function escritorPDF(ByVal doc As iTextSharp.text.Document, ByVal archivo As IO.Stream) As iTextSharp.text.pdf.PdfWriter
         escritorPDF = iTextSharp.text.pdf.PdfWriter.GetInstance(doc, archivo)
         doc.AddDocListener(New cierraArchivo(archivo))
+        escritores.Add(doc, escritorPDF)
     End Function
+
+    Private ReadOnly escritores As New System.Runtime.CompilerServices.ConditionalWeakTable(Of iTextSharp.text.Document, iTextSharp.text.pdf.PdfWriter)
+
+    ' An error inside a text block leaves it open, and Close would then throw before the file is
+    ' written out and closed: the block is ended first.
+    Public Sub cerrarPDF(ByVal doc As iTextSharp.text.Document)
+        Dim escritor As iTextSharp.text.pdf.PdfWriter = Nothing
+        If escritores.TryGetValue(doc, escritor) Then
+            Try
+                escritor.DirectContent.SanityCheck()
+            Catch ex As iTextSharp.text.exceptions.IllegalPdfSyntaxException
+                escritor.DirectContent.EndText()
+            End Try
+        End If
+        doc.Close()
+    End Sub
 
     Private Class cierraArchivo
         Inherits iTextSharp.text.DocWriter
