@@ -105,6 +105,7 @@ Partial Public Class CFDi_Principal
                 Exit Sub
             End If
         End If
+        Exit Sub
 errores:
         errorGeneral("Error de Inicio de sesión", Err.GetException)
         On Error Resume Next
