@@ -69,9 +69,9 @@ Partial Module OP_CFD
             cb.setFontAndSize(f_nor, 7)
             cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 54, 0)
             cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("I_totalImpuestosTrasladados").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 44, 0)
-            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 34, 0)
-            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("I_totalImpuestosRetenidos").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 24, 0)
-            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(0), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 14, 0)
+            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString) + CDec(registro("I_totalImpuestosTrasladados").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 34, 0)
+            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(retenido(registro("Id"), "ISR"), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 24, 0)
+            cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(retenido(registro("Id"), "IVA"), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 14, 0)
 
             cb.showTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("total").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 4, 0)
             cb.endText()

@@ -300,6 +300,17 @@ Partial Module OP_CFD
         ct.Go()
     End Sub
 
+    ''' <summary>
+    ''' The amount withheld for one tax (ISR or IVA) in the invoice's retencion rows, 0 if none.
+    ''' </summary>
+    Public Function retenido(ByVal idFactura As Object, ByVal impuesto As String) As Decimal
+        Using cmd As New MySql.Data.MySqlClient.MySqlCommand("SELECT COALESCE(SUM(importe), 0) FROM retencion WHERE idFactura = ?id AND impuesto = ?impuesto", ipcfdDB)
+            cmd.Parameters.AddWithValue("?id", idFactura)
+            cmd.Parameters.AddWithValue("?impuesto", impuesto)
+            Return CDec(cmd.ExecuteScalar())
+        End Using
+    End Function
+
     Public Sub terminacion_base(ByRef doc_var As iTextSharp.text.Document, ByRef cb As iTextSharp.text.pdf.PdfContentByte, ByVal registro As DataRow)
         Try
             Dim imagenExtra As Image = Image.getInstance(logoExtra)
@@ -329,7 +340,8 @@ Partial Module OP_CFD
         cb.SetFontAndSize(BaseNegrita, 6)
         cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "SELLO DIGITAL.", 28, 108 + co_y + 4 + 9 + sd_y + 4 + 2, 0)
         cb.ShowTextAligned(PdfContentByte.ALIGN_LEFT, "CADENA ORIGINAL.", 28, 108 + co_y + 4 + 2, 0)
-        ' cfd_tipo "0" prints three total lines; any other value prints six, rising to maxy + 54.
+        ' cfd_tipo "0" prints three total lines; any other value prints six, rising to maxy + 54:
+        ' fees, IVA, their sum, and each withholding as the invoice's retencion rows hold it.
         ' Labels start 3 points into the fourth column, and amounts end 3 points before the right
         ' edge of the fifth.
         If cfd_tipo = "0" Then
@@ -353,9 +365,9 @@ Partial Module OP_CFD
             cb.SetFontAndSize(BaseNormal, 7)
             cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 54, 0)
             cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("I_totalImpuestosTrasladados").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 44, 0)
-            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 34, 0)
-            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("I_totalImpuestosRetenidos").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 24, 0)
-            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(0D, " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 14, 0)
+            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("subTotal").ToString) + CDec(registro("I_totalImpuestosTrasladados").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 34, 0)
+            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(retenido(registro("Id"), "ISR"), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 24, 0)
+            cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(retenido(registro("Id"), "IVA"), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 14, 0)
             cb.ShowTextAligned(PdfContentByte.ALIGN_RIGHT, Format(CDec(registro("total").ToString), " #,##0.00"), 26 + col1x + col2x + col3x + col4x + col5x - 3, maxy + 4, 0)
             cb.EndText()
         End If
