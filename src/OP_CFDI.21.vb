@@ -187,10 +187,11 @@ Partial Module OP_CFDI
 
                 Next
 
-                ' getYLine is the position left by the last cttexto call, the amount column. If
-                ' the closing block would not fit below it, the current page is finished and the
-                ' closing block goes on a new one.
-                If columna.getYLine - 2 < Tterminacion Then
+                ' xpos is 2 points below the lower end of the last row's description or
+                ' identification, and getYLine the end of its amount column. If the closing block
+                ' would not fit below them, the current page is finished and the closing block goes
+                ' on a new one.
+                If xpos < Tterminacion Or columna.getYLine - 2 < Tterminacion Then
 
                     encabezado_base_CBB(doc, pdfc, Registro, False)
                     cuadro_base_CBB(pdfc, 26, Tpiedepagina, 580, Tencabezado)
