@@ -371,18 +371,22 @@ Partial Module OP_CFD
         Dim folio, tipomov, referencia As String
         Dim comando2 As MySql.Data.MySqlClient.MySqlCommand = Nothing
 
-        ' The file is read before the Try, so a missing or locked PDF throws to the caller instead
-        ' of returning False.
+        ' The files are read before the Try, so a missing or locked PDF or XML throws to the caller
+        ' instead of returning False.
         Dim archivo As New System.IO.FileStream(arch_pdf, IO.FileMode.Open, IO.FileAccess.Read)
         Dim Longitud As Long = archivo.Length
         Dim Contenido(Longitud - 1) As Byte
         archivo.Read(Contenido, 0, Longitud)
         archivo.Close()
+        Dim archivoXml As New System.IO.FileStream(arch_xml, IO.FileMode.Open, IO.FileAccess.Read)
+        Dim ContenidoXml(archivoXml.Length - 1) As Byte
+        archivoXml.Read(ContenidoXml, 0, archivoXml.Length)
+        archivoXml.Close()
 
         'guarda archivos xml y pdf en el portal web
         Try
             qry = "SELECT * FROM facturas WHERE facturas.Id = " & Id
-            ' Only one row is inserted here, named .XML, and the contenido column is not set.
+            ' The XML row is inserted first, then the PDF row under the same name with .PDF.
             tabla = General.crearTablaDatos(qry)
             For Each renglon In tabla.Rows
                 If renglon("nCredito").ToString <> "0" Then
@@ -399,7 +403,7 @@ Partial Module OP_CFD
 
                 ' The name uses the full nCredito for credit notes, but sl_refe is always
                 ' characters 3 to 8 of ventaOriginal.
-                qryInsert = "INSERT INTO facturas SET nombre = " & General.textoDB(folio & "_" & renglon("ventaOriginal").ToString & "_" & renglon("serie").ToString & "_" & tipomov & "_" & referencia & ".XML") & ", sl_numcli = @sl_numcli, sl_numdoc = " & General.textoDB(renglon("ventaOriginal").ToString.Substring(0, 10)) & ", serie = " & General.textoDB(Left(renglon("serie").ToString, 10)) & ", sl_tipmov = '" & tipomov & "', sl_refe = @sl_refe, fecha = " & General.fechaDB(renglon("fecha")) & ", tipo = 'application/octect-stream', enviado = 1"
+                qryInsert = "INSERT INTO facturas SET nombre = " & General.textoDB(folio & "_" & renglon("ventaOriginal").ToString & "_" & renglon("serie").ToString & "_" & tipomov & "_" & referencia & ".XML") & ", sl_numcli = @sl_numcli, sl_numdoc = " & General.textoDB(renglon("ventaOriginal").ToString.Substring(0, 10)) & ", serie = " & General.textoDB(Left(renglon("serie").ToString, 10)) & ", sl_tipmov = '" & tipomov & "', sl_refe = @sl_refe, fecha = " & General.fechaDB(renglon("fecha")) & ", contenido = @contenido, tipo = 'application/octect-stream', enviado = 1"
                 numcli = folio
                 refe1 = renglon("ventaOriginal").ToString.Substring(2, 6)
             Next
@@ -414,6 +418,10 @@ Partial Module OP_CFD
             ' without inserting anything.
             comando2.Parameters.AddWithValue("@sl_numcli", CLng(numcli))
             comando2.Parameters.AddWithValue("@sl_refe", refe1)
+            comando2.Parameters.AddWithValue("@contenido", ContenidoXml)
+            comando2.ExecuteNonQuery()
+            comando2.CommandText = qryInsert.Replace(".XML', sl_numcli", ".PDF', sl_numcli").Replace("application/octect-stream", "application/pdf")
+            comando2.Parameters("@contenido").Value = Contenido
             comando2.ExecuteNonQuery()
         Catch ex As Exception
             Return False
