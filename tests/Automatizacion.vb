@@ -227,6 +227,20 @@ Public Class Automatizacion
         Assert.Empty(Carpeta(ruta5))
     End Sub
 
+    ' The web portal (a database of its own) gets the document's XML and PDF, each with its content.
+    <Fact>
+    Public Sub SubeElXmlYElPdfAlPortal()
+        Call New MySqlCommand("DROP DATABASE IF EXISTS jr_portal; CREATE DATABASE jr_portal; CREATE TABLE jr_portal.facturas (Id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(100), sl_numcli BIGINT, " &
+            "sl_numdoc VARCHAR(20), serie VARCHAR(10), sl_tipmov VARCHAR(5), sl_refe VARCHAR(20), fecha DATE, contenido LONGBLOB, tipo VARCHAR(50), enviado INT)", ipcfdDB).ExecuteNonQuery()
+        Assert.True(conectarWEB("server=127.0.0.1;user id=jaldarel;password=jaldarel;port=3306;database=jr_portal"))
+        ejecutarSQL("INSERT INTO facturas SET serie = 'A', folio = 1, ventaOriginal = '0100001234', addNumcli = '77', nCredito = '0', fecha = '2013-05-02 10:20:30'")
+        File.WriteAllText(raiz & "A_1.xml", "<cfdi/>")
+        File.WriteAllText(raiz & "A_1.pdf", "%PDF")
+        Assert.True(OP_CFD.actualizaWEB2(CLng(ejecutarSQLregresar("SELECT MAX(Id) FROM facturas")), raiz & "A_1.pdf", raiz & "A_1.xml"))
+        Assert.Equal({"000077_0100001234_A_101_000012.XML application/octect-stream <cfdi/>", "000077_0100001234_A_101_000012.PDF application/pdf %PDF"},
+            crearTablaDatos("SELECT CONCAT_WS(' ', nombre, tipo, CAST(contenido AS CHAR)) FROM jr_portal.facturas ORDER BY Id").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+    End Sub
+
     <Fact>
     Public Sub RespaldaLosArchivosDeBackupEnCarpetaYFtp()
         Dim sitio = raiz & "ftp/"

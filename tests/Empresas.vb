@@ -111,6 +111,16 @@ Public Class Empresas
     End Sub
 
     <Fact>
+    Public Sub MigrarDe2a3()
+        Migrar("jr_empresa_v2", "2", "DROP TABLE producto, linea, sublinea1, sublinea2, familia, subfamilia1, subfamilia2, subfamilia3, marca, unidad, metododepago, moneda; " &
+            "ALTER TABLE facturas DROP COLUMN TipoCambio, DROP COLUMN Moneda, DROP COLUMN LugarExpedicion, DROP COLUMN NumCtaPago, DROP COLUMN FolioFiscalOrigin, DROP COLUMN SerieFolioFiscalOrig, DROP COLUMN FechaFolioFiscalOrig, DROP COLUMN MontoFolioFiscalOrig; " &
+            "ALTER TABLE conceptos DROP COLUMN descuento, DROP COLUMN tasa, DROP COLUMN impuesto", "migrarv2")
+        Assert.Equal("3", General.obtenervalorsistema("versionBaseDatos"))
+        ' The sixth warehouse is read by its name, as the other nine are.
+        Assert.Equal(0L, CLng(General.ejecutarSQLregresar("SELECT COUNT(ALMACEN6) + COUNT(ALMACEN10) FROM producto")))
+    End Sub
+
+    <Fact>
     Public Sub MigrarDe31a32()
         Migrar("jr_empresa_v31", "3.1", "DROP TABLE saldo, extras; ALTER TABLE facturas DROP COLUMN email, DROP COLUMN email_pdf, DROP COLUMN email_xml, DROP COLUMN email_ambos, DROP COLUMN email_ocultos", "migrarv3_1")
         Assert.Equal("3.2", General.obtenervalorsistema("versionBaseDatos"))

@@ -115,4 +115,56 @@ Public Class PDFs
         If rutina = "cfdi" Then Assert.Contains("111x111", imagenes)
         If rutina = "cbb" Then Assert.Contains("90x90", imagenes)
     End Sub
+
+    ' A CBB item whose description runs low on the page (its amount is one line): the closing block
+    ' goes to a page of its own instead of over the description's last lines.
+    <Fact>
+    Public Sub ElCierreDelCBBNoTapaLaDescripcionLarga()
+        General.ejecutarSQL("UPDATE conceptos SET descripcion = '" & String.Join(vbLf, Enumerable.Range(1, 40).Select(Function(i) "RENGLON " & i)) & "' WHERE idfactura = " & factura.Id)
+        Try
+            Using New Dialogos
+                OP_CFDI.generaPDFcbb(factura.Id, "")
+            End Using
+            Dim lector As New PdfReader(OP_CFD.archivo_pdf)
+            Assert.Equal(2, lector.NumberOfPages)
+            lector.Close()
+        Finally
+            General.ejecutarSQL("UPDATE conceptos SET descripcion = 'ARTICULO DE PRUEBA' WHERE idfactura = " & factura.Id)
+        End Try
+    End Sub
+
+    ' A fee invoice (cfd_tipo "1") in the CFD layouts prints fees, IVA, their sum, then the ISR and
+    ' the IVA withheld as its retencion rows hold them, and the total.
+    <Fact>
+    Public Sub ElReciboDeHonorariosSumaYDesglosaLasRetenciones()
+        General.cfd_tipo = "1"
+        General.ejecutarSQL("INSERT INTO retencion (idFactura, impuesto, importe) VALUES (" & factura.Id & ", 'ISR', 100), (" & factura.Id & ", 'IVA', 106.67)")
+        Try
+            For Each generar As Action In {Sub() Assert.True(OP_CFD.Generar_PDF(factura.Id, "")), Sub() OP_CFD.Genera_PDF_base(factura.Id, "")}
+                Using New Dialogos ' the station's logo files these layouts look for aren't there
+                    generar()
+                End Using
+                Dim texto As String = "", imagenes As List(Of String) = Nothing
+                Leer(OP_CFD.archivo_pdf, texto, imagenes)
+                Assert.Contains(" 1,000.00 160.00 1,160.00 100.00 106.67 1,160.00 ", Text.RegularExpressions.Regex.Replace(texto, " +", " "))
+            Next
+        Finally
+            General.cfd_tipo = "0"
+            General.ejecutarSQL("DELETE FROM retencion")
+        End Try
+    End Sub
+
+    ' An invoice stored without its transferred-tax total (as the ERP import leaves an optional
+    ' total it doesn't get) fails inside the totals' text: the failure is reported and the file closed.
+    <Fact>
+    Public Sub UnTotalVacioFallaYCierraElArchivo()
+        General.ejecutarSQL("UPDATE facturas SET I_totalImpuestosTrasladados = NULL WHERE Id = " & factura.Id)
+        Try
+            Assert.False(OP_CFDI.generaPDFcfd(factura.Id, ""))
+            Assert.Equal("Error al generar el archivo PDF", General.pasarela_error)
+            File.Open(OP_CFD.archivo_pdf, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+        Finally
+            General.ejecutarSQL("UPDATE facturas SET I_totalImpuestosTrasladados = 160 WHERE Id = " & factura.Id)
+        End Try
+    End Sub
 End Class
